@@ -1,0 +1,112 @@
+Imports System.IO
+Imports System.Windows.Forms
+Module Modul
+    Sub doevent()
+        Application.DoEvents()
+    End Sub
+    Sub Main()
+        Dim i1 As Long
+        Dim cmd As String = Command()
+60:
+        Do
+        Dim lu As Boolean = False
+        doevent()
+        For Each i As Process In Process.GetProcesses
+            If LCase(i.ProcessName) = LCase("liveupdate") Then lu = True
+        Next
+
+        For Each i As Process In Process.GetProcesses
+            If LCase(i.ProcessName) = LCase("dbw") Then lu = True
+        Next
+        ' Busy-waits without a pause while either process runs.
+        If lu = True Then Continue Do
+        Dim Datei As String = ""
+        Dim Ordner As String = ""
+        If Directory.Exists("LiveUpdate Fehler") Then
+            Ordner = "LiveUpdate Fehler"
+        ElseIf Directory.Exists("LiveUpdateDateien") Then
+            Ordner = "LiveUpdateDateien"
+        End If
+        If LCase(cmd).StartsWith("kill|") Then
+            cmd = Replace(cmd, "kill|", "")
+            cmd = Replace(cmd, "KILL|", "")
+            cmd = Replace(cmd, "Kill|", "")
+            Do While File.Exists(cmd)
+                Try
+                    ProcessKill(Path.GetFileNameWithoutExtension(cmd))
+                    File.Delete(cmd)
+                    Application.DoEvents()
+                Catch ex As Exception
+                End Try
+            Loop
+        End If
+        If Ordner <> "" Then
+            For Each dat As String In Directory.GetFiles(Ordner, "*.*", SearchOption.AllDirectories)
+                ' Both staging folder names are 17 characters, so 18 also drops the backslash:
+                ' "LiveUpdateDateien\bin\a.dll" becomes "bin\a.dll", relative to the current
+                ' directory.
+                Datei = dat.Substring(18)
+                If Not Directory.Exists(Path.GetDirectoryName(Datei)) And Not Path.GetDirectoryName(Datei) = "" Then Directory.CreateDirectory(Path.GetDirectoryName(Datei))
+                Try
+                    FileCopy(dat, Datei)
+                    ' Clears read-only so Kill can delete the staged file.
+                    SetAttr(dat, FileAttribute.Normal)
+                    Kill(dat)
+                Catch ex As Exception
+                    i1 = i1 + 1
+                    If i1 <= 10 Then
+                        For i As Long = 1 To 20
+                            doevent()
+                        Next
+                        ' Restarts the whole loop, including the process wait. i1 counts failures
+                        ' across the whole run, so after 10 retries each further failure shows a
+                        ' message and moves on.
+                        GoTo 60
+                    Else
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, "Fehler")
+                    End If
+                End Try
+            Next
+            Aufräumen()
+        End If
+        Exit Do
+    Loop
+    ' With a kill| argument, cmd names the deleted file, so nothing is started.
+    If File.Exists(cmd) Then
+        Try
+            Directory.Delete("LiveUpdateDateien", True)
+        Catch ex As Exception
+
+        End Try
+        Shell(cmd, AppWinStyle.NormalFocus)
+    End If
+    End
+    End Sub
+    Sub Aufräumen()
+        On Error Resume Next
+        Dim al As New ArrayList
+        For Each s As String In Directory.GetDirectories("LiveUpdate Fehler", "*.*", SearchOption.AllDirectories)
+            al.Add(s)
+        Next
+        al.Sort()
+        ' Sorted paths put subfolders after their parents, so walking backwards empties children
+        ' first. RmDir only removes empty folders.
+        For i As Integer = al.Count - 1 To 0 Step -1
+            RmDir(al.Item(i).ToString)
+        Next
+        RmDir("LiveUpdate Fehler")
+    End Sub
+    Public Sub ProcessKill(ByVal ProcessName As String)
+        Dim i As Long = 0
+        For Each Process As Process In Process.GetProcesses
+            If LCase(Process.ProcessName) = LCase(ProcessName) Then
+                i += 1
+                Try
+                    Process.Kill()
+                Catch ex As Exception
+                End Try
+            End If
+        Next
+    End Sub
+
+End Module

@@ -1,0 +1,95 @@
+Imports System.IO
+Public Class Ini
+
+    'Winapi Funktion zum Schreiben von Werten in eine Ini-Datei
+    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Int32
+
+    'Winapi Funktion zum Lesen von Werten aus einer Ini-Datei
+    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+
+    'Ini-Datei festlegen; diese kann im Code auch geändert werden
+    Public Shared ProgrammIniDatei As String = MyStrings.Backslash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), False, False, False) & Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & Path.GetFileNameWithoutExtension(Application.ExecutablePath) & ".ini"
+
+    'Öffentliche Funktion zur Verwendung der WritePrivate- bzw. GetPrivateProfileString Funktion  
+    Public Shared Function IniWriteString(ByVal MySection As String, ByVal MyKey As String, ByVal MyValue As String, Optional ByVal IniDatei As String = "") As Int32
+        IniWriteString = WritePrivateProfileString(MySection, MyKey, MyValue, IniDatei)
+    End Function
+
+    Public Shared Function IniReadStringGet(ByVal MySektion As String, ByVal MyKey As String, ByVal MyDefault As String, Optional ByVal nSize As Short = 256, Optional ByVal IniDatei As String = "") As String
+        Dim Buffer As String
+        Dim BufferLen As Integer
+        Buffer = Space(nSize)
+        BufferLen = GetPrivateProfileString(MySektion, MyKey, MyDefault, Buffer, nSize, IniDatei)
+        IniReadStringGet = Buffer.Substring(0, BufferLen)
+    End Function
+
+    Public Shared Function IniSchreibe(ByVal MySection As String, ByVal MyKey As String, ByVal MyValue As String, Optional ByVal IniDatei As String = "") As Boolean
+        If IniDatei = "" Then IniDatei = ProgrammIniDatei
+        If IniDatei = "" Then
+            Meldung.Msg("Zum Speichern von INI-Einträgen muss die INI-Datei angeben werden.", Meldung.Stil.Achtung, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
+            Return False
+        Else
+            'Gab es die INI-Datei noch nicht, muss das Verzeichnis angelegt werden
+            If Not Directory.Exists(Path.GetDirectoryName(IniDatei)) Then
+                Directory.CreateDirectory(Path.GetDirectoryName(IniDatei))
+            End If
+            'Schreibt den Eintrag in die INI-Datei
+            IniWriteString(MySection, MyKey, MyValue, IniDatei)
+            Return True
+        End If
+    End Function
+
+    Public Shared Function IniLese(ByVal MySection As String, ByVal MyKey As String, ByVal MyDefault As String, Optional ByVal IniDatei As String = "") As Object
+        If IniDatei = "" Then IniDatei = ProgrammIniDatei
+        If IniDatei = "" Then
+            Meldung.Msg("Zum Speichern von INI-Einträgen muss die INI-Datei angeben werden.", Meldung.Stil.Achtung, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
+            Return Nothing
+        Else
+            'Parameter anhand des Schlüssel einlesen bzw. Standardwert
+            Dim Rueckgabe As String = Trim(IniReadStringGet(MySection, MyKey, MyDefault, , IniDatei))
+            'Ist Rückgabe leer, so ist der Paramter nicht in der Ini-Datei
+            If Rueckgabe = "" Then Rueckgabe = MyDefault
+            Return Rueckgabe
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Löscht überzählige Leerzeilen innerhalb von gleichen Sektionen
+    ''' </summary>
+    Public Shared Function IniKlarieren(Optional ByVal IniDatei As String = "") As Boolean
+        If IniDatei = "" Then IniDatei = ProgrammIniDatei
+        If IniDatei = "" Then
+            Meldung.Msg("Zum INI-Klarieren muss die INI-Datei angeben werden.", Meldung.Stil.Achtung, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
+            Return Nothing
+        Else
+            Dim FileNr As Integer
+            Dim Zeile As String = ""
+            Dim Inhalt As Boolean = False
+
+            FileNr = FreeFile()
+            If File.Exists(IniDatei) Then
+                FileOpen(FileNr, IniDatei, OpenMode.Input)
+                FileOpen(FileNr + 1, IniDatei & ".tmp", OpenMode.Output)
+                Do Until EOF(FileNr)
+                    Zeile = Trim(LineInput(FileNr))
+                    If Zeile <> "" Then
+                        If Inhalt Then
+                            If Zeile.StartsWith("[") Then
+                                Zeile = vbCrLf & Zeile
+                            End If
+                        End If
+                        If Zeile.EndsWith("]") Then
+                            Zeile &= vbCrLf
+                        End If
+                        PrintLine(FileNr + 1, Zeile)
+                        Inhalt = True
+                    End If
+                Loop
+                FileClose()
+                Kill(IniDatei)
+                Rename(IniDatei & ".tmp", IniDatei)
+            End If
+        End If
+    End Function
+
+End Class
