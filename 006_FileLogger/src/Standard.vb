@@ -801,7 +801,7 @@ Module Standard
         Try
             ' Any failure while checking disables the live update menu entry.
             Dim MyStatus As LiveUpdateRuntime.OnlineUpdate.Status = LiveUpdateRuntime.OnlineUpdate.PrüfeAufNeuesUpdate("FileLogger", _
-                                                             "https://www.update-server.example/updates/update.lst", True, "alle")
+                                                             Ini.IniLese("Standard", "UpdateUrl", "https://www.update-server.example/updates/update.lst", ProgrammIni), True, "alle")
 
             Select Case MyStatus
                 Case LiveUpdateRuntime.OnlineUpdate.Status.OnlineUpdateVorhanden
@@ -828,7 +828,7 @@ Module Standard
             Dallemex.MyRuntimes.GetProcess("flsrestart", True)
 
             LiveUpdateRuntime.OnlineUpdate.StartLiveUpdate("FileLogger", IO.Path.GetFileName(Application.ExecutablePath), _
-                                           "https://www.update-server.example/updates/update.lst", "alle")
+                                           Ini.IniLese("Standard", "UpdateUrl", "https://www.update-server.example/updates/update.lst", ProgrammIni), "alle")
         Catch ex As Exception
         End Try
 

@@ -26,7 +26,7 @@ Partial Class LiveUpdate
         Me.Dateiliste = New System.Windows.Forms.CheckedListBox()
         Me.Panel3 = New System.Windows.Forms.Panel()
         Me.Panel6 = New System.Windows.Forms.Panel()
-        Me.WebBrowser = New System.Windows.Forms.WebBrowser()
+        Me.WebBrowser = New HttpBrowser()
         Me.Panel4 = New System.Windows.Forms.Panel()
         Me.DateiIndex = New System.Windows.Forms.ListBox()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
@@ -250,6 +250,6 @@ Partial Class LiveUpdate
     Friend WithEvents Panel6 As System.Windows.Forms.Panel
     Friend WithEvents Statustext As System.Windows.Forms.Label
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
-    Friend WithEvents WebBrowser As System.Windows.Forms.WebBrowser
+    Friend WithEvents WebBrowser As HttpBrowser
 
 End Class

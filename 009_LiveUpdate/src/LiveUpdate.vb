@@ -199,7 +199,7 @@ Public Class LiveUpdate
 
                     ' Wenn Vergleich vorhanden, dann prüfe auf die Existenz der Datei
                     If File.Exists(Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl)) Then
-                        VersionK = Dateiversion(Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl))
+                        VersionK = Dateiversion(Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl), Dallemex.Version.Versionstyp.Numerisch)
                     Else
                         VersionK = 0
                     End If

@@ -1,0 +1,25 @@
+' Stand-in for the page loading of WinForms' WebBrowser, which has no engine under Mono: Navigate fetches the page over HTTP.
+Public Class HttpBrowser
+    Inherits System.Windows.Forms.WebBrowser
+
+    Private Seite As String = ""
+
+    Public Shadows Sub Navigate(ByVal Url As String)
+        Try
+            Using Client As New System.Net.WebClient()
+                Client.Encoding = System.Text.Encoding.UTF8
+                Seite = Client.DownloadString(Url)
+            End Using
+        Catch ex As Exception
+            ' Like a browser's error page: a text without the content that was asked for.
+            Seite = ex.Message
+        End Try
+        OnDocumentCompleted(New System.Windows.Forms.WebBrowserDocumentCompletedEventArgs(Nothing))
+    End Sub
+
+    Public Shadows ReadOnly Property DocumentText As String
+        Get
+            Return Seite
+        End Get
+    End Property
+End Class
