@@ -241,7 +241,7 @@ Public Class ShutDown
         If CInt(ShutDownAktion) = 98 Then
             HauptTimer.Enabled = False
             Application.DoEvents()
-            Application.SetSuspendState(PowerState.Suspend, True, False)
+            SetSuspendState(PowerState.Suspend, True, False)
             End
 
         ElseIf CInt(ShutDownAktion) = 99 Then
@@ -256,7 +256,7 @@ Public Class ShutDown
             Next
 
             Application.DoEvents()
-            Application.SetSuspendState(PowerState.Suspend, True, False)
+            SetSuspendState(PowerState.Suspend, True, False)
             NotifyIcon.Visible = False
             End
         Else
