@@ -2,10 +2,10 @@ Imports System.IO
 Public Class Ini
 
     'Winapi Funktion zum Schreiben von Werten in eine Ini-Datei
-    Public Declare Function WritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Int32
+    Public Shared WritePrivateProfileString As Kernel32.ProfilSchreiben = AddressOf Kernel32.Profil.WritePrivateProfileString
 
     'Winapi Funktion zum Lesen von Werten aus einer Ini-Datei
-    Public Declare Function GetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+    Public Shared GetPrivateProfileString As Kernel32.ProfilLesen = AddressOf Kernel32.Profil.GetPrivateProfileString
 
     'Ini-Datei festlegen; diese kann im Code auch geändert werden
     Public Shared ProgrammIniDatei As String = MyStrings.Backslash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), False, False, False) & Path.GetFileNameWithoutExtension(Application.ExecutablePath) & "\" & Path.GetFileNameWithoutExtension(Application.ExecutablePath) & ".ini"
@@ -39,7 +39,7 @@ Public Class Ini
         End If
     End Function
 
-    Public Shared Function IniLese(ByVal MySection As String, ByVal MyKey As String, ByVal MyDefault As String, Optional ByVal IniDatei As String = "") As Object
+    Public Shared Function IniLese(ByVal MySection As String, ByVal MyKey As String, Optional ByVal MyDefault As String = "", Optional ByVal IniDatei As String = "") As Object
         If IniDatei = "" Then IniDatei = ProgrammIniDatei
         If IniDatei = "" Then
             Meldung.Msg("Zum Speichern von INI-Einträgen muss die INI-Datei angeben werden.", Meldung.Stil.Achtung, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)

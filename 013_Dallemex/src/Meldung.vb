@@ -90,12 +90,21 @@ Public Class Meldung
         OkAbbruch = &H1
         WiederholenAbbruch = &H5
         WiederholenIgnorierenAbbruch = &H2
+        OK_ = Ok
+        YesNo = JaNein
+        JaNeinAbbrechen = JaNeinAbbruch
+        OkAbbrechen = OkAbbruch
+        AbortRetryIgnore = WiederholenIgnorierenAbbruch
+        Zurück_Abbrechen = OkAbbruch
     End Enum
 
     Public Enum ButtonDefault
         Button1 = &H0
         Button2 = &H100
         Button3 = &H200
+        Btn1 = Button1
+        Ja = Button1
+        Nein = Button2
     End Enum
 
     Public Enum Stil
@@ -106,6 +115,21 @@ Public Class Meldung
         Stopschild = &H4
         Achtung = &H5
         OK = &H6
+        Information = Info
+        Hinweis = Info
+        Keine = Info
+        Standard = Info
+        Kritisch = Fehler
+        Vollkreuz = Fehler
+        Forbidden = Stopschild
+        XXhnlich_Achtung = Achtung
+        Ausrufezeichen = Achtung
+        Exklamation = Achtung
+        Stoplicht = Stopschild
+        Stopp = Stopschild
+        Fragen = Frage
+        JaNein = Frage
+        Ja_Nein = Frage
     End Enum
 
     Public Enum Ergebnis
@@ -116,6 +140,9 @@ Public Class Meldung
         Abbruch = &H2
         Wiederholen = &H4
         Ignorieren = &H5
+        Abbrechen = Abbruch
+        Retry = Wiederholen
+        Yes = Ja
     End Enum
 
 '==================================================================================

@@ -49,6 +49,7 @@ Public Class MyStrings
         ''' Vom Anfang bis hinters der letzten Fundstelle
         ''' </summary>
         BisHinterLetzteFundstelle = 5
+        Rechts = NurHinterFundstelle
     End Enum
 
     ''' <summary>

@@ -7,7 +7,7 @@ Public Class Registrierung
         Dim Set3 As Long = 0
         Dim RegFade As String = "Framework 3.5\{" & ProgrammGUID & "}"
         Dim Datum As Date = Now()
-        Dim RegKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft", True)
+        Dim RegKey As RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft")
         Try
             RegKey.CreateSubKey(RegFade)
         Catch ex As Exception
@@ -74,7 +74,7 @@ Public Class Registrierung
         Dim RegFade As String = "Framework 3.5\{" & ProgrammGUID & "}"
 
         Dim RegKey As RegistryKey = Nothing
-        RegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft", True)
+        RegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft")
         Try
             RegKey.CreateSubKey(RegFade)
         Catch ex As Exception

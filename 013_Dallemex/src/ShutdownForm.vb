@@ -31,6 +31,7 @@ Public Class ShutdownForm
             Case 1 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "heruntergefahren"
             Case 2 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "neu gestartet"
             Case 8 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "ausgeschalten"
+            Case 99 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "in den Energiesparmodus versetzt"
         End Select
 
         'Datum errechnen
@@ -60,6 +61,8 @@ Public Class ShutdownForm
     End Sub
 
     Public Sub ShutdownNow()
+        ' Energiesparen (99) is no Win32Shutdown flag: sleep as ShutDown.exe does.
+        If CInt(VarianteWert.Text) = WindowsShutdown.Variante.Energiesparen Then SetSuspendState(PowerState.Suspend, False, False) : Exit Sub
         Const vStrComputer As String = "."
         Dim objWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate,(Shutdown)}//" & vStrComputer & "/root/cimv2")
         Dim colItems As Object = objWMI.ExecQuery("SELECT * FROM Win32_OperatingSystem")

@@ -30,6 +30,27 @@ Public Class Status
         Start = 1
         Setzen = 2
         Ende = 3
+        Max = Start
+        Wert = Setzen
+        Schliessen = Ende
+        StatusImGange = Start
+        Beendet = Setzen
+        Initialisierung = Start
+        Update = Setzen
+        Abschluss = Ende
+        StatusStart = Start
+        StatusStep = Setzen
+        StatusStop = Ende
+        Neu = Start
+        Weiter = Setzen
+        Beenden = Ende
+        Zeigen = Start
+        Erhöhen = Setzen
+        Fertig = Ende
+        Starten = Start
+        Anzeigen = Start
+        Ausblenden = Ende
+        AutomatischerModus = Ende
     End Enum
 
     ''' <summary>

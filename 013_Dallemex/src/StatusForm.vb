@@ -16,7 +16,7 @@ Public Class StatusForm
 #Region "Des Buttons"
     Private Sub ButtonAbbrechen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAbbrechen.Click
         ' Only sets the shared stop flag; the dialog stays open.
-        StatusAbbruch = True
+        Status.StatusAbbruch = True
     End Sub
 #End Region
 End Class

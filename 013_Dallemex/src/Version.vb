@@ -12,6 +12,10 @@ Public Class Version
         Major
         Minor
         Build
+        Standard = Dateiversion
+        Kompatibel = Dateiversion
+        Product = Dateiversion
+        Text = Dateiversion
     End Enum
 
     Public Shared Major As Long

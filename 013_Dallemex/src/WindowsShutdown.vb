@@ -10,6 +10,9 @@ Public Class WindowsShutdown
         Herunterfahren = 1
         NeuStarten = 2
         RechnerAusschalten = 8
+        Ausschalten = RechnerAusschalten
+        Energiesparen = 99
+        Herunterfahren_Energiesparen_15 = Energiesparen
     End Enum
 
     ''' <summary>
