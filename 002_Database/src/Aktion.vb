@@ -8,4 +8,10 @@ Public Enum Aktion
   LiveUpdateLokal
   VersionsPrüfung
   Wiederherstellen
+  DBUpdate = Komprimieren
+  DBReparieren = Reparieren
+  LokalesLiveUpdate = LiveUpdateLokal
+  LiveUpdate = Update
+  VersionsCheck = VersionsPrüfung
+  Datensicherung_wiederherstellen = Wiederherstellen
 End Enum
