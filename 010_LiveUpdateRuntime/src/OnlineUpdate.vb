@@ -15,6 +15,7 @@ Public Class OnlineUpdate
         SteuerdateiNichtGefunden = -6
         IstNichtOnline = -5
         IstNeu = -4
+        OnlineUpdateVorhanden = IstNeu
         IstOK = -3
         Erstmalig = -2
         KeineÜberprüfung = -1

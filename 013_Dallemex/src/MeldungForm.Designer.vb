@@ -70,7 +70,7 @@ Partial Class MeldungForm
         '
         'ImageList
         '
-        Me.ImageList.ImageStream = CType(resources.GetObject("ImageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList.Images.AddRange(Enumerable.Repeat(CType(resources.GetObject("ImageList.Images"), System.Drawing.Image), 8).ToArray())
         Me.ImageList.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList.Images.SetKeyName(0, "info.png")
         Me.ImageList.Images.SetKeyName(1, "frage.png")
