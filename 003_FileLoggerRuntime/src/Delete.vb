@@ -9,7 +9,7 @@ Public Class Lösche
     ''' <summary>
     ''' The ANSI entry point is bound, so the path strings are marshalled in the system code page.
     ''' </summary>
-    Private Declare Function SHFileOperation Lib "shell32.dll" Alias "SHFileOperationA" (ByRef lpFileOp As SHFileOperationStruct) As Integer
+    Private Shared SHFileOperation As Shell32.DateiOperation(Of SHFileOperationStruct) = AddressOf Shell32.Papierkorb.SHFileOperation
 
     ''' <summary>
     ''' Field order and types must match the native structure the shell reads; do not reorder or
@@ -76,17 +76,13 @@ Public Class Lösche
         ''' <param name="dwFlags">
         '''	Flags that control the operation
         ''' </param>
-        Friend Declare Function SHEmptyRecycleBin Lib "shell32.dll" Alias "SHEmptyRecycleBinA" ( _
-            ByVal hwnd As Integer, _
-            ByVal pszRootPath As String, _
-            ByVal dwFlags As Integer) _
-            As Integer
+        Friend Shared SHEmptyRecycleBin As Func(Of Integer, String, Integer, Integer) = AddressOf Shell32.Papierkorb.SHEmptyRecycleBin
 
 #End Region
 
 #Region "SHUpdateRecycleBinIcon"
 
-        Friend Declare Function SHUpdateRecycleBinIcon Lib "shell32.dll" Alias "SHUpdateRecycleBinIcon" () As Integer
+        Friend Shared SHUpdateRecycleBinIcon As Func(Of Integer) = AddressOf Shell32.Papierkorb.SHUpdateRecycleBinIcon
 
 #End Region
 

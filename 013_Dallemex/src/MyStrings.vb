@@ -262,7 +262,7 @@ Public Class MyStrings
                     Ordner = Replace(Ordner, "\\", "\")
 
                     ' Und einen Anfangsrückstrich entfernen
-                    If Ordner.StartsWith("\") Then
+                    If Ordner.StartsWith("\") And IO.Path.DirectorySeparatorChar = "\"c Then
                         Ordner = Ordner.Substring(1)
                     End If
 
@@ -275,6 +275,8 @@ Public Class MyStrings
 
                 ' Ob auf sonstigen Stellen Doppelstriche entstanden sind ersetzen
                 Ordner = ReplaceAll(Ordner, "\\", "\")
+                ' Unter Linux gelten Schrägstriche, ein Anfangsschrägstrich ist die Wurzel
+                If IO.Path.DirectorySeparatorChar = "/"c Then Ordner = Replace(Ordner, "\", "/")
 
                 ' Wenn Netzlaufwerk Backslash am Anfang hinzufügen
                 If Ordner.StartsWith("\") Then Ordner = "\" & Ordner
