@@ -1,0 +1,120 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports Dallemex
+Imports Xunit
+
+' The shared libraries (Dallemex, FileLoggerRuntime) as the programs use them under Mono.
+Public Class LibraryTests
+
+    <Fact>
+    Public Sub Ini_SchreibtUndLiestNachWindowsRegeln()
+        Dim Datei = Path.Combine(NeuerOrdner("ini"), "neu", "Programm.ini")
+        Assert.True(Ini.IniSchreibe("Standard", "Frequenz", 3, Datei))
+        Ini.IniSchreibe("Standard", "Pfad", """/home/u/x""", Datei)
+        File.AppendAllText(Datei, "[Zweite]" & vbCrLf & "Schluessel  =  Wert  " & vbCrLf)
+        Ini.IniSchreibe("STANDARD", "frequenz", 4, Datei)
+        Assert.Equal("4", Ini.IniLese("standard", "FREQUENZ", "0", Datei))
+        Assert.Equal("/home/u/x", Ini.IniLese("Standard", "Pfad", "", Datei))
+        Assert.Equal("Wert", Ini.IniLese("zweite", "Schluessel ", "", Datei))
+        Assert.Equal("Vorgabe", Ini.IniLese("Standard", "Fehlt", "Vorgabe", Datei))
+        Assert.Equal("", Ini.IniLese("Fehlt", "Fehlt", , Datei))
+        Assert.Equal(2, File.ReadAllLines(Datei).Count(Function(z) z.ToLower.StartsWith("frequenz") OrElse z.StartsWith("Pfad")))
+    End Sub
+
+    <Fact>
+    Public Sub Backslash_LinuxUndWindowsPfade()
+        Assert.Equal("/home/u/.config/", MyStrings.Backslash("/home/u/.config", False, False, False))
+        Assert.Equal("/home/u/a.txt", MyStrings.Backslash("/home/u//a.txt", False, True, False))
+        Assert.Equal("Logfiles/", MyStrings.Backslash("Logfiles", False, False, False))
+        Assert.Equal("C:/Daten/x/", MyStrings.Backslash("C:\Daten\\x", False, False, False))
+        Assert.Equal("http://host/a/b/", MyStrings.Backslash("http://host/a\b", True, False, False))
+    End Sub
+
+    <Fact>
+    Public Sub MeldungUndStatus_LaufenMitIhrenFormularen()
+        Dim Klicker As New Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Klicker.Tick, Sub()
+                                     Dim F = Windows.Forms.Application.OpenForms.OfType(Of MeldungForm).FirstOrDefault
+                                     If F IsNot Nothing Then Klicker.Stop() : F.DialogResult = Windows.Forms.DialogResult.No
+                                 End Sub
+        Klicker.Start()
+        ' Stil.OK shows image 6 of the eight.
+        Assert.Equal(Meldung.Ergebnis.Nein, Meldung.Msg("Frage?", Meldung.Stil.OK, Meldung.Buttons.YesNo))
+
+        Status.Show(Status.StatusAktion.StatusImGange, 4, "Schritt", "Test", Abbrechen:=True)
+        Status.Show(Status.StatusAktion.Beendet)
+        Assert.Equal(Status.StatusAktion.OK, Status.Show(Status.StatusAktion.Erhöhen))
+        Assert.Equal(2L, Status.StatusValue)
+        Assert.True(Status.Statusformular.Visible)
+        Element(Status.Statusformular, "ButtonAbbrechen").PerformClick()
+        Assert.Equal(-1, CInt(Status.Show(Status.StatusAktion.Erhöhen)))
+        Status.Close()
+        Assert.False(Status.Statusformular.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub MAPI_SendetUeberSmtp()
+        Dim Port = 2591
+        Dim Server As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:" & Port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using Smtp = Process.Start(Server)
+            Dim Ausgabe As New Text.StringBuilder
+            AddHandler Smtp.OutputDataReceived, Sub(s, e)
+                                                    SyncLock Ausgabe
+                                                        Ausgabe.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            Smtp.BeginOutputReadLine()
+            For i = 1 To 50
+                Try
+                    Using New TcpClient("127.0.0.1", Port) : End Using
+                    Exit For
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim Anhang = Path.Combine(NeuerOrdner("mail"), "log.txt")
+            File.WriteAllText(Anhang, "Protokoll")
+            Assert.True(MAPI.EmailSenden("Testbetreff", "Text", "an@example.org", "an@example.org", "127.0.0.1:" & Port, "", "", New ArrayList From {Anhang}), MAPI.Versandmeldung)
+            Assert.False(MAPI.EmailSenden("x", "y", "an@example.org", "an@example.org", "127.0.0.1:1", "", ""))
+            Threading.Thread.Sleep(300)
+            Smtp.Kill()
+            Smtp.WaitForExit()
+            Dim Text = Ausgabe.ToString
+            Assert.Contains("Subject: Testbetreff", Text)
+            Assert.Contains("From: an@example.org", Text)
+            Assert.Contains("log.txt", Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FreierSpeicherplatz_IstDerEchte()
+        Dim Echt = New DriveInfo("/").AvailableFreeSpace
+        Assert.InRange(CDbl(MyIO.FreierSpeicherplatz(Path.GetTempPath())), Echt * 0.99, Echt * 1.01)
+        Assert.InRange(CDbl(MyIO.FreierSpeicherplatz("C")), Echt * 0.99, Echt * 1.01)
+    End Sub
+
+    <Fact>
+    Public Sub Freischalten_LehntFalschenCodeAb()
+        Assert.False(Registrierung.Freischalten("FileLogger", "0000-test", "Max Mustermann", "12345"))
+        Assert.Equal("nicht registrierte Demoversion", Registrierung.User("FileLogger", "0000-test"))
+    End Sub
+
+    <Fact>
+    Public Sub Energiesparen_WirdAngefordert()
+        Dim Vorher = If(File.Exists(Herunterfahren.Protokoll), File.ReadAllLines(Herunterfahren.Protokoll).Length, 0)
+        Using F As New ShutdownForm
+            Element(F, "VarianteWert").Text = CStr(CInt(WindowsShutdown.Variante.Energiesparen))
+            Element(F, "Variante").Text = "103"
+            F.ShutdownNow()
+            Element(F, "VarianteWert").Text = "8" : Element(F, "Variante").Text = "12"
+            F.ShutdownNow()
+        End Using
+        Dim Zeilen = File.ReadAllLines(Herunterfahren.Protokoll).Skip(Vorher).ToArray
+        Assert.Contains("SetSuspendState Suspend", Zeilen(0))
+        Assert.Contains("Win32Shutdown 12 Ausschalten erzwungen", Zeilen(1))
+    End Sub
+
+    Private Function Element(Formular As Windows.Forms.Form, Name As String) As Object
+        Return Formular.Controls.Find(Name, True)(0)
+    End Function
+End Class
