@@ -15,6 +15,7 @@ Public Class FormInputBox
         StartPosition = FormStartPosition.CenterScreen
         MaximizeBox = False
         MinimizeBox = False
+        ShowInTaskbar = False
         AcceptButton = ButtonOK
         CancelButton = ButtonAbbrechen
         Controls.AddRange(New Control() {Prompt, TextBox, ButtonOK, ButtonAbbrechen})

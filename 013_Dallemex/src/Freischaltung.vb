@@ -21,6 +21,7 @@ Public Class Freischaltung
         StartPosition = FormStartPosition.CenterScreen
         MaximizeBox = False
         MinimizeBox = False
+        ShowInTaskbar = False
         AcceptButton = ButtonOK
         CancelButton = ButtonAbbrechen
         Controls.AddRange(New Control() {Programm, ProgrammGUID, LabelName, Benutzer, LabelCode, Freischaltcode, BestellURL, ButtonOK, ButtonAbbrechen})
