@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+Imports Jet.OleDb
 Imports JRO
 Imports Dallemex
 
@@ -880,7 +880,7 @@ Public Class Datenbank
             Dim ConnectionString As String = ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Datenbank)
 
             'Objekte instanzieren
-            Using connection As New System.Data.OleDb.OleDbConnection(ConnectionString)
+            Using connection As New Jet.OleDb.OleDbConnection(ConnectionString)
 
                 'Verbindung öffnen
                 connection.Open()
@@ -940,7 +940,7 @@ Public Class Datenbank
             Dim ConnectionString As String = ("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Datenbank)
 
             'Objekte instanzieren
-            Using connection As New System.Data.OleDb.OleDbConnection(ConnectionString)
+            Using connection As New Jet.OleDb.OleDbConnection(ConnectionString)
 
                 'Verbindung öffnen
                 connection.Open()

@@ -1,0 +1,74 @@
+' Stand-in for System.Data.OleDb.OleDbCommand, OleDbParameter(Collection) and OleDbType: runs Jet SQL on SQLite.
+Imports Mono.Data.Sqlite
+
+Namespace OleDb
+
+    Public Class OleDbCommand
+
+        Private ReadOnly Text As String
+        Private ReadOnly Verbindung As OleDbConnection
+        Public ReadOnly Parameters As New OleDbParameterCollection
+
+        Public Sub New(cmdText As String, connection As OleDbConnection)
+            Text = cmdText
+            Verbindung = connection
+        End Sub
+
+        Public Function ExecuteNonQuery() As Integer
+            Return JetSql.Ausfuehren(Verbindung, Text, Parameters)
+        End Function
+
+        Public Function ExecuteReader(Optional behavior As CommandBehavior = CommandBehavior.Default) As OleDbDataReader
+            Dim Befehl = JetSql.Abfrage(Verbindung, Text, Parameters)
+            Return New OleDbDataReader(Verbindung, Befehl.ExecuteReader(), (behavior And CommandBehavior.CloseConnection) <> 0)
+        End Function
+
+    End Class
+
+    Public Class OleDbParameter
+        Public ReadOnly ParameterName As String
+        Public ReadOnly OleDbType As OleDbType
+        Public Value As Object
+
+        Friend Sub New(Name As String, Typ As OleDbType)
+            ParameterName = Name
+            OleDbType = Typ
+        End Sub
+    End Class
+
+    ' Jet binds parameters by position; they are handed on in the order they were added.
+    Public Class OleDbParameterCollection
+        Friend ReadOnly Liste As New List(Of OleDbParameter)
+
+        Public Function Add(parameterName As String, oleDbType As OleDbType) As OleDbParameter
+            Dim P As New OleDbParameter(parameterName, oleDbType)
+            Liste.Add(P)
+            Return P
+        End Function
+    End Class
+
+    Public Enum OleDbType
+        Empty = 0
+        SmallInt = 2
+        [Integer] = 3
+        [Single] = 4
+        [Double] = 5
+        Currency = 6
+        [Date] = 7
+        BSTR = 8
+        [Boolean] = 11
+        [Decimal] = 14
+        TinyInt = 16
+        UnsignedTinyInt = 17
+        BigInt = 20
+        Binary = 128
+        [Char] = 129
+        WChar = 130
+        Numeric = 131
+        VarChar = 200
+        LongVarChar = 201
+        VarWChar = 202
+        LongVarWChar = 203
+    End Enum
+
+End Namespace

@@ -1,0 +1,87 @@
+' Stand-in for System.Data.OleDb.OleDbConnection with Provider=Microsoft.Jet.OLEDB.4.0: the .mdb file is a SQLite database.
+Imports System.IO
+Imports Mono.Data.Sqlite
+
+Namespace OleDb
+
+    Public Class OleDbConnection
+        Implements IDisposable
+
+        Friend Sqlite As SqliteConnection
+        Friend ReadOnly Leser As New List(Of OleDbDataReader)
+        Private ReadOnly Verbindungstext As String
+
+        Public Sub New(ConnectionString As String)
+            Verbindungstext = ConnectionString
+        End Sub
+
+        Public Sub Open()
+            If Sqlite IsNot Nothing Then Throw New InvalidOperationException("Die Verbindung ist bereits geöffnet.")
+            Sqlite = JetDatei.Oeffne(JetDatei.Datenquelle(Verbindungstext))
+        End Sub
+
+        Public Sub Close()
+            If Sqlite Is Nothing Then Exit Sub
+            LeserZuruecksetzen()
+            Sqlite.Dispose()
+            Sqlite = Nothing
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
+        End Sub
+
+        ' Open readers hold their statements; DROP TABLE and Close need them released (Jet has no such lock).
+        Friend Sub LeserZuruecksetzen()
+            For Each L In Leser.ToArray()
+                L.Beenden()
+            Next
+            Leser.Clear()
+        End Sub
+
+        Friend Function Geoeffnet() As SqliteConnection
+            If Sqlite Is Nothing Then Throw New InvalidOperationException("ExecuteReader/ExecuteNonQuery: Die Verbindung ist geschlossen.")
+            Return Sqlite
+        End Function
+
+        ' Schema rowsets as the Jet provider gives them: "Tables" (TABLE_TYPE TABLE/VIEW/SYSTEM TABLE) and "Columns".
+        Public Function GetSchema(collectionName As String) As DataTable
+            Dim Tabelle As New DataTable(collectionName)
+            For Each Name In {"TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME"}
+                Tabelle.Columns.Add(Name, GetType(String))
+            Next
+            Dim Objekte As New List(Of String())
+            Using Cmd As New SqliteCommand("SELECT name, type FROM sqlite_master WHERE type IN ('table','view') ORDER BY name COLLATE NOCASE", Geoeffnet())
+                Using R = Cmd.ExecuteReader()
+                    While R.Read()
+                        Objekte.Add({R.GetString(0), R.GetString(1)})
+                    End While
+                End Using
+            End Using
+            Select Case LCase(collectionName)
+                Case "tables"
+                    Tabelle.Columns.Add("TABLE_TYPE", GetType(String))
+                    For Each O In Objekte
+                        Tabelle.Rows.Add(Nothing, Nothing, O(0), If(O(1) = "view", "VIEW", If(O(0).StartsWith("sqlite_"), "SYSTEM TABLE", "TABLE")))
+                    Next
+                Case "columns"
+                    Tabelle.Columns.Add("COLUMN_NAME", GetType(String))
+                    Tabelle.Columns.Add("ORDINAL_POSITION", GetType(Long))
+                    Tabelle.Columns.Add("COLUMN_DEFAULT", GetType(String))
+                    Tabelle.Columns.Add("IS_NULLABLE", GetType(Boolean))
+                    Tabelle.Columns.Add("DATA_TYPE", GetType(Integer))
+                    For Each O In Objekte
+                        If O(0).StartsWith("sqlite_") Then Continue For
+                        For Each S In JetSql.Spalten(Sqlite, "main", O(0))
+                            Tabelle.Rows.Add(Nothing, Nothing, O(0), S.Name, S.Nummer, S.Vorgabe, Not S.NichtNull, JetSql.OleDbTyp(S.Typ))
+                        Next
+                    Next
+                Case Else
+                    Throw New ArgumentException("GetSchema: " & collectionName)
+            End Select
+            Return Tabelle
+        End Function
+
+    End Class
+
+End Namespace
