@@ -1,6 +1,4 @@
 Imports Dallemex
-Imports Dallemex.Meldung.Stil
-Imports Dallemex.Meldung.Buttons
 Imports System
 Imports System.IO
 Imports System.Data.SqlClient

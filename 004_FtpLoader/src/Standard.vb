@@ -132,7 +132,7 @@ Module Standard
                 Do Until InStr(Para, ": ") = 0
                     Para = Replace(Para, ": ", ":")
                 Loop
-                Para = "null" & ":null" & Para
+                Para = "null" & ":null;" & Para
                 Do Until InStr(Para, " ;") = 0
                     Para = Replace(Para, " ;", ";")
                 Loop
@@ -218,7 +218,7 @@ Module Standard
             Loop
 
             If Not FtpLocalPath.EndsWith("\") Then FtpLocalPath &= "\"
-            If FtpLocalPath.StartsWith("\") Then FtpLocalPath = FtpLocalPath.Substring(1)
+            If FtpLocalPath.StartsWith("\") And IO.Path.DirectorySeparatorChar = "\" Then FtpLocalPath = FtpLocalPath.Substring(1)
 
             If FtpBackups > 0 Then
                 FtpLocalPath = FtpLocalPath & Format(Now, "yyyy") & "\" & Format(Now, "MM") & "\" & Format(Now, "dd") & "\"
@@ -301,7 +301,7 @@ Module Standard
         Dim lastMaxpfad As String = "20000000"
         Dim pfadEintrag As String = ""
 
-        If InStr(FtpLocalRoot, ":") <> 0 Then
+        If IO.Path.IsPathRooted(FtpLocalRoot) Then
             altpfad = Backslash(FtpLocalRoot)
         Else
             altpfad = Backslash(Backslash(CurDir()) & FtpLocalRoot)
@@ -315,7 +315,7 @@ Module Standard
         'Soundso viel Tage ab diesem Zeitpunkt zurück, Tag ist Null
         monat = Month(Now) + 1
         akttag = DateSerial(Year(Now), monat, 0)
-        monat = Day(Now)
+        monat = DateAndTime.Day(Now)
 
         akttag = DateAdd(DateInterval.Day, -tage, Now)
         altpfad = altpfad & Format(akttag, "yyyy") & "\" & Format(akttag, "MM") & "\" & Format(akttag, "dd")
@@ -323,7 +323,7 @@ Module Standard
 
         For Each altOrdner In altpfadteil
             creatorCheckTeil = Replace(LCase(altOrdner), LCase(maxPfad), "")
-            creatorCheckTeil = Replace(creatorCheckTeil, "\", "")
+            creatorCheckTeil = Replace(Replace(creatorCheckTeil, "\", ""), "/", "")
 
             Try
                 If CLng(creatorCheckTeil) < CLng(pfadEintrag) And CLng(creatorCheckTeil) > CLng(lastMaxpfad) Then
@@ -377,7 +377,7 @@ Module Standard
             End If
             ' Doppelte Backslash-Zeichen korrigieren
             Ordner = Replace(Ordner, "\\", "\")
-            If Ordner.StartsWith("\") Then Ordner = Ordner.Substring(1)
+            If Ordner.StartsWith("\") And IO.Path.DirectorySeparatorChar = "\" Then Ordner = Ordner.Substring(1)
             If DateiInUrlUmwandeln = True Then Ordner = "file:///" & Replace(Ordner, "\", "/")
         End If
 
