@@ -77,6 +77,8 @@ Module Deklarationen
         GelöschtLinks = 7
         GelöschtRechts = 8
         Aufgehoben = 9
+        Identisch = OK
+        Alle = GelöschtBeide
     End Enum
 
     ''' <summary>

@@ -341,7 +341,7 @@ Partial Class Einstellungen
         '
         'ImageList
         '
-        Me.ImageList.ImageStream = CType(resources.GetObject("ImageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Leerbilder(Me.ImageList, 3)
         Me.ImageList.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList.Images.SetKeyName(0, "optionen.gif")
         Me.ImageList.Images.SetKeyName(1, "vergleich.gif")

@@ -149,7 +149,7 @@ Public Class FCopy
 
             Dim err As Boolean
             Select Case mySynchronTyp
-                Case Deklarationen.Filecopy.Upload, Deklarationen.Filecopy.Synchronisation, Deklarationen.Filecopy.Download
+                Case Deklarationen.SynchronTyp.FtpUpload, Deklarationen.SynchronTyp.FtpSynchronisation, Deklarationen.SynchronTyp.FtpDownloads
                     err = StartFtpUpload()
                     ' True here means the run completed; False leads to the cancel branch below.
                     If err = True Then
@@ -272,7 +272,7 @@ Public Class FCopy
             mySynchronTyp = .Item("synchrontyp")
 
             Select Case mySynchronTyp
-                Case Deklarationen.Filecopy.Upload, Deklarationen.Filecopy.Synchronisation, Deklarationen.Filecopy.Download
+                Case Deklarationen.SynchronTyp.FtpUpload, Deklarationen.SynchronTyp.FtpSynchronisation, Deklarationen.SynchronTyp.FtpDownloads
 
                     myFTPHost = ""
                     myFTPUser = ""
@@ -310,11 +310,11 @@ Public Class FCopy
         Dim syncmodus As String = IIf(sftp = True, " (SFTP-Modus)", "")
 
         Select Case mySynchronTyp
-            Case Deklarationen.Filecopy.Upload
+            Case Deklarationen.SynchronTyp.FtpUpload
                 Me.Text = "Upload" & syncmodus
-            Case Deklarationen.Filecopy.Synchronisation
+            Case Deklarationen.SynchronTyp.FtpSynchronisation
                 Me.Text = "Synchronisation" & syncmodus
-            Case Deklarationen.Filecopy.Download
+            Case Deklarationen.SynchronTyp.FtpDownloads
                 Me.Text = "Download" & syncmodus
             Case Else
                 Me.Text = "FileCopy"
@@ -607,18 +607,18 @@ FehlerAnmelden:
             SecureFTPConnection.DeleteOnFailure = True
 
             Select Case FTPConnectModus
-                Case Deklarationen.ConnectMode.Passiv
+                Case Deklarationen.FtpProperties.ConnectmodusPassiv
                     SecureFTPConnection.ConnectMode = FTPConnectMode.PASV
-                Case Deklarationen.ConnectMode.Aktiv
+                Case Deklarationen.FtpProperties.ConnectmodusActiv
                     SecureFTPConnection.ConnectMode = FTPConnectMode.ACTIVE
                     ' The port from the profile is applied only in the active mode.
                     SecureFTPConnection.ServerPort = FtpPort
             End Select
 
             Select Case FtpTransfertyp
-                Case Deklarationen.TransferMode.Ascii
+                Case Deklarationen.FtpProperties.TransfertypAscii
                     SecureFTPConnection.TransferType = FTPTransferType.ASCII
-                Case Deklarationen.TransferMode.Binary
+                Case Deklarationen.FtpProperties.TransfertypBinary
                     SecureFTPConnection.TransferType = FTPTransferType.BINARY
             End Select
 
@@ -1025,7 +1025,7 @@ FehlerAnmelden:
         ÜbergabePool()
 
         'Letzte Synchronisation löschen
-        If mySynchronTyp = Deklarationen.Filecopy.Datenbank Then
+        If mySynchronTyp = Deklarationen.SynchronTyp.Spiegelung Then
             ' After a successful run of this type both comparison tables are emptied.
             Sql("DELETE * FROM Quelldateien;")
             DBE("", True, True)

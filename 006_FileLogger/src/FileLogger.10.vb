@@ -6,7 +6,7 @@ Imports System.IO
 Imports System.Reflection.Assembly
 Imports System.Windows.Forms.Application
 Imports System.Data.Odbc
-Imports System.Data.OleDb
+Imports Jet.OleDb
 Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 

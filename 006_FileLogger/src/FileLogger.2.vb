@@ -277,7 +277,7 @@ Partial Public Class FileLogger
         '
         'ImageListProfile
         '
-        Me.ImageListProfile.ImageStream = CType(resources.GetObject("ImageListProfile.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Leerbilder(Me.ImageListProfile, 76)
         Me.ImageListProfile.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListProfile.Images.SetKeyName(0, "fastsynch.gif")
         Me.ImageListProfile.Images.SetKeyName(1, "fastsynch.gif")
@@ -427,7 +427,7 @@ Partial Public Class FileLogger
         '
         'ImageListStatus
         '
-        Me.ImageListStatus.ImageStream = CType(resources.GetObject("ImageListStatus.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Leerbilder(Me.ImageListStatus, 10)
         Me.ImageListStatus.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListStatus.Images.SetKeyName(0, "ok.gif")
         Me.ImageListStatus.Images.SetKeyName(1, "NeuLinks.gif")
@@ -680,7 +680,7 @@ Partial Public Class FileLogger
         '
         'ImageListOrdner
         '
-        Me.ImageListOrdner.ImageStream = CType(resources.GetObject("ImageListOrdner.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Leerbilder(Me.ImageListOrdner, 3)
         Me.ImageListOrdner.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListOrdner.Images.SetKeyName(0, "ordnerzu.gif")
         Me.ImageListOrdner.Images.SetKeyName(1, "ordnerauf.gif")

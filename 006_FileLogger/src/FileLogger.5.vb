@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Data.Common
 Imports System.ComponentModel
 Imports FTP = edtFTPnetPRO
-Imports System.text.ASCIIEncoding
 Imports System.Runtime.Serialization.Formatters
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports Database
@@ -14,7 +13,7 @@ Imports Prozess_Dialog
 Imports System.Data.SqlClient
 Imports FileLogger.Deklarationen
 Imports FileLogger.Standard
-Imports System.Data.OleDb
+Imports Jet.OleDb
 Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Core
 Imports Microsoft.VisualBasic.Compatibility

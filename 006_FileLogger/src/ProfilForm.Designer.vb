@@ -889,7 +889,7 @@ Partial Class ProfilForm
         '
         'ImageListProfile
         '
-        Me.ImageListProfile.ImageStream = CType(resources.GetObject("ImageListProfile.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Leerbilder(Me.ImageListProfile, 46)
         Me.ImageListProfile.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageListProfile.Images.SetKeyName(0, "stop.gif")
         Me.ImageListProfile.Images.SetKeyName(1, "stop.gif")

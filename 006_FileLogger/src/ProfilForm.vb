@@ -475,7 +475,7 @@ Public Class ProfilForm
         Datenbank.Sql("select * from profile where profil_id=" & Me.profil_id)
         Datenbank.DSO()
 
-        Dim DRow As System.Data.OleDb.OleDbDataReader
+        Dim DRow As Jet.OleDb.OleDbDataReader
 
         Datenbank.Ds.Read()
         DRow = Datenbank.Ds

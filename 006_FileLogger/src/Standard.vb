@@ -97,7 +97,7 @@ Module Standard
 
     'zeigt Programmversion in Statuszeile des Hauptfensters
     Public Sub Programmversion()
-        FileLogger.ToolStripStatusLabel1.Text = " FileLogger Version " & Version.Dateiversion(Application.ExecutablePath, Version.Versionstyp.Kompatibel)
+        FileLogger.ToolStripStatusLabel1.Text = " FileLogger Version " & Dallemex.Version.Dateiversion(Application.ExecutablePath, Dallemex.Version.Versionstyp.Kompatibel)
     End Sub
 
 
@@ -280,7 +280,7 @@ Module Standard
         GlobalerMailtext = GlobalerMailtext & "Synchronisation FileLogger" & vbNewLine & vbNewLine
         GlobalerMailtext = GlobalerMailtext & "########################################################################################" & vbNewLine & vbNewLine
         GlobalerMailtext = GlobalerMailtext & "   Datum:                        " & NowText & vbNewLine
-        GlobalerMailtext &= "   Programmversion:              " & Version.Dateiversion(Application.ExecutablePath, Version.Versionstyp.Kompatibel) & vbNewLine
+        GlobalerMailtext &= "   Programmversion:              " & Dallemex.Version.Dateiversion(Application.ExecutablePath, Dallemex.Version.Versionstyp.Kompatibel) & vbNewLine
         GlobalerMailtext &= "   Datenbank:                    " & Database.Datenbank.DataSource & vbNewLine
 
         If cmdProfil > 0 Then

@@ -227,7 +227,7 @@ Partial Public Class StatusLesen
         ' the usual case once the files are gone.
         On Error Resume Next
         ' Set first, so the running job is told to stop before its CSV files are removed.
-        FileLogger.Deklarationen.Abbruch = True
+        Global.FileLogger.Deklarationen.Abbruch = True
         Kill("c:\*.csv")
     End Sub
 
