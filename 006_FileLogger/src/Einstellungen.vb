@@ -25,7 +25,7 @@ Public Class Einstellungen
         IniSchreibe("Standard", "SystemVolumeInformationIgnorieren", SystemVolumeInformationIgnorieren.Checked, ProgrammIni)
         IniSchreibe("Standard", "RecyclerIgnorieren", RecyclerIgnorieren.Checked, ProgrammIni)
         IniSchreibe("Standard", "LöscheInPapierkorb", MyLöscheInPapierkorb.Checked, ProgrammIni)
-        IniSchreibe("Standard", "VorÜberschreibeInPapierkorb ", MyVorÜberschreibeInPapierkorb.Checked, ProgrammIni)
+        IniSchreibe("Standard", "VorÜberschreibeInPapierkorb", MyVorÜberschreibeInPapierkorb.Checked, ProgrammIni)
         IniSchreibe("Standard", "DifferenzSekunden", DifferenzSekunden.Value, ProgrammIni)
         IniSchreibe("Standard", "DifferenzStunden", DifferenzStunden.Checked, ProgrammIni)
         IniSchreibe("Standard", "LöscheLogfiles", LöscheLogfiles.Value, ProgrammIni)

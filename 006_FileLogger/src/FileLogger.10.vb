@@ -218,11 +218,11 @@ Partial Public Class FileLogger
         Next i
     End Sub
     ''' <summary>
-    ''' Substring(2) strips a two-character prefix from the menu text, and a shorter text throws.
+    ''' Substring strips the numbered prefix, up to its blank, from the menu text.
     ''' The toolbar list passes its text unchanged.
     ''' </summary>
     Private Sub MenüZuletztGeöffneteProjekte_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles MenüZuletztGeöffneteProjekte.DropDownItemClicked
-        ÖffneLetztesProjekt(Trim(e.ClickedItem.Text.Substring(2)))
+        ÖffneLetztesProjekt(Trim(e.ClickedItem.Text.Substring(InStr(e.ClickedItem.Text, " "))))
     End Sub
 
     Private Sub ToolbarÖffnen_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolbarÖffnen.ButtonClick
