@@ -35,11 +35,11 @@ Public Class Datenbank
         Try
             Using Verbindung As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;User ID=Admin;Data Source=" & Datei)
                 Verbindung.Open()
-                Using Befehl As New OleDbCommand("SELECT Count(*) FROM _projekt", Verbindung)
-                    Befehl.ExecuteScalar()
-                    Befehl.CommandText = "SELECT Count(*) FROM profile WHERE parent_id = 0"
-                    Return CInt(Befehl.ExecuteScalar()) > 0
-                End Using
+                Dim Leser As OleDbDataReader = New OleDbCommand("SELECT Count(*) FROM _projekt", Verbindung).ExecuteReader()
+                Leser.Close()
+                Leser = New OleDbCommand("SELECT Count(*) FROM profile WHERE parent_id = 0", Verbindung).ExecuteReader()
+                CheckDatenbank = Leser.Read() AndAlso Leser(0) > 0
+                Leser.Close()
             End Using
         Catch ex As Exception
             Return False
@@ -70,31 +70,28 @@ Public Class Datenbank
     ''' Works beside a reader the caller holds open on the shared connection.
     ''' </summary>
     Public Shared Function ProfilNeuanlage(ByVal ParentId As Long, ByVal IstGruppe As Boolean, ByVal Synchrontyp As Integer, ByVal Profil As String) As Long
-        Dim EigeneVerbindung As Boolean = Db Is Nothing OrElse Db.State <> ConnectionState.Open
+        Dim EigeneVerbindung As Boolean = Db Is Nothing
         If EigeneVerbindung Then DBO()
-        Dim NeueId As Long, Pfad As Object
-        Using Befehl As New OleDbCommand("INSERT INTO profile (parent_id, gruppe, synchrontyp, profil, gesperrt) VALUES (?, ?, ?, ?, 0)", Db)
-            Befehl.Parameters.AddWithValue("parent_id", ParentId)
-            Befehl.Parameters.AddWithValue("gruppe", IstGruppe)
-            Befehl.Parameters.AddWithValue("synchrontyp", Synchrontyp)
-            Befehl.Parameters.AddWithValue("profil", Profil)
-            Befehl.ExecuteNonQuery()
-            Befehl.Parameters.Clear()
-            Befehl.CommandText = "SELECT Max(profil_id) FROM profile"
-            NeueId = CLng(Befehl.ExecuteScalar())
-            Befehl.CommandText = "SELECT profil_path FROM profile WHERE profil_id = ?"
-            Befehl.Parameters.AddWithValue("profil_id", ParentId)
-            Pfad = Befehl.ExecuteScalar()
-            Befehl.Parameters.Clear()
-            Befehl.CommandText = "UPDATE profile SET profil_path = ? WHERE profil_id = ?"
-            If Pfad Is Nothing OrElse IsDBNull(Pfad) Then
-                Befehl.Parameters.AddWithValue("profil_path", CStr(NeueId))
-            Else
-                Befehl.Parameters.AddWithValue("profil_path", Pfad & "." & NeueId)
-            End If
-            Befehl.Parameters.AddWithValue("profil_id", NeueId)
-            Befehl.ExecuteNonQuery()
-        End Using
+        Dim Befehl As New OleDbCommand("INSERT INTO profile (parent_id, gruppe, synchrontyp, profil, gesperrt) VALUES (?, ?, ?, ?, 0)", Db)
+        Befehl.Parameters.Add("parent_id", OleDbType.Integer).Value = ParentId
+        Befehl.Parameters.Add("gruppe", OleDbType.Boolean).Value = IstGruppe
+        Befehl.Parameters.Add("synchrontyp", OleDbType.Integer).Value = Synchrontyp
+        Befehl.Parameters.Add("profil", OleDbType.VarWChar).Value = Profil
+        Befehl.ExecuteNonQuery()
+        Dim Leser As OleDbDataReader = New OleDbCommand("SELECT Max(profil_id) FROM profile", Db).ExecuteReader()
+        Leser.Read()
+        Dim NeueId As Long = Leser(0)
+        Leser.Close()
+        Dim Pfad As String = CStr(NeueId)
+        Befehl = New OleDbCommand("SELECT profil_path FROM profile WHERE profil_id = ?", Db)
+        Befehl.Parameters.Add("profil_id", OleDbType.Integer).Value = ParentId
+        Leser = Befehl.ExecuteReader()
+        If Leser.Read() AndAlso Not IsDBNull(Leser(0)) Then Pfad = Leser(0) & "." & NeueId
+        Leser.Close()
+        Befehl = New OleDbCommand("UPDATE profile SET profil_path = ? WHERE profil_id = ?", Db)
+        Befehl.Parameters.Add("profil_path", OleDbType.VarWChar).Value = Pfad
+        Befehl.Parameters.Add("profil_id", OleDbType.Integer).Value = NeueId
+        Befehl.ExecuteNonQuery()
         If EigeneVerbindung Then DBC()
         Return NeueId
     End Function
