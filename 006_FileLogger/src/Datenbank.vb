@@ -74,7 +74,7 @@ Public Class Datenbank
         If EigeneVerbindung Then DBO()
         Dim Befehl As New OleDbCommand("INSERT INTO profile (parent_id, gruppe, synchrontyp, profil, gesperrt) VALUES (?, ?, ?, ?, 0)", Db)
         Befehl.Parameters.Add("parent_id", OleDbType.Integer).Value = ParentId
-        Befehl.Parameters.Add("gruppe", OleDbType.Boolean).Value = IstGruppe
+        Befehl.Parameters.Add("gruppe", OleDbType.Integer).Value = CInt(IstGruppe)
         Befehl.Parameters.Add("synchrontyp", OleDbType.Integer).Value = Synchrontyp
         Befehl.Parameters.Add("profil", OleDbType.VarWChar).Value = Profil
         Befehl.ExecuteNonQuery()
