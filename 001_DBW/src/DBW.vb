@@ -149,7 +149,7 @@ Module DBW
                 For Each Datei As String In lFiles
                     Status.Show()
                     Fehler = False
-                    ZielOrdner = MyStrings.Backslash(Replace(IO.Path.GetDirectoryName(Datei), CommandOrdner, ""))
+                    ZielOrdner = MyStrings.Backslash(Replace(MyStrings.Backslash(IO.Path.GetDirectoryName(Datei)), MyStrings.Backslash(CommandOrdner), ""))
                     BinDatei = ZielOrdner & IO.Path.GetFileName(Datei)
                     If IO.File.Exists(BinDatei) Then
                         ' Copies only if the update file is at least one second newer than the
