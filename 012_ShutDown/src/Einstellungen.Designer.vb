@@ -30,7 +30,7 @@ Partial Class Einstellungen
         '
         Me.LabelProzesse.Location = New System.Drawing.Point(12, 164)
         Me.LabelProzesse.Size = New System.Drawing.Size(300, 20)
-        Me.LabelProzesse.Text = "Kein Energiesparmodus, solange aktiv (mit ; getrennt):"
+        Me.LabelProzesse.Text = "Kein Energiesparen, solange aktiv (; getrennt):"
         '
         'Prozesse
         '
@@ -42,7 +42,7 @@ Partial Class Einstellungen
         '
         Me.LabelProzesseBeenden.Location = New System.Drawing.Point(12, 214)
         Me.LabelProzesseBeenden.Size = New System.Drawing.Size(300, 20)
-        Me.LabelProzesseBeenden.Text = "Vor dem Energiesparen beenden (mit ; getrennt):"
+        Me.LabelProzesseBeenden.Text = "Vor dem Energiesparen beenden (; getrennt):"
         '
         'ProzesseBeenden
         '
