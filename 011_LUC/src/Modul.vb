@@ -12,11 +12,11 @@ Module Modul
         Dim lu As Boolean = False
         doevent()
         For Each i As Process In Process.GetProcesses
-            If LCase(i.ProcessName) = LCase("liveupdate") Then lu = True
+            If LCase(Prozessname(i)) = LCase("liveupdate") Then lu = True
         Next
 
         For Each i As Process In Process.GetProcesses
-            If LCase(i.ProcessName) = LCase("dbw") Then lu = True
+            If LCase(Prozessname(i)) = LCase("dbw") Then lu = True
         Next
         ' Busy-waits without a pause while either process runs.
         If lu = True Then Continue Do
@@ -99,7 +99,7 @@ Module Modul
     Public Sub ProcessKill(ByVal ProcessName As String)
         Dim i As Long = 0
         For Each Process As Process In Process.GetProcesses
-            If LCase(Process.ProcessName) = LCase(ProcessName) Then
+            If LCase(Prozessname(Process)) = LCase(ProcessName) Then
                 i += 1
                 Try
                     Process.Kill()
@@ -109,4 +109,12 @@ Module Modul
         Next
     End Sub
 
+    ' Under Mono a process that ends after GetProcesses has no name any more: it counts as ended.
+    Function Prozessname(ByVal P As Process) As String
+        Try
+            Return P.ProcessName
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
 End Module
