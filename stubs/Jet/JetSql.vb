@@ -29,8 +29,6 @@ Namespace OleDb
 
     Friend Module JetSql
 
-        Private Zaehler As Integer
-
         Friend Function Zerlege(Sql As String) As List(Of Tok)
             Dim T As New List(Of Tok)
             Dim I = 0
@@ -190,7 +188,6 @@ Namespace OleDb
             Friend Verbindung As OleDbConnection
             Friend Db As SqliteConnection
             Friend Parameter As OleDbParameterCollection
-            Friend Angehaengt As New List(Of String)
             Friend Textdateien As New List(Of String)
 
             Friend Function Ausfuehren(Sql As String) As Integer
@@ -217,22 +214,27 @@ Namespace OleDb
                 Return Liste
             End Function
 
+            ' Attached files stay attached until the connection closes (DETACH fails while a reader is open).
             Friend Function Anhaengen(Datei As String) As String
-                Dim Name = "jetdb" & Angehaengt.Count
+                Datei = JetDatei.Pfad(Datei)
+                Dim Name As String = Nothing
+                If Verbindung.Angehaengt.TryGetValue(Datei, Name) Then Return Name
+                Name = "jetdb" & Verbindung.Angehaengt.Count
                 Using Cmd As New SqliteCommand("ATTACH DATABASE @datei AS " & Name, Db)
-                    Cmd.Parameters.AddWithValue("@datei", JetDatei.Pfad(Datei))
+                    Cmd.Parameters.AddWithValue("@datei", Datei)
                     Cmd.ExecuteNonQuery()
                 End Using
-                Angehaengt.Add(Name)
+                Verbindung.Angehaengt.Add(Datei, Name)
                 Return Name
             End Function
 
+            ' A temp table that can't go yet (a reader is open) goes with the connection.
             Friend Sub Aufraeumen()
                 For Each Name In Textdateien
-                    Ausfuehren("DROP TABLE temp." & Name)
-                Next
-                For Each Name In Angehaengt
-                    Ausfuehren("DETACH DATABASE " & Name)
+                    Try
+                        Ausfuehren("DROP TABLE temp." & Name)
+                    Catch ex As SqliteException
+                    End Try
                 Next
             End Sub
         End Class

@@ -9,6 +9,7 @@ Namespace OleDb
 
         Friend Sqlite As SqliteConnection
         Friend ReadOnly Leser As New List(Of OleDbDataReader)
+        Friend ReadOnly Angehaengt As New Dictionary(Of String, String)
         Private ReadOnly Verbindungstext As String
 
         Public Sub New(ConnectionString As String)
@@ -25,6 +26,7 @@ Namespace OleDb
             LeserZuruecksetzen()
             Sqlite.Dispose()
             Sqlite = Nothing
+            Angehaengt.Clear()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
