@@ -41,7 +41,7 @@ Namespace OleDb
                             If Wert.StartsWith("Delimited(", StringComparison.OrdinalIgnoreCase) Then Trenner = Wert.Substring(10, 1)
                         Case "colnameheader" : Kopf = Wert.Equals("True", StringComparison.OrdinalIgnoreCase)
                         Case "textdelimiter" : Begrenzer = If(Wert.Equals("none", StringComparison.OrdinalIgnoreCase), "", Wert.Trim(""""c).Substring(0, 1))
-                        Case "datetimeformat" : Datumsformat = Wert.Replace("m", "M").Replace("n", "m").Replace("h", "H")
+                        Case "datetimeformat" : Datumsformat = Wert.Trim(""""c).Replace("m", "M").Replace("n", "m").Replace("h", "H")
                         Case "decimalsymbol" : Komma = Wert
                         Case "characterset"
                             Dim Nummer As Integer
