@@ -55,7 +55,7 @@ Partial Class FormSystray
         '
         'ImageList
         '
-        Me.ImageList.ImageStream = CType(resources.GetObject("ImageList.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ImageList.Images.AddRange(Enumerable.Repeat(CType(resources.GetObject("ImageList.Image"), System.Drawing.Image), 7).ToArray())
         Me.ImageList.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList.Images.SetKeyName(0, "Logo16.png")
         Me.ImageList.Images.SetKeyName(1, "Verknüpfung.png")

@@ -177,12 +177,10 @@ Public Class FormSystray
     End Sub
 
     ''' <summary>
-    ''' Sends a right button press and release so that a left click on the icon also opens the
-    ''' context menu.
+    ''' Shows the context menu at the pointer so that a left click on the icon also opens it.
     ''' </summary>
     Private Sub NotifyIcon_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles NotifyIcon.Click
-        mouse_event(&H8, 0, 0, 0, 0)
-        mouse_event(&H10, 0, 0, 0, 0)
+        CMenü.Show(Cursor.Position)
     End Sub
 
     ''' <summary>
@@ -539,7 +537,7 @@ Public Class FormSystray
 
         End Try
         ProgrammIni = AppData & "FileLogger.ini"
-        Objekt.Name = "Systray"
+        Objekt.Text = "Systray"
         ' More than one process named fls means another instance is already running, so this one
         ' ends.
         If GetProcess("fls", False) > 1 Then
@@ -593,15 +591,13 @@ Public Class FormSystray
                         cmdWait = cmdTimerWait
                         Dim datetime_noon As DateTime
                         If cmdDay(todayname) Then
-                            ' The formatted string is converted back to a date with the current
-                            ' culture, so this relies on day.month.year being read in that order.
-                            datetime_noon = Format(Now, "dd.MM.yyyy 00:00:00")
+                            datetime_noon = Today
                             datetime_now = Now()
                             ' cmdUhrzeit has the form hours_minutes, so "07_30" gives 07 and 30. A
                             ' value without "_" makes zeiten(1) throw.
                             zeiten = Split(cmdUhrzeit, "_")
-                            datetime_noon = DateAdd(DateInterval.Hour, zeiten(0), datetime_noon)
-                            datetime_noon = DateAdd(DateInterval.Minute, zeiten(1), datetime_noon)
+                            datetime_noon = DateAdd(DateInterval.Hour, CDbl(zeiten(0)), datetime_noon)
+                            datetime_noon = DateAdd(DateInterval.Minute, CDbl(zeiten(1)), datetime_noon)
                             profil = ""
 
                             ' A shortcut starts only after its set time and before cmdWait hours
