@@ -97,7 +97,7 @@ Module Standard
 
     'zeigt Programmversion in Statuszeile des Hauptfensters
     Public Sub Programmversion()
-        FileLogger.ToolStripStatusLabel1.Text = " FileLogger Version " & Version.Dateiversion(Application.ExecutablePath, Version.Versionstyp.Kompatibel)
+        FileLogger.ToolStripStatusLabel1.Text = " FileLogger Version " & Dallemex.Version.Dateiversion(Application.ExecutablePath, Dallemex.Version.Versionstyp.Kompatibel)
     End Sub
 
 
@@ -280,7 +280,7 @@ Module Standard
         GlobalerMailtext = GlobalerMailtext & "Synchronisation FileLogger" & vbNewLine & vbNewLine
         GlobalerMailtext = GlobalerMailtext & "########################################################################################" & vbNewLine & vbNewLine
         GlobalerMailtext = GlobalerMailtext & "   Datum:                        " & NowText & vbNewLine
-        GlobalerMailtext &= "   Programmversion:              " & Version.Dateiversion(Application.ExecutablePath, Version.Versionstyp.Kompatibel) & vbNewLine
+        GlobalerMailtext &= "   Programmversion:              " & Dallemex.Version.Dateiversion(Application.ExecutablePath, Dallemex.Version.Versionstyp.Kompatibel) & vbNewLine
         GlobalerMailtext &= "   Datenbank:                    " & Database.Datenbank.DataSource & vbNewLine
 
         If cmdProfil > 0 Then
@@ -801,7 +801,7 @@ Module Standard
         Try
             ' Any failure while checking disables the live update menu entry.
             Dim MyStatus As LiveUpdateRuntime.OnlineUpdate.Status = LiveUpdateRuntime.OnlineUpdate.PrüfeAufNeuesUpdate("FileLogger", _
-                                                             "https://www.update-server.example/updates/update.lst", True, "alle")
+                                                             Ini.IniLese("Standard", "UpdateUrl", "https://www.update-server.example/updates/update.lst", ProgrammIni), True, "alle")
 
             Select Case MyStatus
                 Case LiveUpdateRuntime.OnlineUpdate.Status.OnlineUpdateVorhanden
@@ -828,7 +828,7 @@ Module Standard
             Dallemex.MyRuntimes.GetProcess("flsrestart", True)
 
             LiveUpdateRuntime.OnlineUpdate.StartLiveUpdate("FileLogger", IO.Path.GetFileName(Application.ExecutablePath), _
-                                           "https://www.update-server.example/updates/update.lst", "alle")
+                                           Ini.IniLese("Standard", "UpdateUrl", "https://www.update-server.example/updates/update.lst", ProgrammIni), "alle")
         Catch ex As Exception
         End Try
 
