@@ -230,7 +230,7 @@ Partial Public Class myVerknüpfung
 
         ' The tray helper is started only when no "fls" process is running and the file exists in
         ' the current directory.
-        If File.Exists("fls.exe") And GetProcess("fls", False, False) = 0 Then Shell("fls.exe", AppWinStyle.MinimizedFocus, False, -1)
+        If File.Exists("fls.exe") And GetProcess("fls", False, False) = 0 Then Shell(Path.Combine(Application.StartupPath, "fls.exe"), AppWinStyle.MinimizedFocus, False, -1)
         DialogResult = DialogResult.OK
 
         PrüfeSystray()
@@ -241,8 +241,8 @@ Partial Public Class myVerknüpfung
     Public Sub PrüfeSystray()
 
         Dim Reg As String
-        ' The registry gets the full path from the startup folder, while the launch below uses the
-        ' relative "fls.exe".
+        ' The registry gets the full path from the startup folder, while the launch below checks
+        ' for "fls.exe" in the current directory.
         Dim Command As String = Backslash(Application.StartupPath, False, False, False) & "FLS.exe"
 
         Try
@@ -260,7 +260,7 @@ Partial Public Class myVerknüpfung
         Catch ex As Exception
 
         End Try
-        If GetProcess("fls", False, False) = 0 AndAlso File.Exists("fls.exe") Then Shell("fls.exe", AppWinStyle.MinimizedFocus, False, -1)
+        If GetProcess("fls", False, False) = 0 AndAlso File.Exists("fls.exe") Then Shell(Path.Combine(Application.StartupPath, "fls.exe"), AppWinStyle.MinimizedFocus, False, -1)
 
     End Sub
     Private Sub Freespace_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Freespace.Click

@@ -70,7 +70,7 @@ Public Class FormSystray
                 FileLoggerStarten()
 
             Case "Verknüpfungen bearbeiten..."
-                Shell("FLL.exe")
+                Shell(IO.Path.Combine(Application.StartupPath, "FLL.exe"))
 
             Case "Erweitert..."
                 End
@@ -162,7 +162,7 @@ Public Class FormSystray
                 Meldung.Msg("In der Entwicklungsumgebung kann kein Profil gestartet werden.", Stil.Fehler)
                 Exit Sub
             End If
-            Shell("FileLogger.exe " & Commandline)
+            Shell(IO.Path.Combine(Application.StartupPath, "FileLogger.exe") & " " & Commandline)
         Catch ex As Exception
             Meldung.Msg(ex.Message, Stil.Warnung)
         End Try
@@ -170,7 +170,7 @@ Public Class FormSystray
 
     Public Sub FileLoggerStarten()
         Try
-            Shell("FileLogger.exe")
+            Shell(IO.Path.Combine(Application.StartupPath, "FileLogger.exe"))
         Catch ex As Exception
             Meldung.Msg(ex.Message, Stil.Warnung)
         End Try
@@ -363,7 +363,7 @@ Public Class FormSystray
         Call IniSchreibe("Standard", "Projektdatenbank", projektpfad, ProgrammIni)
         GetProcess("FileLogger", True)
         Try
-            Shell("FileLogger.exe")
+            Shell(IO.Path.Combine(Application.StartupPath, "FileLogger.exe"))
         Catch ex As Exception
             Meldung.Msg(ex.Message, Stil.Warnung)
         End Try
@@ -377,7 +377,7 @@ Public Class FormSystray
         If sender.text = "Ausführen" Then
             StarteProfil(IO.Path.GetFileNameWithoutExtension(sender.tag))
         Else
-            Shell("FLL.exe " & Chr(34) & "FileLoggerLink:" & sender.tag & Chr(34))
+            Shell(IO.Path.Combine(Application.StartupPath, "FLL.exe") & " " & Chr(34) & "FileLoggerLink:" & sender.tag & Chr(34))
         End If
     End Sub
 
