@@ -665,7 +665,7 @@ Kopieren:
 
         ' Only exact matches count here. Subfolders of these folders are checked by
         ' IstInSystemOrdner.
-        If IstGleicherOrdner(Ordner, Path.GetDirectoryName(Environment.GetFolderPath(Environment.SpecialFolder.System))) Then
+        If IstGleicherOrdner(Ordner, Environment.GetFolderPath(Environment.SpecialFolder.Windows)) Then
             Return True
         End If
         If IstGleicherOrdner(Ordner, Environment.GetFolderPath(Environment.SpecialFolder.System)) Then
