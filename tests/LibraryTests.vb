@@ -3,6 +3,9 @@ Imports System.Net.Sockets
 Imports Dallemex
 Imports Xunit
 
+' Mono's WinForms serves one thread at a time: the test classes that show forms must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The shared libraries (Dallemex, FileLoggerRuntime) as the programs use them under Mono.
 Public Class LibraryTests
 
@@ -91,6 +94,24 @@ Public Class LibraryTests
         Dim Echt = New DriveInfo("/").AvailableFreeSpace
         Assert.InRange(CDbl(MyIO.FreierSpeicherplatz(Path.GetTempPath())), Echt * 0.99, Echt * 1.01)
         Assert.InRange(CDbl(MyIO.FreierSpeicherplatz("C")), Echt * 0.99, Echt * 1.01)
+    End Sub
+
+    <Fact>
+    Public Sub Papierkorb_NimmtDieListeAufUndWirdGeleert()
+        Dim Ordner = NeuerOrdner("trash")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Ordner)
+        Try
+            Dim A = Path.Combine(Ordner, "a.txt"), B = Path.Combine(Ordner, "b.txt")
+            File.WriteAllText(A, "a") : File.WriteAllText(B, "b")
+            Assert.True(FileLoggerRuntime.Lösche.Dateien(A & vbNullChar & B & vbNullChar, True, False))
+            Assert.False(File.Exists(A) OrElse File.Exists(B))
+            Assert.Equal("b", File.ReadAllText(Path.Combine(Ordner, "Trash", "files", "b.txt")))
+            Assert.Contains("Path=" & A, File.ReadAllText(Path.Combine(Ordner, "Trash", "info", "a.txt.trashinfo")))
+            FileLoggerRuntime.Lösche.Papierkorb(False)
+            Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(Ordner, "Trash", "files")))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+        End Try
     End Sub
 
     <Fact>
