@@ -123,15 +123,14 @@ Public Class LibraryTests
     <Fact>
     Public Sub Energiesparen_WirdAngefordert()
         Dim Vorher = If(File.Exists(Herunterfahren.Protokoll), File.ReadAllLines(Herunterfahren.Protokoll).Length, 0)
+        ' As FileLogger.11.vb:163 asks for it: the countdown ends, the sleep is requested, the call returns.
+        WindowsShutdown.Shutdown(0, WindowsShutdown.Variante.Energiesparen, True)
         Using F As New ShutdownForm
-            Element(F, "VarianteWert").Text = CStr(CInt(WindowsShutdown.Variante.Energiesparen))
-            Element(F, "Variante").Text = "103"
-            F.ShutdownNow()
             Element(F, "VarianteWert").Text = "8" : Element(F, "Variante").Text = "12"
             F.ShutdownNow()
         End Using
         Dim Zeilen = File.ReadAllLines(Herunterfahren.Protokoll).Skip(Vorher).ToArray
-        Assert.Contains("SetSuspendState Suspend", Zeilen(0))
+        Assert.Contains("SetSuspendState Suspend erzwungen", Zeilen(0))
         Assert.Contains("Win32Shutdown 12 Ausschalten erzwungen", Zeilen(1))
     End Sub
 

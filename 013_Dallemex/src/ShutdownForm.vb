@@ -61,8 +61,8 @@ Public Class ShutdownForm
     End Sub
 
     Public Sub ShutdownNow()
-        ' Energiesparen (99) is no Win32Shutdown flag: sleep as ShutDown.exe does.
-        If CInt(VarianteWert.Text) = WindowsShutdown.Variante.Energiesparen Then SetSuspendState(PowerState.Suspend, False, False) : Exit Sub
+        ' Energiesparen (99) is no Win32Shutdown flag: sleep as ShutDown.exe does; after waking the dialog is done.
+        If CInt(VarianteWert.Text) = WindowsShutdown.Variante.Energiesparen Then SetSuspendState(PowerState.Suspend, CInt(Variante.Text) <> CInt(VarianteWert.Text), False) : Close() : Exit Sub
         Const vStrComputer As String = "."
         Dim objWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate,(Shutdown)}//" & vStrComputer & "/root/cimv2")
         Dim colItems As Object = objWMI.ExecQuery("SELECT * FROM Win32_OperatingSystem")
