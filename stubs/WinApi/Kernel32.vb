@@ -8,10 +8,11 @@ Namespace Global.Kernel32
 
     ''' <summary>
     ''' Windows rules: sections and keys compare case-insensitively, keys and values are trimmed,
-    ''' one pair of surrounding quotes is dropped, a missing key gives the default. Files are ANSI (1252).
+    ''' one pair of surrounding quotes is dropped, a missing key gives the default. Files are UTF-8,
+    ''' as Mono's VB file functions (Ini.IniKlarieren) read and write them.
     ''' </summary>
     Public Class Profil
-        Private Shared ReadOnly Ansi As Encoding = Encoding.GetEncoding(1252)
+        Private Shared ReadOnly Kodierung As Encoding = New UTF8Encoding(False)
 
         Public Shared Function GetPrivateProfileString(ByVal Sektion As String, ByVal Schlüssel As String, ByVal StandardWert As String, ByRef Rückgabe As String, ByVal Größe As Integer, ByVal Datei As String) As Integer
             Dim Wert As String = If(StandardWert, "").Trim()
@@ -53,13 +54,13 @@ Namespace Global.Kernel32
             End If
             Dim Ordner As String = Path.GetDirectoryName(Path.GetFullPath(Datei))
             If Not Directory.Exists(Ordner) Then Directory.CreateDirectory(Ordner)
-            File.WriteAllText(Datei, String.Join(vbCrLf, Zeilen) & vbCrLf, Ansi)
+            File.WriteAllText(Datei, String.Join(vbCrLf, Zeilen) & vbCrLf, Kodierung)
             Return 1
         End Function
 
         Private Shared Function Lese(ByVal Datei As String) As List(Of String)
             If String.IsNullOrEmpty(Datei) OrElse Not File.Exists(Datei) Then Return New List(Of String)
-            Return New List(Of String)(File.ReadAllLines(Datei, Ansi))
+            Return New List(Of String)(File.ReadAllLines(Datei, Kodierung))
         End Function
 
         Private Shared Function SektionsZeile(ByVal Zeilen As List(Of String), ByVal Sektion As String) As Integer
