@@ -199,8 +199,13 @@ Namespace OleDb
             Friend Function Befehl(Sql As String) As SqliteCommand
                 Dim Cmd As New SqliteCommand(Sql, Db)
                 If Parameter IsNot Nothing Then
+                    ' Jet binds by position: ? in order; @name placeholders carry the names they were added with.
                     For Each P In Parameter.Liste
-                        If Sql.IndexOf(P.ParameterName, StringComparison.OrdinalIgnoreCase) >= 0 Then Cmd.Parameters.AddWithValue(P.ParameterName, P.Value)
+                        If Zerlege(Sql).Any(Function(x) x.Text = "?") Then
+                            Cmd.Parameters.Add(New SqliteParameter With {.Value = P.Value})
+                        ElseIf Sql.IndexOf(P.ParameterName, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                            Cmd.Parameters.AddWithValue(P.ParameterName, P.Value)
+                        End If
                     Next
                 End If
                 Return Cmd
