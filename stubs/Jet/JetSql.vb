@@ -334,6 +334,7 @@ Namespace OleDb
                     Next
                 End Using
             End Using
+            If Namen.Count = 0 Then Throw New InvalidOperationException("Die INSERT INTO-Anweisung enthält keinen Feldnamen der Tabelle " & T(2).Name & ".")
             Dim Liste = String.Join(",", Namen.Select(Function(n) "[" & n & "]"))
             Return L.Ausfuehren("INSERT INTO " & Text(T.Take(Nach).Skip(2)) & " (" & Liste & ") SELECT " & Liste & " FROM (" & Auswahl & ")")
         End Function
