@@ -3,6 +3,9 @@ Imports System.Text
 Imports Database
 Imports Xunit
 
+' The forms of Dallemex (Meldung, Status) are shared by the whole process: test classes that show them must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ' The Jet SQL the programs send, through Database.Datenbank, on a project database made from the template.
 <Collection("Datenbank")>
 Public Class DatabaseTests
@@ -160,6 +163,21 @@ Public Class DatabaseTests
         Assert.False(File.Exists(Db & ".tmp"))
         Assert.Equal(1L, Datenbank.DSCount("Quelldateien", "quelldatei_name = 'äpfel.jpg'"))
         Ausfuehren("DELETE * FROM Quelldateien")
+    End Sub
+
+    <Fact>
+    Public Sub DbkKomprimiertDieProjektdatenbank()
+        ' FileLogger.4.vb:108 starts "dbk.exe <database>"; rows deleted before leave free pages behind.
+        Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT 1, '" & New String("x"c, 4000) & "' FROM Quelldateien")
+        For I = 1 To 6
+            Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT profil_id, quelldatei_name FROM Dateien")
+        Next
+        Ausfuehren("DELETE * FROM Dateien")
+        Datenbank.DBC()
+        Dim Vorher = New FileInfo(Db).Length
+        Assert.Equal(0, Starte("dbk.exe", Db))
+        Assert.True(New FileInfo(Db).Length < Vorher)
+        Assert.Equal(1L, Datenbank.DSCount("Quelldateien", "quelldatei_name = 'äpfel.jpg'"))
     End Sub
 
 End Class
