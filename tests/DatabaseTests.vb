@@ -3,9 +3,6 @@ Imports System.Text
 Imports Database
 Imports Xunit
 
-' The forms of Dallemex (Meldung, Status) are shared by the whole process: test classes that show them must not run side by side.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ' The Jet SQL the programs send, through Database.Datenbank, on a project database made from the template.
 <Collection("Datenbank")>
 Public Class DatabaseTests

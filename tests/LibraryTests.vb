@@ -3,9 +3,6 @@ Imports System.Net.Sockets
 Imports Dallemex
 Imports Xunit
 
-' Mono's WinForms serves one thread at a time: the test classes that show forms must not run side by side.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ' The shared libraries (Dallemex, FileLoggerRuntime) as the programs use them under Mono.
 Public Class LibraryTests
 

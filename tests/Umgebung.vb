@@ -1,4 +1,8 @@
 Imports System.IO
+Imports Xunit
+
+' Mono's WinForms serves one thread at a time, and the programs' shared forms are process-wide: no test runs beside another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Shared by the tests: where the programs are installed, and how to start one as its users do.
 Public Module Umgebung
