@@ -236,4 +236,25 @@ Public Class HelperProgramsTests
             Dallemex.Ini.ProgrammIniDatei = Alt
         End Try
     End Sub
+    <Fact>
+    Public Sub D4_Schlafen_WartetSolangeEinGelisteterProzessLaeuft()
+        ' ShutDown reads its INI and the stand-in writes its record below HOME: a HOME of this test's own.
+        Dim Heim = NeuerOrdner("heim")
+        Dim Protokoll = Path.Combine(Heim, ".local", "share", "FileLogger", "shutdown-standin.log")
+        Directory.CreateDirectory(Path.Combine(Heim, ".config", "ShutDown"))
+        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=mono-sgen" & vbLf)
+        Dim Info As New ProcessStartInfo("mono", Path.Combine(InstallOrdner, "Shutdown.exe") & " schlafen:2") With {.WorkingDirectory = InstallOrdner, .UseShellExecute = False}
+        Info.EnvironmentVariables("HOME") = Heim
+        Using P = Process.Start(Info)
+            Dim Geendet = P.WaitForExit(6000)
+            If Not Geendet Then P.Kill()
+            Assert.False(Geendet)
+        End Using
+        Assert.False(File.Exists(Protokoll))
+        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=" & vbLf)
+        Using P = Process.Start(Info)
+            Assert.True(P.WaitForExit(15000))
+        End Using
+        Assert.Contains("SetSuspendState Suspend erzwungen", File.ReadAllText(Protokoll))
+    End Sub
 End Class
