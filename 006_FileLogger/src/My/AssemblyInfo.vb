@@ -8,3 +8,4 @@ Imports System.Reflection
 <Assembly: AssemblyCopyright("Copyright © Dallemex")>
 <Assembly: AssemblyVersion("3.0.0.0")>
 <Assembly: AssemblyFileVersion("3.0.0.0")>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("Tests")>
