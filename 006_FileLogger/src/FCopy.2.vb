@@ -63,11 +63,17 @@ VonVorne:
                     Next
                     Logfile.Schreibe(MeinLogfile, "lade hoch " & Quelldatei, False, False, True, False)
                     SecureFTPConnection.UploadFile(Quelldatei, Zieldatei)
+                    ' The server dates the upload itself: its listing date, to the minute as FtpLesen reads it,
+                    ' is recorded so the next compare finds the file unchanged.
+                    For Each Eintrag As EnterpriseDT.Net.Ftp.FTPFile In SecureFTPConnection.GetFileInfos(Backslash(Ds.Item("zieldatei_ordner"), True, False, False))
+                        If Eintrag.Name = Ds.Item("zieldatei_name") Then IstSynchronisiert(Ds.Item("datei_id"), FileDateTime(Quelldatei), FileLen(Quelldatei), Eintrag.LastModified.Date.AddMinutes(Int(Eintrag.LastModified.TimeOfDay.TotalMinutes)), Eintrag.Size)
+                    Next
                 Else
                     BytesDateiGesamt = Ds.Item("zieldatei_länge")
                     Directory.CreateDirectory(Ds.Item("quelldatei_ordner"))
                     Logfile.Schreibe(MeinLogfile, "lade herunter " & Zieldatei, False, False, True, False)
                     SecureFTPConnection.DownloadFile(Quelldatei, Zieldatei)
+                    IstSynchronisiert(Ds.Item("datei_id"), FileDateTime(Quelldatei), FileLen(Quelldatei), Ds.Item("zieldatei_datum"), Ds.Item("zieldatei_länge"))
                     If DownloadEntpacken AndAlso LCase(Path.GetExtension(Quelldatei)) = ".zip" Then EntpackListe.Add(Quelldatei)
                 End If
                 BytesGesamtKopiert += BytesDateiGesamt
@@ -82,6 +88,7 @@ VonVorne:
                 Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Ds.Item("datei_id"))
                 DBE("", True, True)
             Loop
+            MarkiereSynchronisierteDateien()
             Return True
         Catch ex As Exception
             If Abbruch = True Then Return False
