@@ -1,8 +1,11 @@
 Imports System.IO
 Imports System.Net.Sockets
+Imports Database
 Imports Xunit
 
-' FtpLoader (004) against a private sshd on 127.0.0.1:2222 that each test starts and stops.
+' FtpLoader (004) and FileLogger's FTP profiles (006) against a private sshd (127.0.0.1:2222) or pyftpdlib
+' (127.0.0.1:2121) that each test starts and stops. The project databases are written through Database.Datenbank.
+<Collection("Datenbank")>
 Public Class FtpTests
 
     Const Port As Integer = 2222
@@ -64,7 +67,7 @@ Public Class FtpTests
         Using New Sshd(Server)
             Using P = StarteAsync("FtpLoader.exe", Replace(Aufruf("download", Lokal), ";password:" & Passwort, "") & ";remotepath:data")
                 Tippe("Zugangsdaten", Passwort)
-                Assert.True(P.WaitForExit(60000))
+                Assert.True(Beendet(P))
             End Using
         End Using
         Assert.Equal("True", Ergebnis())
@@ -85,7 +88,7 @@ Public Class FtpTests
                 Using P = StarteAsync("FtpLoader.exe", "", Home)
                     Tippe("Hapak herunterladen", "1.2")
                     Tippe("Datei speichern unter", "")
-                    Assert.True(P.WaitForExit(60000))
+                    Assert.True(Beendet(P))
                 End Using
             End Using
         Finally
@@ -95,6 +98,101 @@ Public Class FtpTests
         Assert.Equal("zip", File.ReadAllText(Path.Combine(Home, "Downloads", "Hapak", "hapak_1.2.zip")))
         Assert.False(Directory.Exists(Path.Combine(Home, "Downloads", "HapakTemp")))
     End Sub
+
+    ' F15: an FTP upload profile uploads new and changed files, deletes on the server what is gone locally,
+    ' and a further compare finds nothing.
+    <Fact>
+    Public Sub FtpUploadProfil()
+        Dim Server = NeuerOrdner("ftpup")
+        Dim Lokal = NeuerOrdner("quelle")
+        Directory.CreateDirectory(Path.Combine(Lokal, "sub"))
+        File.WriteAllText(Path.Combine(Lokal, "eins.txt"), "eins")
+        File.WriteAllText(Path.Combine(Lokal, "sub", "zwei.txt"), "zwei")
+        Dim Home = NeuerOrdner("home")
+        Dim Db = Projekt(3, Lokal, "ziel/", False, 2121, "fl", "pw")
+        Using New Ftpd(Server)
+            Assert.Equal({"lade hoch"}, Abgleich(Db, Home, 2).Distinct())
+            Assert.Equal("zwei", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
+            File.Delete(Path.Combine(Lokal, "eins.txt"))
+            File.WriteAllText(Path.Combine(Lokal, "sub", "zwei.txt"), "zwei neu")
+            Assert.Equal({"lade hoch", "lösche"}, Abgleich(Db, Home, 2))
+            Assert.Empty(Abgleich(Db, Home, 0))
+        End Using
+        Assert.False(File.Exists(Path.Combine(Server, "ziel", "eins.txt")))
+        Assert.Equal("zwei neu", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
+    End Sub
+
+    ' F16: an SFTP sync profile carries new and changed files both ways, then finds nothing more.
+    <Fact>
+    Public Sub FtpSynchronisationProfil()
+        Dim Server = NeuerOrdner("ftpsync")
+        Directory.CreateDirectory(Path.Combine(Server, "data"))
+        File.WriteAllText(Path.Combine(Server, "data", "r.txt"), "r")
+        Dim Lokal = NeuerOrdner("lokal")
+        File.WriteAllText(Path.Combine(Lokal, "l.txt"), "l")
+        Dim Home = NeuerOrdner("home")
+        Dim Db = Projekt(4, Lokal, "data/", True, Port, Benutzer, Passwort)
+        Using New Sshd(Server)
+            Assert.Equal({"lade herunter", "lade hoch"}, Abgleich(Db, Home, 2).OrderBy(Function(x) x))
+            Assert.Empty(Abgleich(Db, Home, 0))
+            File.WriteAllText(Path.Combine(Lokal, "l.txt"), "l neu")
+            File.SetLastWriteTime(Path.Combine(Lokal, "l.txt"), Now.AddMinutes(-2))
+            File.WriteAllText(Path.Combine(Server, "data", "r.txt"), "r neu")
+            File.SetLastWriteTime(Path.Combine(Server, "data", "r.txt"), Now.AddMinutes(-3))
+            Assert.Equal({"lade herunter", "lade hoch"}, Abgleich(Db, Home, 2).OrderBy(Function(x) x))
+            Assert.Empty(Abgleich(Db, Home, 0))
+        End Using
+        Assert.Equal("l neu", File.ReadAllText(Path.Combine(Server, "data", "l.txt")))
+        Assert.Equal("r neu", File.ReadAllText(Path.Combine(Lokal, "r.txt")))
+    End Sub
+
+    ' F17: an SFTP download profile fetches the server's tree and deletes locally what the server no longer has.
+    <Fact>
+    Public Sub FtpDownloadProfil()
+        Dim Server = NeuerOrdner("ftpdown")
+        Directory.CreateDirectory(Path.Combine(Server, "data", "sub"))
+        File.WriteAllText(Path.Combine(Server, "data", "a.txt"), "a")
+        File.WriteAllText(Path.Combine(Server, "data", "sub", "c.txt"), "c")
+        Dim Lokal = NeuerOrdner("lokal")
+        Dim Home = NeuerOrdner("home")
+        Dim Db = Projekt(5, Lokal, "data/", True, Port, Benutzer, Passwort)
+        Using New Sshd(Server)
+            Assert.Equal({"lade herunter"}, Abgleich(Db, Home, 2).Distinct())
+            Assert.Equal("c", File.ReadAllText(Path.Combine(Lokal, "sub", "c.txt")))
+            File.Delete(Path.Combine(Server, "data", "a.txt"))
+            Assert.Equal({"lösche"}, Abgleich(Db, Home, 1))
+            Assert.Empty(Abgleich(Db, Home, 0))
+        End Using
+        Assert.False(File.Exists(Path.Combine(Lokal, "a.txt")))
+    End Sub
+
+    ' A project database from the template with one FTP group and one profile (id 3) of type Typ under it.
+    Private Shared Function Projekt(Typ As Integer, Lokal As String, Remote As String, Sftp As Boolean, ServerPort As Integer, User As String, Pw As String) As String
+        Dim Db = Path.Combine(NeuerOrdner("projekt"), "projekt.mdb")
+        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        ' The password as ProfilForm stores it, encrypted with FileLogger's myGUID (006 Deklarationen.vb).
+        Dim Verschluesselt = Dallemex.MyStrings.Verschlüsseln("5c7b103a-f4d8-4904-8b12-ed22caf9d349", Pw)
+        Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, parent_id, profil, profil_path, gruppe, synchrontyp) VALUES (2, 1, 'FTP', '1.2', -1, " & Typ & ")", False, False))
+        Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, parent_id, profil, profil_path, gruppe, synchrontyp, quellordner, zielordner, zielordner_original, rekursiv, " &
+            "ftp_host, ftp_user, ftp_passwort, ftp_port, ftp_timeout, ftp_connectmode, ftp_transfertyp, sftp, ftp_loeschen) VALUES (3, 2, 'Profil', '1.2.3', 0, " & Typ & ", '" &
+            Lokal & "/', '" & Remote & "', '" & Remote & "', -1, '127.0.0.1', '" & User & "', '" & Verschluesselt & "', '" & ServerPort & "', '15', 1, 2, " & If(Sftp, -1, 0) & ", -1)", False, False))
+        Datenbank.DBC()
+        Return Db
+    End Function
+
+    ' One unattended run of the profile (compare, then transfer); returns the transfer lines of its log.
+    Private Shared Function Abgleich(Db As String, Home As String, Erwartet As Integer) As String()
+        Dim Logfiles = Path.Combine(Home, ".config", "FileLogger", "Logfiles")
+        If Directory.Exists(Logfiles) Then Directory.Delete(Logfiles, True)
+        Using P = StarteAsync("FileLogger.exe", "/db:" & Db & " /profil:3 /autostart", Home)
+            Assert.True(Beendet(P))
+        End Using
+        Dim Zeilen = File.ReadAllLines(Directory.GetFiles(Logfiles, "2*.log").Single()).Select(Function(z) z.Trim()).Where(Function(z) z.StartsWith("lade ") Or z.StartsWith("lösche "))
+        Assert.Equal(Erwartet, Zeilen.Count())
+        Return Zeilen.Select(Function(z) String.Join(" ", z.Split(" "c).Take(If(z.StartsWith("lade "), 2, 1)))).ToArray()
+    End Function
 
     Private Shared Function Aufruf(Aktion As String, Lokal As String) As String
         Return """host:127.0.0.1;port:" & Port & ";user:" & Benutzer & ";password:" & Passwort & ";action:" & Aktion & ";localpath:" & Lokal & """"
@@ -113,12 +211,32 @@ Public Class FtpTests
         Return Process.Start(Info)
     End Function
 
+    ' Waits up to a minute for the program's end; one still running then is stopped.
+    Private Shared Function Beendet(P As Process) As Boolean
+        If P.WaitForExit(60000) Then Return True
+        P.Kill()
+        Return False
+    End Function
+
     ' Waits for the window, types Text into its focused field and presses Enter.
     Private Shared Sub Tippe(Fenster As String, Text As String)
         Dim Id = Befehl("xdotool", "search --sync --name """ & Fenster & """").Split(ChrW(10))(0).Trim()
         Threading.Thread.Sleep(1000)
         If Text <> "" Then Befehl("xdotool", "windowactivate --sync " & Id & " type --delay 50 """ & Text & """")
         Befehl("xdotool", "windowactivate --sync " & Id & " key Return")
+    End Sub
+
+    ' Waits until a server listens on the port.
+    Private Shared Sub Warte(ServerPort As Integer)
+        For i = 1 To 50
+            Try
+                Using New TcpClient("127.0.0.1", ServerPort)
+                End Using
+                Return
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
     End Sub
 
     Private Shared Function Befehl(Programm As String, Argumente As String) As String
@@ -129,6 +247,23 @@ Public Class FtpTests
             Return Ausgabe
         End Using
     End Function
+
+    ' pyftpdlib on 127.0.0.1:2121 serving Ordner for the user fl.
+    Private Class Ftpd
+        Implements IDisposable
+        Private ReadOnly Prozess As Process
+
+        Sub New(Ordner As String)
+            Prozess = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2121 -w -d " & Ordner & " -u fl -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Warte(2121)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Prozess.Kill()
+            Prozess.WaitForExit()
+            Prozess.Dispose()
+        End Sub
+    End Class
 
     ' A private sshd serving SFTP only, starting in Ordner, for the user fltest (made here if missing).
     Private Class Sshd
@@ -149,15 +284,7 @@ Public Class FtpTests
                 "PidFile " & Path.Combine(Konfig, "pid"), "UsePAM no", "PasswordAuthentication yes",
                 "AllowUsers " & Benutzer, "ForceCommand internal-sftp -d " & Ordner, "Subsystem sftp internal-sftp", ""))
             Prozess = Process.Start(New ProcessStartInfo("/usr/sbin/sshd", "-D -e -f " & Path.Combine(Konfig, "sshd_config")) With {.UseShellExecute = False})
-            For i = 1 To 50
-                Try
-                    Using New TcpClient("127.0.0.1", Port)
-                    End Using
-                    Return
-                Catch ex As SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
+            Warte(Port)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
