@@ -66,7 +66,7 @@ Public Class ProfilForm
     ''' </summary>
     Function TestTransfer() As Boolean
         TestTransfer = True
-        Dim WebTest As New System.Windows.Forms.WebBrowser
+        Dim WebTest As New HttpBrowser
         Dim TestProjektUrl As String = ""
 
         Const EntpacketTest As String = "entpacken"
@@ -129,7 +129,7 @@ Public Class ProfilForm
 
                 SecureFTPConnection.UploadFile(DateiName, MyStrings.Backslash(Me.Zielordner.Text, True, False, False) & System.IO.Path.GetFileName(DateiName))
                 SecureFTPConnection.UploadFile(AppData & "Temp\" & "entpacken.php", MyStrings.Backslash(Me.Zielordner.Text, True, False, False) & TestDatei)
-                WebTest = New WebBrowser
+                WebTest = New HttpBrowser
                 TestProjektUrl = Me.ProjektUrl.Text & MyStrings.Backslash(Me.Zielordner.Text, True, False, False) & TestDatei
                 ' An empty target folder is stored as "./". Removing "./" turns that into the
                 ' project URL followed directly by the script name.
@@ -211,6 +211,8 @@ Public Class ProfilForm
             SecureFTPConnection.ServerAddress = myFtpHost
             SecureFTPConnection.UserName = myFtpUser
             SecureFTPConnection.Password = myFtpPasswort
+            ' The port as the transfers use it (FCopy: in active mode only).
+            If FtpConnectmodeActiv.Checked Then SecureFTPConnection.ServerPort = Me.FtpPort.Text
             ' The test connection always uses 15 s, passive mode and binary, whatever the dialog's
             ' timeout, mode and type fields say.
             SecureFTPConnection.Timeout = 15000
