@@ -13,6 +13,9 @@ Public Class LibraryTests
         Ini.IniSchreibe("Standard", "Pfad", """/home/u/x""", Datei)
         File.AppendAllText(Datei, "[Zweite]" & vbCrLf & "Schluessel  =  Wert  " & vbCrLf)
         Ini.IniSchreibe("STANDARD", "frequenz", 4, Datei)
+        Ini.IniSchreibe("Standard", "LöscheInPapierkorb", True, Datei)
+        Ini.IniKlarieren(Datei)
+        Assert.Equal("True", Ini.IniLese("Standard", "LöscheInPapierkorb", "False", Datei))
         Assert.Equal("4", Ini.IniLese("standard", "FREQUENZ", "0", Datei))
         Assert.Equal("/home/u/x", Ini.IniLese("Standard", "Pfad", "", Datei))
         Assert.Equal("Wert", Ini.IniLese("zweite", "Schluessel ", "", Datei))
@@ -94,6 +97,24 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub Papierkorb_NimmtDieListeAufUndWirdGeleert()
+        Dim Ordner = NeuerOrdner("trash")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Ordner)
+        Try
+            Dim A = Path.Combine(Ordner, "a.txt"), B = Path.Combine(Ordner, "b.txt")
+            File.WriteAllText(A, "a") : File.WriteAllText(B, "b")
+            Assert.True(FileLoggerRuntime.Lösche.Dateien(A & vbNullChar & B & vbNullChar, True, False))
+            Assert.False(File.Exists(A) OrElse File.Exists(B))
+            Assert.Equal("b", File.ReadAllText(Path.Combine(Ordner, "Trash", "files", "b.txt")))
+            Assert.Contains("Path=" & A, File.ReadAllText(Path.Combine(Ordner, "Trash", "info", "a.txt.trashinfo")))
+            FileLoggerRuntime.Lösche.Papierkorb(False)
+            Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(Ordner, "Trash", "files")))
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Freischalten_LehntFalschenCodeAb()
         Assert.False(Registrierung.Freischalten("FileLogger", "0000-test", "Max Mustermann", "12345"))
         Assert.Equal("nicht registrierte Demoversion", Registrierung.User("FileLogger", "0000-test"))
@@ -102,15 +123,14 @@ Public Class LibraryTests
     <Fact>
     Public Sub Energiesparen_WirdAngefordert()
         Dim Vorher = If(File.Exists(Herunterfahren.Protokoll), File.ReadAllLines(Herunterfahren.Protokoll).Length, 0)
+        ' As FileLogger.11.vb:163 asks for it: the countdown ends, the sleep is requested, the call returns.
+        WindowsShutdown.Shutdown(0, WindowsShutdown.Variante.Energiesparen, True)
         Using F As New ShutdownForm
-            Element(F, "VarianteWert").Text = CStr(CInt(WindowsShutdown.Variante.Energiesparen))
-            Element(F, "Variante").Text = "103"
-            F.ShutdownNow()
             Element(F, "VarianteWert").Text = "8" : Element(F, "Variante").Text = "12"
             F.ShutdownNow()
         End Using
         Dim Zeilen = File.ReadAllLines(Herunterfahren.Protokoll).Skip(Vorher).ToArray
-        Assert.Contains("SetSuspendState Suspend", Zeilen(0))
+        Assert.Contains("SetSuspendState Suspend erzwungen", Zeilen(0))
         Assert.Contains("Win32Shutdown 12 Ausschalten erzwungen", Zeilen(1))
     End Sub
 
