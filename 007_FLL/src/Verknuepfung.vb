@@ -101,8 +101,8 @@ Partial Public Class myVerknüpfung
         If Dateiname = "" Then
             With SaveFileDialog
                 .InitialDirectory = IniLese("Standard", "VerknüpfungInitialDirectory", AppData & "Verknüpfungen", ProgrammIni)
-                .FileName = Profilname.Text & ".FileLogger"
-                .Filter = "FileLogger-Verknüpfungen|*.FileLogger"
+                .FileName = Profilname.Text & ".filelogger"
+                .Filter = "FileLogger-Verknüpfungen|*.filelogger"
                 .Title = "Verknüpfung speichern"
                 If Not .ShowDialog = DialogResult.OK Then
                     ' The dialog can change the current directory. The later relative "fls.exe"

@@ -217,7 +217,7 @@ Partial Public Class myVerknüpfung
             With OpenFileDialog
                 .InitialDirectory = CType(Dallemex.Ini.IniLese("Standard", "VerknüpfungInitialDirectory", AppData & "Verknüpfungen", ProgrammIni), String)
                 .Title = "Verknüpfung auswählen"
-                .Filter = "FileLogger-Verknüpfungen|*.FileLogger"
+                .Filter = "FileLogger-Verknüpfungen|*.filelogger"
                 .FileName = ""
                 If .ShowDialog = DialogResult.OK Then
                     GeheZuArbeitsverzeichnis("")
