@@ -738,7 +738,7 @@ Public Class FormSystray
             Dim laufwerk() As String
             Dim lw As String
             Dim Auto_Profil As String
-            For Each lw In System.Environment.GetLogicalDrives
+            For Each lw In Laufwerksliste()
                 ' Laufwerke holds the drives seen on the previous pass, so a letter not marked
                 ' there was connected since then. Asc("Z") is 90, the upper bound of the array.
                 If Not Laufwerke(Asc(lw.Substring(0, 1))) Then
@@ -774,8 +774,17 @@ Public Class FormSystray
             Laufwerke(i) = False
         Next
         Dim lw As String
-        For Each lw In System.Environment.GetLogicalDrives
+        For Each lw In Laufwerksliste()
             Laufwerke(Asc(lw.Substring(0, 1))) = True
         Next
     End Sub
+
+    ''' <summary>
+    ''' The drives as GetLogicalDrives gives them on Windows ("E:\"). Linux has no drive letters: there a
+    ''' mounted folder named by one letter (/media/E, /mnt/e) stands for that drive.
+    ''' </summary>
+    Private Function Laufwerksliste() As String()
+        If IO.Path.DirectorySeparatorChar = "\"c Then Return System.Environment.GetLogicalDrives
+        Return (From Ordner In System.Environment.GetLogicalDrives Let Name = IO.Path.GetFileName(Ordner) Where Name Like "[A-Za-z]" Select UCase(Name) & ":\").ToArray
+    End Function
 End Class
