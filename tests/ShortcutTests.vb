@@ -1,0 +1,263 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Dallemex
+Imports Database
+Imports Xunit
+
+' FLL (shortcut editor) and FLS (tray and scheduler): started from the install folder as FileLogger starts them,
+' or their own form classes driven as their menu and timers drive them.
+<Collection("Datenbank")>
+Public Class ShortcutTests
+    Implements IDisposable
+
+    Private Const Schlüssel As String = "5c7b103a-f4d8-4904-8b12-ed22caf9d349"
+    Private ReadOnly Home As String = NeuerOrdner("verknuepfung")
+    Private ReadOnly AppData As String = Path.Combine(Home, ".config", "FileLogger") & "/"
+    Private ReadOnly Links As String = AppData & "Verknüpfungen/"
+    Private ReadOnly Db As String = Path.Combine(Home, "Projekt.mdb")
+    Private ReadOnly Meldungen As New List(Of String)
+
+    Public Sub New()
+        Directory.CreateDirectory(Links)
+        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        ' A group and two profiles: Dokumente a mirror (synchrontyp 2), Fotos a two-way sync (1).
+        Assert.True(Datenbank.DBE("INSERT INTO Profile (profil_id, parent_id, profil, profil_path, gruppe) VALUES (2, 1, 'Büro', '1.2', -1)", False, False))
+        Assert.True(Datenbank.DBE("INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp) VALUES (3, 2, 'Dokumente', '1.2.3', 2)", False, False))
+        Assert.True(Datenbank.DBE("INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp) VALUES (4, 2, 'Fotos', '1.2.4', 1)", False, False))
+        Datenbank.DBC()
+    End Sub
+
+    <Fact>
+    Public Sub L1_NeueVerknuepfungFuerProfil()
+        Using P = Starte("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Dokumente")
+            Taste("Verkn.*pfung erstellen", "Return")
+            Taste("Verkn.*pfung speichern", "Return")
+            Assert.True(P.WaitForExit(20000))
+        End Using
+        Beende()
+        Assert.Equal("/db:" & Db & " /profil:3", File.ReadAllText(Links & "Dokumente.filelogger").TrimEnd())
+        Assert.Equal(Links.TrimEnd("/"c), CStr(Ini.IniLese("Standard", "VerknüpfungInitialDirectory", "", AppData & "FileLogger.ini")))
+    End Sub
+
+    <Fact>
+    Public Sub L2_VerknuepfungBearbeiten()
+        ' As FLS's "Bearbeiten" starts it: the switches are read, OK writes them back to the same file in FLL's order.
+        Dim Link = Links & "Backup.filelogger"
+        File.WriteAllText(Link, "/profil:3 /timer:07_30 /db:" & Db & " /autostart /drives:e:_f: /emailto1:a@example.org /smtpserver:127.0.0.1:25 /user:u /passwort:" & MyStrings.Verschlüsseln(Schlüssel, "Geheim") & vbCrLf)
+        Using P = Starte("FLL.exe", """FileLoggerLink:" & Link & """")
+            Taste("Verkn.*pfung erstellen", "Return")
+            Assert.True(P.WaitForExit(20000))
+        End Using
+        Beende()
+        Dim Neu = File.ReadAllText(Link).TrimEnd()
+        Assert.StartsWith("/db:" & Db & " /profil:3 /autostart /drives:E_F /timer:07_30 /timermo:True /timerdi:True /timermi:True /timerdo:True /timerfr:True /timersa:True /timerso:True /timerwait:6 /emailto1:a@example.org /smtpserver:127.0.0.1:25 /user:u /passwort:", Neu)
+        ' FileLogger reads the password with its own key: the same one.
+        Assert.Equal("Geheim", MyStrings.Entschlüsseln(Schlüssel, Neu.Substring(Neu.IndexOf("/passwort:") + 10)))
+    End Sub
+
+    <Fact>
+    Public Sub L3_TestmailUeberSmtp()
+        Dim Server As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:2596") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using Smtp = Process.Start(Server), F As New FLL.myVerknüpfung
+            Dim Ausgabe As New Text.StringBuilder
+            AddHandler Smtp.OutputDataReceived, Sub(s, e)
+                                                    SyncLock Ausgabe
+                                                        Ausgabe.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            Smtp.BeginOutputReadLine()
+            For i = 1 To 50
+                Try
+                    Using New TcpClient("127.0.0.1", 2596) : End Using
+                    Exit For
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Element(F, "EmailTo1").Text = "an@example.org"
+            Element(F, "SmtpServer").Text = "127.0.0.1:2596"
+            CType(Element(F, "smptmail"), CheckBox).Checked = True
+            Aufruf(F, "LinkLabel2_LinkClicked", Nothing, Nothing)
+            Threading.Thread.Sleep(300)
+            Smtp.Kill()
+            Smtp.WaitForExit()
+            Assert.Contains("erfolgreich eine Test-E-Mail an an@example.org", Meldungen.Single())
+            Assert.Contains("Subject: FileLogger-Testmail", Ausgabe.ToString)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub L4_ProfilAusDerDatenbankWaehlen()
+        ' The profile list comes from the database (Büro, Dokumente, Fotos by path); the next one after Dokumente is Fotos.
+        Using P = Starte("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Auswahl")
+            Taste("Verkn.*pfung erstellen", "Tab Down Return")
+            Taste("Verkn.*pfung speichern", "Return")
+            Assert.True(P.WaitForExit(20000))
+        End Using
+        Beende()
+        Assert.Equal("/db:" & Db & " /profil:4", File.ReadAllText(Links & "Auswahl.filelogger").TrimEnd())
+    End Sub
+
+    <Fact>
+    Public Sub S1_S2_TraymenueMitVerknuepfungen()
+        File.WriteAllText(Links & "Backup.filelogger", "/db:" & Db & " /profil:3 /timer:07_30" & vbCrLf)
+        Directory.CreateDirectory(AppData & "Profile")
+        File.WriteAllText(AppData & "Profile/Firma.mdb", "")
+        Using F = Tray()
+            F.ItemShow()
+            Dim Menü = CType(Eigenschaft(F, "CMenü"), ContextMenuStrip)
+            Dim Texte = Menü.Items.OfType(Of ToolStripMenuItem).Select(Function(i) i.Text).ToArray
+            Assert.Equal({"Backup", "FileLogger starten...", "Projekte", "Verknüpfungen bearbeiten...", "Timer aktivieren", "Info...", "Hilfe...", "Beenden"}, Texte)
+            Dim Backup = CType(Menü.Items(0), ToolStripMenuItem)
+            Assert.Equal({"Ausführen", "Bearbeiten"}, Backup.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToArray)
+            Assert.Equal(Links & "Backup.filelogger", Backup.DropDownItems(1).Tag.ToString.Replace("\", "/"))
+            Assert.Equal("Firma", CType(Menü.Items(3), ToolStripMenuItem).DropDownItems(0).Text)
+            Assert.Equal("nächster Synchronjob wird nicht ausgeführt, Timer ist nicht aktiv", Backup.DropDownItems(0).ToolTipText.Split(ChrW(13))(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S3_ZeitplanNachUhrzeitUndWochentag()
+        Dim Tage = " /timermo:True /timerdi:True /timermi:True /timerdo:True /timerfr:True /timersa:True /timerso:True"
+        File.WriteAllText(Links & "Heute.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:24" & vbCrLf)
+        File.WriteAllText(Links & "Vorbei.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:0" & vbCrLf)
+        File.WriteAllText(Links & "Nie.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage.Replace("True", "False") & " /timerwait:24" & vbCrLf)
+        Using F = Tray()
+            ' One shortcut is started per pass; the second pass takes the rest.
+            Aufruf(F, "Timer_Tick", Nothing, EventArgs.Empty)
+            Aufruf(F, "Timer_Tick", Nothing, EventArgs.Empty)
+            Dim Tag = CStr(Now.Day)
+            Assert.Equal(Tag, CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Heute", "", F.ProgrammIni)))
+            Assert.Equal("True", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Heute_Status", "", F.ProgrammIni)))
+            Assert.StartsWith("letzte Synchronisation gestartet", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Heute_Meldung", "", F.ProgrammIni)))
+            Assert.Equal(Tag, CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Vorbei", "", F.ProgrammIni)))
+            Assert.Equal("False", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Vorbei_Status", "", F.ProgrammIni)))
+            Assert.Equal("", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Nie", "", F.ProgrammIni)))
+            ' The start itself is FileLogger.exe beside FLS.exe, which the test host has not.
+            Assert.Single(Meldungen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S4_LaufwerkErscheint()
+        Dim Mount = NeuerOrdner("laufwerk")
+        Directory.CreateDirectory(Path.Combine(Mount, "E"))
+        Directory.CreateDirectory(Path.Combine(Mount, "stick"))
+        File.WriteAllText(Links & "Stick.filelogger", "/db:" & Db & " /profil:4 /autoopen:E:" & vbCrLf)
+        Using P = Starte("FLS.exe", "")
+            Threading.Thread.Sleep(5000)
+            Assert.Empty(FileLogger())
+            Assert.Equal(0, Befehl("mount", "--bind """ & Path.Combine(Mount, "stick") & """ """ & Path.Combine(Mount, "E") & """"))
+            Try
+                For i = 1 To 20
+                    If FileLogger().Any Then Exit For
+                    Threading.Thread.Sleep(500)
+                Next
+                Assert.Contains("FileLogger.exe /db:" & Db & " /profil:4 /autoopen:E:", FileLogger().Single())
+            Finally
+                Befehl("umount", """" & Path.Combine(Mount, "E") & """")
+                Beende()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S5_EndetMitFlsdown()
+        Using P = Starte("FLS.exe", "")
+            Threading.Thread.Sleep(4000)
+            Assert.False(P.HasExited)
+            File.WriteAllText(Path.Combine(InstallOrdner, "flsdown"), "")
+            Assert.True(P.WaitForExit(15000))
+            Assert.False(File.Exists(Path.Combine(InstallOrdner, "flsdown")))
+        End Using
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Beende()
+    End Sub
+
+    ' The tray form as its Load leaves it, with this test's folder; message boxes are recorded and closed.
+    Private Function Tray() As FLS.FormSystray
+        Dim F As New FLS.FormSystray
+        F.AppData = AppData
+        F.ProgrammIni = AppData & "FileLogger.ini"
+        CType(F.GetType.GetField("Objekt", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F), TextBox).Text = "Systray"
+        Return F
+    End Function
+
+    Private Sub Aufruf(Ziel As Object, Methode As String, ParamArray Argumente() As Object)
+        Dim Klicker As New Timer With {.Interval = 200}
+        AddHandler Klicker.Tick, Sub()
+                                     For Each M In Application.OpenForms.OfType(Of MeldungForm).ToArray
+                                         Meldungen.Add(M.Controls.Find("Message", True)(0).Text)
+                                         M.DialogResult = DialogResult.OK
+                                     Next
+                                 End Sub
+        Klicker.Start()
+        Ziel.GetType.GetMethod(Methode, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Ziel, Argumente)
+        Klicker.Stop()
+    End Sub
+
+    Private Shared Function Eigenschaft(Ziel As Object, Name As String) As Object
+        Return Ziel.GetType.GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Ziel)
+    End Function
+
+    Private Shared Function Element(Formular As Form, Name As String) As Control
+        Return Formular.Controls.Find(Name, True)(0)
+    End Function
+
+    Private Function Starte(Programm As String, Argumente As String) As Process
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
+        Info.WorkingDirectory = InstallOrdner
+        Info.UseShellExecute = False
+        Info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Info.EnvironmentVariables("HOME") = Home
+        Return Process.Start(Info)
+    End Function
+
+    ' Waits for the window (its title as a pattern: xdotool matches bytes), then sends it the keys.
+    Private Sub Taste(Fenster As String, Tasten As String)
+        Assert.Equal(0, Befehl("timeout", "20 xdotool search --sync --name ""^" & Fenster & "$"" windowactivate --sync key --delay 100 " & Tasten))
+        Threading.Thread.Sleep(500)
+    End Sub
+
+    Private Shared Function Befehl(Programm As String, Argumente As String) As Integer
+        Using P = Process.Start(New ProcessStartInfo(Programm, Argumente) With {.UseShellExecute = False})
+            P.WaitForExit(30000)
+            Return P.ExitCode
+        End Using
+    End Function
+
+    ' Command lines of the FileLogger processes this test's programs started.
+    Private Function FileLogger() As String()
+        Return Prozesse().Select(Function(Id) File.ReadAllText("/proc/" & Id & "/cmdline").Replace(ChrW(0), " ")).Where(Function(z) z.Contains("FileLogger.exe")).ToArray
+    End Function
+
+    ' Ends what this test's programs left running (FLL starts fls.exe; FLS starts FileLogger.exe).
+    Private Sub Beende()
+        For Each Id In Prozesse()
+            Try
+                Process.GetProcessById(Id).Kill()
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
+
+    Private Function Prozesse() As Integer()
+        Dim Liste As New List(Of Integer)
+        For Each Ordner In Directory.GetDirectories("/proc")
+            Dim Id As Integer
+            If Integer.TryParse(Path.GetFileName(Ordner), Id) AndAlso Id <> Process.GetCurrentProcess.Id Then
+                Try
+                    If File.ReadAllText(Ordner & "/environ").Contains("HOME=" & Home & ChrW(0)) Then Liste.Add(Id)
+                Catch ex As Exception
+                End Try
+            End If
+        Next
+        Return Liste.ToArray
+    End Function
+End Class
