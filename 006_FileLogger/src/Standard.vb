@@ -1728,11 +1728,11 @@ Module Standard
         If MyRuntimes.GetProcess("fls") = 0 Then
 
             If File.Exists("fls.exe") Then
-                Shell("fls.exe", AppWinStyle.MinimizedFocus)
+                Shell(Path.GetFullPath("fls.exe"), AppWinStyle.MinimizedFocus)
             End If
 
             If File.Exists("flsrestart.exe") Then
-                Shell("flsrestart.exe", AppWinStyle.MinimizedFocus)
+                Shell(Path.GetFullPath("flsrestart.exe"), AppWinStyle.MinimizedFocus)
             End If
 
         End If

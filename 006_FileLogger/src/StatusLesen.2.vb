@@ -197,7 +197,7 @@ Wiederholung:
 
                     Else
 
-                        If Directory.Exists(Quellordner.Substring(0, 2)) = False Then
+                        If Directory.Exists(LaufwerkVon(Quellordner)) = False Then
 
                             ' The abort is also recorded in the application's registry settings.
                             SaveSetting(ProjektName, "Default", "Abbruch", True)
@@ -227,7 +227,7 @@ Wiederholung:
 
                     Else
 
-                        Einzelprofil = Not Directory.Exists(Zielordner.Substring(0, 2))
+                        Einzelprofil = Not Directory.Exists(LaufwerkVon(Zielordner))
 
                     End If
 
@@ -235,7 +235,7 @@ Wiederholung:
                     ' counts as needing a new drive, so each run moves on to the next alternative.
                     If cmdDriveAround = True Then
                         'CriteriaTexte eliminieren die ein Laufwerk aus der Suche ausschließen
-                        Einzelprofil = Not Directory.Exists(Zielordner.Substring(0, 2)) _
+                        Einzelprofil = Not Directory.Exists(LaufwerkVon(Zielordner)) _
                                        Or InStr(Laufwerke, Zielordner.Substring(0, 2)) _
                                        Or Laufwerke = ""
                     Else

@@ -57,7 +57,7 @@ Public Class MyRuntimes
         ' Counts the processes whose name matches, ignoring case, minus those killed. The result
         ' is how many are still running afterwards.
         Dim Resultat As Long = 0
-        For Each p In Process.GetProcesses
+        For Each p In Process.GetProcessesByName(ProcessName)
             If LCase(p.ProcessName) = LCase(ProcessName) Then
                 Resultat += 1
                 ' If killing or activating fails, the error is ignored and the process stays

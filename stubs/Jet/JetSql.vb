@@ -232,7 +232,11 @@ Namespace OleDb
             Friend Sub Aufraeumen()
                 For Each Name In Textdateien
                     Try
-                        Ausfuehren("DROP TABLE temp." & Name)
+                        ' No busy wait: a table locked by an open reader fails at once.
+                        Using Cmd = Befehl("DROP TABLE temp." & Name)
+                            Cmd.CommandTimeout = 0
+                            Cmd.ExecuteNonQuery()
+                        End Using
                     Catch ex As SqliteException
                     End Try
                 Next
