@@ -363,6 +363,7 @@ Partial Public Class FileLogger
             Exit Sub
         End If
         OrdnerListe = ""
+        TreeViewOrdner.PathSeparator = IO.Path.DirectorySeparatorChar
         Datenbank.DBO("")
         Datenbank.Sql("Select Quelldateien.quelldatei_ordner")
         Datenbank.Sql("FROM Quelldateien")
@@ -374,13 +375,13 @@ Partial Public Class FileLogger
         Do While Datenbank.Ds.Read
             Ordner = Backslash(Datenbank.Ds("quelldatei_ordner"), False, False, False)
             OrdnerListe = ""
-            ' The path is split after each backslash, with the accumulated prefix written as
+            ' The path is split after each separator, with the accumulated prefix written as
             ' parent. "C:\A\B\" gives ("","C:\"), ("C:\","A\"), ("C:\A\","B\"). Text after the
-            ' last backslash is not written.
-            Do While InStr(Ordner, "\") <> 0
-                PrintLine(1, """" & OrdnerListe & """;""" & Ordner.Substring(0, InStr(Ordner, "\")) & """")
-                OrdnerListe = OrdnerListe & Ordner.Substring(0, InStr(Ordner, "\"))
-                Ordner = Ordner.Substring(InStr(Ordner, "\"))
+            ' last separator is not written.
+            Do While InStr(Ordner, IO.Path.DirectorySeparatorChar) <> 0
+                PrintLine(1, """" & OrdnerListe & """;""" & Ordner.Substring(0, InStr(Ordner, IO.Path.DirectorySeparatorChar)) & """")
+                OrdnerListe = OrdnerListe & Ordner.Substring(0, InStr(Ordner, IO.Path.DirectorySeparatorChar))
+                Ordner = Ordner.Substring(InStr(Ordner, IO.Path.DirectorySeparatorChar))
             Loop
         Loop
         ' FileClose with no argument closes every file opened with FileOpen, including number 1.

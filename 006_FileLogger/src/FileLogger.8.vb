@@ -45,8 +45,8 @@ Partial Public Class FileLogger
         Sql("Select *")
         Sql("FROM Ordner")
         ' Single quotes are doubled so that a path containing an apostrophe stays inside the SQL
-        ' string literal. Stored parent values end in a backslash, so one is appended to FullPath.
-        Sql("WHERE (((Ordner.parent)='" & Microsoft.VisualBasic.Strings.Replace(Knoten.FullPath, "'", "''") & "\'))")
+        ' string literal. Stored parent values end in a separator, so one is appended to FullPath.
+        Sql("WHERE (((Ordner.parent)='" & Microsoft.VisualBasic.Strings.Replace(Knoten.FullPath, "'", "''") & IO.Path.DirectorySeparatorChar & "'))")
         Sql("ORDER BY Ordner.ordner;")
 
         [DSO]("", True)
