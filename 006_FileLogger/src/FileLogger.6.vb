@@ -28,6 +28,8 @@ Partial Public Class FileLogger
 
             SynchrondateienEinlesen(1)
         End If
+        ' A new dialog for the next compare: Mono raises Shown, which starts the reading, only once per form.
+        StatusLesen.Dispose()
     End Sub
 
     Public Sub Synchronstart()
