@@ -1,0 +1,144 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports Database
+Imports Xunit
+
+' FileLogger (006) compares and synchronises two folders in an unattended run, as FLS and shortcut files start it:
+' FileLogger.exe /db:<mdb> /profil:<id> /autostart ... on folders and a project database each test makes.
+<Collection("Datenbank")>
+Public Class SyncTests
+
+    Const SmtpPort As Integer = 2598
+
+    Private ReadOnly Ordner As String = NeuerOrdner("sync")
+    Private ReadOnly Db As String = Path.Combine(Ordner, "Projekt.mdb")
+    Private ReadOnly Links As String = Path.Combine(Ordner, "Quelle mit Ä")
+    Private ReadOnly Rechts As String = Path.Combine(Ordner, "Ziel")
+
+    ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts.
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
+        Directory.CreateDirectory(Rechts)
+        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        For Each Profil In {"2, 'P2', '1.2', 1", "3, 'P3', '1.3', 2"}
+            Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, profil, profil_path, synchrontyp, parent_id, quellordner, zielordner, rekursiv) " &
+                                      "SELECT " & Profil & ", 1, '" & Links & "', '" & Rechts & "', -1", False, False))
+        Next
+        Datenbank.DBC()
+    End Sub
+
+    Private Sub Schreibe(Datei As String, Text As String, Optional Minuten As Integer = 0)
+        File.WriteAllText(Datei, Text)
+        File.SetLastWriteTime(Datei, Now.AddMinutes(Minuten))
+    End Sub
+
+    Private Function Lauf(Profil As Integer, Optional Weitere As String = "") As Integer
+        Return Starte("FileLogger.exe", "/db:" & Db & " /profil:" & Profil & " /autostart" & Weitere, 90)
+    End Function
+
+    ' F7, F11: the first run copies the new files both ways; in the second each status is done as the SQL decides it:
+    ' changed left -> right, changed right -> left, deleted left -> deleted right, deleted right -> deleted left.
+    <Fact>
+    Public Sub ZweiWegeSynchronisation()
+        Schreibe(Path.Combine(Links, "geändert links.txt"), "1")
+        Schreibe(Path.Combine(Links, "Unter ordner", "gelöscht links.txt"), "1")
+        Schreibe(Path.Combine(Rechts, "geändert rechts.txt"), "1")
+        Schreibe(Path.Combine(Rechts, "gelöscht rechts.txt"), "1")
+        Assert.Equal(0, Lauf(2))
+        Assert.Equal("1", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "gelöscht links.txt")))
+        Assert.Equal("1", File.ReadAllText(Path.Combine(Links, "gelöscht rechts.txt")))
+
+        Schreibe(Path.Combine(Links, "geändert links.txt"), "links neu", 2)
+        Schreibe(Path.Combine(Rechts, "geändert rechts.txt"), "rechts neu", 2)
+        File.Delete(Path.Combine(Links, "Unter ordner", "gelöscht links.txt"))
+        File.Delete(Path.Combine(Rechts, "gelöscht rechts.txt"))
+        Assert.Equal(0, Lauf(2))
+        Assert.Equal("links neu", File.ReadAllText(Path.Combine(Rechts, "geändert links.txt")))
+        Assert.Equal("rechts neu", File.ReadAllText(Path.Combine(Links, "geändert rechts.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "Unter ordner", "gelöscht links.txt")))
+        Assert.False(File.Exists(Path.Combine(Links, "gelöscht rechts.txt")))
+        Datenbank.DataSource = Db
+        Assert.Equal(2L, Datenbank.DSCount("Dateien"))
+        Datenbank.DBC()
+    End Sub
+
+    ' F8: the mirror copies new and changed sources and deletes what the target holds beyond the source.
+    <Fact>
+    Public Sub Spiegelung()
+        Schreibe(Path.Combine(Links, "Unter ordner", "neu.txt"), "neu")
+        Schreibe(Path.Combine(Links, "geändert.txt"), "links", 2)
+        Schreibe(Path.Combine(Rechts, "geändert.txt"), "alt")
+        Schreibe(Path.Combine(Rechts, "nur im Ziel.txt"), "weg")
+        Assert.Equal(0, Lauf(3))
+        Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
+        Assert.Equal("links", File.ReadAllText(Path.Combine(Rechts, "geändert.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
+    End Sub
+
+    ' F18: programs before and after run, the run synchronises, writes its log and mails it (zipped past
+    ' /logfilesize) to the SMTP server of /smtpserver, then ends.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitMail()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Dim Protokoll = Path.Combine(Ordner, "skripte.log")
+        For Each Skript In {"vorher", "nachher", "nachher2"}
+            File.WriteAllText(Path.Combine(Ordner, Skript & ".exe"), "#!/bin/sh" & vbLf & "echo " & Skript & " >> '" & Protokoll & "'" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(Ordner, Skript & ".exe") & """").WaitForExit()
+        Next
+        Dim Post = Path.Combine(Ordner, "smtp.txt")
+        Dim Info As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:" & SmtpPort)
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Dim Text As New System.Text.StringBuilder
+        Using Smtp = Process.Start(Info)
+            AddHandler Smtp.OutputDataReceived, Sub(s, e)
+                                                    SyncLock Text
+                                                        Text.AppendLine(e.Data)
+                                                    End SyncLock
+                                                End Sub
+            Smtp.BeginOutputReadLine()
+            Try
+                WarteAufPort(SmtpPort)
+                Assert.Equal(0, Lauf(2, " /urlvorher:" & Path.Combine(Ordner, "vorher.exe") & " /urlvorherwait:1 /url:" & Path.Combine(Ordner, "nachher.exe") &
+                                        " /urlwait:1 /url2:" & Path.Combine(Ordner, "nachher2.exe") & " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort &
+                                        " /sendlogfile /logfilesize:1"))
+                Dim Ende = Now.AddSeconds(10)
+                While Not Fertig(Text) AndAlso Now < Ende
+                    Threading.Thread.Sleep(100)
+                End While
+            Finally
+                Smtp.Kill()
+            End Try
+        End Using
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts, "a.txt")))
+        Assert.Equal({"vorher", "nachher", "nachher2"}, File.ReadAllLines(Protokoll))
+        Dim Mail As String
+        SyncLock Text
+            Mail = Text.ToString()
+        End SyncLock
+        Assert.Contains("Subject: FileLogger: P2", Mail)
+        Assert.Contains("filename=logfile.zip", Mail)
+    End Sub
+
+    Private Shared Function Fertig(Text As System.Text.StringBuilder) As Boolean
+        SyncLock Text
+            Return Text.ToString().Contains("END MESSAGE")
+        End SyncLock
+    End Function
+
+    Private Shared Sub WarteAufPort(Port As Integer)
+        Dim Ende = Now.AddSeconds(10)
+        Do
+            Try
+                Using C As New TcpClient("127.0.0.1", Port)
+                    Return
+                End Using
+            Catch ex As SocketException
+                If Now > Ende Then Throw
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Sub
+End Class
