@@ -102,7 +102,7 @@ Partial Public Class FileLogger
 
         ' The extra checkbox is the "shut down afterwards" option. It is unchecked by default.
         Ergebnis = Meldung.Msg("Ordner: " & Zielpfad & "##wiederherstellen nach: " & Quellpfad & "####" _
-                           & "Möchten Sie wirklich alle Dateien wiederherstellen?", Meldung.Stil.Warnung, Meldung.Buttons.OK, Meldung.ButtonDefault.Button1, _
+                           & "Möchten Sie wirklich alle Dateien wiederherstellen?", Meldung.Stil.Warnung, Meldung.Buttons.JaNein, Meldung.ButtonDefault.Button1, _
                            "Die Wiederherstellung überschreibt Dateien unwiderruflich", "", True, "nach der Wiederherstellung Rechner ausschalten", False)
         If Ergebnis = Meldung.Ergebnis.Ja Then
             If Not System.IO.Directory.Exists(Zielpfad) Then
