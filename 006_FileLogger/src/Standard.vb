@@ -452,8 +452,8 @@ Module Standard
 
             ' cmdDriveNeu must be non-empty whenever cmdGenerationen > 1, because its first
             ' character names the list file, e.g. Generationen_5_E.log for profile 5 on drive E.
-            If File.Exists(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & cmdDriveNeu.Substring(0, 1) & ".log") Then    'alte lesen und erhalten
-                FileOpen(2, AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & cmdDriveNeu.Substring(0, 1) & ".log", OpenMode.Input)   'Datei öffnen
+            If File.Exists(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & Laufwerksbuchstabe(cmdDriveNeu) & ".log") Then    'alte lesen und erhalten
+                FileOpen(2, AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & Laufwerksbuchstabe(cmdDriveNeu) & ".log", OpenMode.Input)   'Datei öffnen
 
                 Do While Not EOF(2)
 
@@ -487,11 +487,11 @@ Module Standard
             End If
 
 
-            If File.Exists(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & cmdDriveNeu.Substring(0, 1) & ".log") Then 'Generationen.log löschen
-                Kill(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & cmdDriveNeu.Substring(0, 1) & ".log")
+            If File.Exists(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & Laufwerksbuchstabe(cmdDriveNeu) & ".log") Then 'Generationen.log löschen
+                Kill(AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & Laufwerksbuchstabe(cmdDriveNeu) & ".log")
             End If
 
-            Rename(AppData & "Logfiles\" & "Generationen.tmp", AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & cmdDriveNeu.Substring(0, 1) & ".log")
+            Rename(AppData & "Logfiles\" & "Generationen.tmp", AppData & "Logfiles\" & "Generationen_" & cmdProfil & "_" & Laufwerksbuchstabe(cmdDriveNeu) & ".log")
 
             ' The list in the target drive root is only kept when generations are not renamed.
             ' With renaming it is deleted, because its entries would no longer match the
