@@ -77,6 +77,23 @@ Public Class SyncTests
         Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
     End Sub
 
+    ' F8, F13: a mirror with generations writes each run into the next generation folder beside the target
+    ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu.
+    <Fact>
+    Public Sub SpiegelungMitGenerationen()
+        For Each Fassung In {"v1", "v2"}
+            Schreibe(Path.Combine(Links, "a.txt"), Fassung, If(Fassung = "v2", 2, 0))
+            Assert.Equal(0, Lauf(3, " /generation:3 /generationsuffix:Gen"))
+        Next
+        Assert.Equal("v1", File.ReadAllText(Path.Combine(Rechts & "Gen 1", "a.txt")))
+        Assert.Equal("v2", File.ReadAllText(Path.Combine(Rechts & "Gen 2", "a.txt")))
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DSO("SELECT zielordner_original FROM profile WHERE profil_id = 3", False))
+        Assert.True(Datenbank.Ds.Read())
+        Assert.Equal(Rechts, Datenbank.Ds(0))
+        Datenbank.DBC()
+    End Sub
+
     ' F18: programs before and after run, the run synchronises, writes its log and mails it (zipped past
     ' /logfilesize) to the SMTP server of /smtpserver, then ends.
     <Fact>
