@@ -89,7 +89,8 @@ Public Class DatabaseTests
         Assert.Equal(1L, Datenbank.DSCount("Quelldateien"))
         Assert.Equal(New Date(2020, 12, 24, 13, 14, 15), Wert("SELECT quelldatei_datum, * FROM Quelldateien WHERE profil_id = 2"))
         Assert.Equal(4096L, Datenbank.Ds("quelldatei_länge"))
-        Assert.Equal(False, Datenbank.Ds("aktualisiert"))
+        ' The template's default: a source read in stays marked until StatusLesen.7.vb matches it.
+        Assert.Equal(True, Datenbank.Ds("aktualisiert"))
     End Sub
 
     <Fact>
