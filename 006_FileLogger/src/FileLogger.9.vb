@@ -47,7 +47,7 @@ Partial Public Class FileLogger
                 Else
                     ' Anything that is not an .exe, a folder, .filelogger or .htm is handed to
                     ' flb.exe.
-                    Shell("flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
+                    Shell(Arbeitsverzeichnis & "flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
                 End If
             Next
 
@@ -138,7 +138,7 @@ Partial Public Class FileLogger
                 ElseIf LCase(Path.GetExtension(URL)) = ".htm" Then
                     Autostart(URL)
                 Else
-                    Shell("flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
+                    Shell(Arbeitsverzeichnis & "flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
                 End If
             Next
             If cmdURL2Wait > 0 Then
@@ -159,7 +159,7 @@ Partial Public Class FileLogger
                 ElseIf LCase(Path.GetExtension(URL)) = ".htm" Then
                     Autostart(URL)
                 Else
-                    Shell("flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
+                    Shell(Arbeitsverzeichnis & "flb.exe " & URL, AppWinStyle.MinimizedNoFocus)
                 End If
             Next
         End If
