@@ -94,54 +94,61 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
-    ' F18: programs before and after run, the run synchronises, writes its log and mails it (zipped past
-    ' /logfilesize) to the SMTP server of /smtpserver, then ends.
+    ' F18: a program before and a URL after run (the URL through flb.exe), the run synchronises, writes its log and
+    ' mails it (zipped past /logfilesize) to the SMTP server of /smtpserver, then ends.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitMail()
         Schreibe(Path.Combine(Links, "a.txt"), "a")
-        Dim Protokoll = Path.Combine(Ordner, "skripte.log")
-        For Each Skript In {"vorher", "nachher", "nachher2"}
-            File.WriteAllText(Path.Combine(Ordner, Skript & ".exe"), "#!/bin/sh" & vbLf & "echo " & Skript & " >> '" & Protokoll & "'" & vbLf)
-            Process.Start("chmod", "+x """ & Path.Combine(Ordner, Skript & ".exe") & """").WaitForExit()
-        Next
-        Dim Post = Path.Combine(Ordner, "smtp.txt")
-        Dim Info As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:" & SmtpPort)
-        Info.UseShellExecute = False
-        Info.RedirectStandardOutput = True
-        Dim Text As New System.Text.StringBuilder
-        Using Smtp = Process.Start(Info)
-            AddHandler Smtp.OutputDataReceived, Sub(s, e)
-                                                    SyncLock Text
-                                                        Text.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            Smtp.BeginOutputReadLine()
+        Dim Vorher = Path.Combine(Ordner, "vorher.exe")
+        File.WriteAllText(Vorher, "#!/bin/sh" & vbLf & "touch '" & Vorher & ".lief'" & vbLf)
+        Process.Start("chmod", "+x """ & Vorher & """").WaitForExit()
+        Dim Web As New System.Text.StringBuilder, Post As New System.Text.StringBuilder
+        Using Http = Server("-m http.server 2597 --bind 127.0.0.1", Web), Smtp = Server("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, Post)
             Try
+                WarteAufPort(2597)
                 WarteAufPort(SmtpPort)
-                Assert.Equal(0, Lauf(2, " /urlvorher:" & Path.Combine(Ordner, "vorher.exe") & " /urlvorherwait:1 /url:" & Path.Combine(Ordner, "nachher.exe") &
-                                        " /urlwait:1 /url2:" & Path.Combine(Ordner, "nachher2.exe") & " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort &
-                                        " /sendlogfile /logfilesize:1"))
+                Assert.Equal(0, Lauf(2, " /urlvorher:" & Vorher & " /urlvorherwait:1 /url:http://127.0.0.1:2597/nachher /urlwait:1" &
+                                        " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:1"))
                 Dim Ende = Now.AddSeconds(10)
-                While Not Fertig(Text) AndAlso Now < Ende
+                While Not (Text(Post).Contains("END MESSAGE") AndAlso Text(Web).Contains("GET /nachher")) AndAlso Now < Ende
                     Threading.Thread.Sleep(100)
                 End While
             Finally
-                Smtp.Kill()
+                For Each P In {Http, Smtp}
+                    If Not P.HasExited Then P.Kill()
+                Next
             End Try
         End Using
         Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts, "a.txt")))
-        Assert.Equal({"vorher", "nachher", "nachher2"}, File.ReadAllLines(Protokoll))
-        Dim Mail As String
-        SyncLock Text
-            Mail = Text.ToString()
-        End SyncLock
-        Assert.Contains("Subject: FileLogger: P2", Mail)
-        Assert.Contains("filename=logfile.zip", Mail)
+        Assert.True(File.Exists(Vorher & ".lief"))
+        Assert.Contains("GET /nachher", Text(Web))
+        Assert.Contains("Subject: FileLogger: P2", Text(Post))
+        Assert.Contains("filename=logfile.zip", Text(Post))
     End Sub
 
-    Private Shared Function Fertig(Text As System.Text.StringBuilder) As Boolean
-        SyncLock Text
-            Return Text.ToString().Contains("END MESSAGE")
+    ' A local server (python3 with its module) whose output is kept.
+    Private Shared Function Server(Argumente As String, Ausgabe As System.Text.StringBuilder) As Process
+        Dim Info As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u " & Argumente)
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Info.RedirectStandardError = True
+        Info.WorkingDirectory = Path.GetTempPath()
+        Dim P = Process.Start(Info)
+        Dim Anhängen As DataReceivedEventHandler = Sub(s, e)
+                                                       SyncLock Ausgabe
+                                                           Ausgabe.AppendLine(e.Data)
+                                                       End SyncLock
+                                                   End Sub
+        AddHandler P.OutputDataReceived, Anhängen
+        AddHandler P.ErrorDataReceived, Anhängen
+        P.BeginOutputReadLine()
+        P.BeginErrorReadLine()
+        Return P
+    End Function
+
+    Private Shared Function Text(Ausgabe As System.Text.StringBuilder) As String
+        SyncLock Ausgabe
+            Return Ausgabe.ToString()
         End SyncLock
     End Function
 
