@@ -89,7 +89,8 @@ Public Class DatabaseTests
         Assert.Equal(1L, Datenbank.DSCount("Quelldateien"))
         Assert.Equal(New Date(2020, 12, 24, 13, 14, 15), Wert("SELECT quelldatei_datum, * FROM Quelldateien WHERE profil_id = 2"))
         Assert.Equal(4096L, Datenbank.Ds("quelldatei_länge"))
-        Assert.Equal(False, Datenbank.Ds("aktualisiert"))
+        ' Imported rows start unmatched (aktualisiert True): StatusLesen.7.vb:97-102 deletes the rows the join left True.
+        Assert.Equal(True, Datenbank.Ds("aktualisiert"))
     End Sub
 
     <Fact>
@@ -160,6 +161,21 @@ Public Class DatabaseTests
         Assert.False(File.Exists(Db & ".tmp"))
         Assert.Equal(1L, Datenbank.DSCount("Quelldateien", "quelldatei_name = 'äpfel.jpg'"))
         Ausfuehren("DELETE * FROM Quelldateien")
+    End Sub
+
+    <Fact>
+    Public Sub DbkKomprimiertDieProjektdatenbank()
+        ' FileLogger.4.vb:108 starts "dbk.exe <database>"; rows deleted before leave free pages behind.
+        Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT 1, '" & New String("x"c, 4000) & "' FROM Quelldateien")
+        For I = 1 To 6
+            Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT profil_id, quelldatei_name FROM Dateien")
+        Next
+        Ausfuehren("DELETE * FROM Dateien")
+        Datenbank.DBC()
+        Dim Vorher = New FileInfo(Db).Length
+        Assert.Equal(0, Starte("dbk.exe", Db))
+        Assert.True(New FileInfo(Db).Length < Vorher)
+        Assert.Equal(1L, Datenbank.DSCount("Quelldateien", "quelldatei_name = 'äpfel.jpg'"))
     End Sub
 
 End Class

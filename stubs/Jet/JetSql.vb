@@ -29,8 +29,6 @@ Namespace OleDb
 
     Friend Module JetSql
 
-        Private Zaehler As Integer
-
         Friend Function Zerlege(Sql As String) As List(Of Tok)
             Dim T As New List(Of Tok)
             Dim I = 0
@@ -190,7 +188,6 @@ Namespace OleDb
             Friend Verbindung As OleDbConnection
             Friend Db As SqliteConnection
             Friend Parameter As OleDbParameterCollection
-            Friend Angehaengt As New List(Of String)
             Friend Textdateien As New List(Of String)
 
             Friend Function Ausfuehren(Sql As String) As Integer
@@ -202,8 +199,13 @@ Namespace OleDb
             Friend Function Befehl(Sql As String) As SqliteCommand
                 Dim Cmd As New SqliteCommand(Sql, Db)
                 If Parameter IsNot Nothing Then
+                    ' Jet binds by position: ? in order; @name placeholders carry the names they were added with.
                     For Each P In Parameter.Liste
-                        If Sql.IndexOf(P.ParameterName, StringComparison.OrdinalIgnoreCase) >= 0 Then Cmd.Parameters.AddWithValue(P.ParameterName, P.Value)
+                        If Zerlege(Sql).Any(Function(x) x.Text = "?") Then
+                            Cmd.Parameters.Add(New SqliteParameter With {.Value = P.Value})
+                        ElseIf Sql.IndexOf(P.ParameterName, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                            Cmd.Parameters.AddWithValue(P.ParameterName, P.Value)
+                        End If
                     Next
                 End If
                 Return Cmd
@@ -217,22 +219,31 @@ Namespace OleDb
                 Return Liste
             End Function
 
+            ' Attached files stay attached until the connection closes (DETACH fails while a reader is open).
             Friend Function Anhaengen(Datei As String) As String
-                Dim Name = "jetdb" & Angehaengt.Count
+                Datei = JetDatei.Pfad(Datei)
+                Dim Name As String = Nothing
+                If Verbindung.Angehaengt.TryGetValue(Datei, Name) Then Return Name
+                Name = "jetdb" & Verbindung.Angehaengt.Count
                 Using Cmd As New SqliteCommand("ATTACH DATABASE @datei AS " & Name, Db)
-                    Cmd.Parameters.AddWithValue("@datei", JetDatei.Pfad(Datei))
+                    Cmd.Parameters.AddWithValue("@datei", Datei)
                     Cmd.ExecuteNonQuery()
                 End Using
-                Angehaengt.Add(Name)
+                Verbindung.Angehaengt.Add(Datei, Name)
                 Return Name
             End Function
 
+            ' A temp table that can't go yet (a reader is open) goes with the connection.
             Friend Sub Aufraeumen()
                 For Each Name In Textdateien
-                    Ausfuehren("DROP TABLE temp." & Name)
-                Next
-                For Each Name In Angehaengt
-                    Ausfuehren("DETACH DATABASE " & Name)
+                    Try
+                        ' No busy wait: a table locked by an open reader fails at once.
+                        Using Cmd = Befehl("DROP TABLE temp." & Name)
+                            Cmd.CommandTimeout = 0
+                            Cmd.ExecuteNonQuery()
+                        End Using
+                    Catch ex As SqliteException
+                    End Try
                 Next
             End Sub
         End Class
@@ -327,6 +338,7 @@ Namespace OleDb
                     Next
                 End Using
             End Using
+            If Namen.Count = 0 Then Throw New InvalidOperationException("Die INSERT INTO-Anweisung enthält keinen Feldnamen der Tabelle " & T(2).Name & ".")
             Dim Liste = String.Join(",", Namen.Select(Function(n) "[" & n & "]"))
             Return L.Ausfuehren("INSERT INTO " & Text(T.Take(Nach).Skip(2)) & " (" & Liste & ") SELECT " & Liste & " FROM (" & Auswahl & ")")
         End Function
