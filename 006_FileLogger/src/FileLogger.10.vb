@@ -295,7 +295,7 @@ Partial Public Class FileLogger
     Public Sub VerknüpfungBearbeiten()
         ' No handler here, so a missing fll.exe throws to the caller, unlike the Shell call in the
         ' homepage handler.
-        Shell("fll.exe ", AppWinStyle.NormalFocus)
+        Shell(Arbeitsverzeichnis & "fll.exe ", AppWinStyle.NormalFocus)
     End Sub
 
     Public Sub StarteProfil(ByVal Verknüpfung As String)

@@ -105,7 +105,7 @@ Partial Public Class FileLogger
         On Error Resume Next
         Directory.Delete(AppData & "Temp", True)
         ' Shell is called with Wait set to False, so closing does not wait for dbk.exe to finish.
-        If Datenbank.PrüfeDatenbankoptimierung(True) Then Shell("dbk.exe " & Datenbank.DataSource, AppWinStyle.NormalFocus, False, -1)
+        If Datenbank.PrüfeDatenbankoptimierung(True) Then Shell(Arbeitsverzeichnis & "dbk.exe " & Datenbank.DataSource, AppWinStyle.NormalFocus, False, -1)
     End Sub
 
 

@@ -374,7 +374,7 @@ Weiter:
             par &= " /profil:" & TreeViewProfile.SelectedNode.Tag
             par &= " /profilname:" & TreeViewProfile.SelectedNode.Text
 
-            Shell("fll.exe " & par, AppWinStyle.NormalFocus)
+            Shell(Arbeitsverzeichnis & "fll.exe " & par, AppWinStyle.NormalFocus)
 
         End If
     End Sub
