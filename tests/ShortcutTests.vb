@@ -87,6 +87,13 @@ Public Class ShortcutTests
             Smtp.WaitForExit()
             Assert.Contains("erfolgreich eine Test-E-Mail an an@example.org", Meldungen.Single())
             Assert.Contains("Subject: FileLogger-Testmail", Ausgabe.ToString)
+            ' Without an SMTP account the mail goes to the mail client (MapiMail).
+            Dim Vorher = Now.AddSeconds(-1)
+            CType(Element(F, "smptmail"), CheckBox).Checked = False
+            Aufruf(F, "LinkLabel2_LinkClicked", Nothing, Nothing)
+            Dim Eml = New DirectoryInfo(Path.Combine(Path.GetTempPath(), "SendFileTo")).GetFiles("*.eml").Where(Function(d) d.LastWriteTime >= Vorher).Single()
+            Assert.Contains("To: an@example.org", File.ReadAllText(Eml.FullName))
+            Assert.Contains("gerade eine Test-E-Mail an an@example.org", Meldungen(1))
         End Using
     End Sub
 
