@@ -150,6 +150,20 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
+    Public Sub S3_NaechsterTagNachWochentagen()
+        Dim Tage = {"Montag", "Dienstag", "Mittwoch", "Donnerstag", "Freitag", "Samstag", "Sonntag"}
+        Dim Heute = Weekday(Now, FirstDayOfWeek.Monday) - 1
+        Using F = Tray()
+            F.SplitteKommandos("/timer:07_30" & String.Concat(Tage.Select(Function(t, i) " /timer" & LCase(Left(t, 2)) & ":" & (i = Heute))), "Nur")
+            Assert.Equal("heute", F.HoleNächstenSynchrontag())
+            ' After today's run the same day comes again only next week.
+            Assert.Equal("nächste Woche " & Tage(Heute), F.HoleNächstenSynchrontag(True))
+            F.SplitteKommandos("/timer:07_30" & String.Concat(Tage.Select(Function(t, i) " /timer" & LCase(Left(t, 2)) & ":" & (i = (Heute + 1) Mod 7))), "Morgen")
+            Assert.Equal("morgen", F.HoleNächstenSynchrontag())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub S4_LaufwerkErscheint()
         Dim Mount = NeuerOrdner("laufwerk")
         Directory.CreateDirectory(Path.Combine(Mount, "E"))
