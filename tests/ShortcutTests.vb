@@ -87,6 +87,13 @@ Public Class ShortcutTests
             Smtp.WaitForExit()
             Assert.Contains("erfolgreich eine Test-E-Mail an an@example.org", Meldungen.Single())
             Assert.Contains("Subject: FileLogger-Testmail", Ausgabe.ToString)
+            ' Without an SMTP account the mail goes to the mail client (MapiMail).
+            Dim Vorher = Now.AddSeconds(-1)
+            CType(Element(F, "smptmail"), CheckBox).Checked = False
+            Aufruf(F, "LinkLabel2_LinkClicked", Nothing, Nothing)
+            Dim Eml = New DirectoryInfo(Path.Combine(Path.GetTempPath(), "SendFileTo")).GetFiles("*.eml").Where(Function(d) d.LastWriteTime >= Vorher).Single()
+            Assert.Contains("To: an@example.org", File.ReadAllText(Eml.FullName))
+            Assert.Contains("gerade eine Test-E-Mail an an@example.org", Meldungen(1))
         End Using
     End Sub
 
@@ -139,6 +146,20 @@ Public Class ShortcutTests
             Assert.Equal("", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Nie", "", F.ProgrammIni)))
             ' The start itself is FileLogger.exe beside FLS.exe, which the test host has not.
             Assert.Single(Meldungen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub S3_NaechsterTagNachWochentagen()
+        Dim Tage = {"Montag", "Dienstag", "Mittwoch", "Donnerstag", "Freitag", "Samstag", "Sonntag"}
+        Dim Heute = Weekday(Now, FirstDayOfWeek.Monday) - 1
+        Using F = Tray()
+            F.SplitteKommandos("/timer:07_30" & String.Concat(Tage.Select(Function(t, i) " /timer" & LCase(Left(t, 2)) & ":" & (i = Heute))), "Nur")
+            Assert.Equal("heute", F.HoleNächstenSynchrontag())
+            ' After today's run the same day comes again only next week.
+            Assert.Equal("nächste Woche " & Tage(Heute), F.HoleNächstenSynchrontag(True))
+            F.SplitteKommandos("/timer:07_30" & String.Concat(Tage.Select(Function(t, i) " /timer" & LCase(Left(t, 2)) & ":" & (i = (Heute + 1) Mod 7))), "Morgen")
+            Assert.Equal("morgen", F.HoleNächstenSynchrontag())
         End Using
     End Sub
 
