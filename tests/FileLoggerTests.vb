@@ -54,30 +54,69 @@ Public Class FileLoggerTests
         FL.Datenbank.DBC()
     End Function
 
-    <Fact>
-    Public Sub F1_ErsterStartLegtProjektAusDerVorlageAn()
-        ' Started from the install folder with a fresh home: the project database is made and named in the ini.
-        Dim Heim = NeuerOrdner("heim")
+    ' Starts FileLogger.exe from the install folder with its own home; Bis decides when the run is far enough.
+    Private Function StarteFileLogger(Heim As String) As Process
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """")
         Info.WorkingDirectory = InstallOrdner
         Info.UseShellExecute = False
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("HOME") = Heim
         Info.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
-        Dim Ini = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
+        Return Process.Start(Info)
+    End Function
+
+    Private Function Warte(P As Process, Bis As Func(Of Boolean)) As Boolean
+        Dim Ende = Now.AddSeconds(60)
+        Do Until Bis() OrElse Now > Ende OrElse P.HasExited
+            Threading.Thread.Sleep(250)
+        Loop
+        Return Bis()
+    End Function
+
+    Private Function Xdotool(Argumente As String) As String
+        Dim Info As New ProcessStartInfo("xdotool", Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using X = Process.Start(Info)
+            Xdotool = X.StandardOutput.ReadToEnd()
+            X.WaitForExit()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub F1_ErsterStartLegtProjektAusDerVorlageAn()
+        ' Started from the install folder with a fresh home: the project database is made and named in the ini.
+        Dim Heim = NeuerOrdner("heim")
+        Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
         Dim Projekt = Path.Combine(Heim, ".config", "FileLogger", "profile", "FileLogger.mdb")
-        Using P = Process.Start(Info)
+        Using P = StarteFileLogger(Heim)
             Try
-                Dim Ende = Now.AddSeconds(60)
-                Do Until (File.Exists(Ini) AndAlso Ini_Lese(Ini, "Projektdatenbank") <> "") OrElse Now > Ende OrElse P.HasExited
-                    Threading.Thread.Sleep(250)
-                Loop
+                Warte(P, Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "Projektdatenbank") <> "")
             Finally
                 If Not P.HasExited Then P.Kill()
             End Try
         End Using
-        Assert.Equal(Path.GetFullPath(Projekt), Path.GetFullPath(Ini_Lese(Ini, "Projektdatenbank").Replace("\", "/")))
+        Assert.Equal(Path.GetFullPath(Projekt), Path.GetFullPath(Ini_Lese(IniDatei, "Projektdatenbank").Replace("\", "/")))
         Assert.True(FL.Datenbank.CheckDatenbank(Projekt))
+    End Sub
+
+    <Fact>
+    Public Sub F25_BeendenSpeichertDasLayout()
+        Dim Heim = NeuerOrdner("heim")
+        Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
+        Using P = StarteFileLogger(Heim)
+            Try
+                ' The first start asks once how often to look for updates (OK); then Alt+F4 (Datei > Beenden).
+                Assert.True(Warte(P, Function() Xdotool("search --name ""LiveUpdate""") <> ""))
+                Xdotool("search --name ""LiveUpdate"" windowactivate --sync key Return")
+                Assert.True(Warte(P, Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "NewsVersion") <> ""))
+                Xdotool("search --name ""FileLogger - Projekt"" windowactivate --sync key alt+F4")
+                Assert.True(P.WaitForExit(30000))
+            Finally
+                If Not P.HasExited Then P.Kill()
+            End Try
+        End Using
+        Assert.NotEqual("", Ini.IniLese("FileLogger - Projekt: FileLogger", "TabProfile.Width", "", IniDatei))
+        Assert.NotEqual("", Ini.IniLese("FileLogger - Projekt: FileLogger", "Listview.Columns(5).Width", "", IniDatei))
+        Assert.Equal(Ini_Lese(IniDatei, "Projektdatenbank"), Ini.IniLese("Standard", "LetzteProjekte", "", IniDatei).Trim(""""c))
     End Sub
 
     Private Function Ini_Lese(Datei As String, Schluessel As String) As String
