@@ -5,7 +5,6 @@ Imports Xunit
 
 ' FtpLoader (004) and FileLogger's FTP profiles (006) against a private sshd (127.0.0.1:2222) or pyftpdlib
 ' (127.0.0.1:2121) that each test starts and stops. The project databases are written through Database.Datenbank.
-<Collection("Datenbank")>
 Public Class FtpTests
 
     Const Port As Integer = 2222
