@@ -58,7 +58,10 @@ Public Class MyRuntimes
         ' is how many are still running afterwards.
         Dim Resultat As Long = 0
         For Each p In Process.GetProcesses
-            If LCase(p.ProcessName) = LCase(ProcessName) Then
+            ' A process that ends while the list is read has no name any more and is passed over.
+            Dim Name As String = ""
+            Try : Name = p.ProcessName : Catch ex As InvalidOperationException : End Try
+            If LCase(Name) = LCase(ProcessName) Then
                 Resultat += 1
                 ' If killing or activating fails, the error is ignored and the process stays
                 ' counted.
