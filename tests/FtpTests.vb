@@ -255,10 +255,11 @@ Public Class FtpTests
         Sub New(Ordner As String)
             Prozess = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2121 -w -d " & Ordner & " -u fl -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
             Warte(2121)
+            If Prozess.HasExited Then Throw New InvalidOperationException("pyftpdlib did not start (port 2121 in use?)")
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Prozess.Kill()
+            If Not Prozess.HasExited Then Prozess.Kill()
             Prozess.WaitForExit()
             Prozess.Dispose()
         End Sub
@@ -284,10 +285,11 @@ Public Class FtpTests
                 "AllowUsers " & Benutzer, "ForceCommand internal-sftp -d " & Ordner, "Subsystem sftp internal-sftp", ""))
             Prozess = Process.Start(New ProcessStartInfo("/usr/sbin/sshd", "-D -e -f " & Path.Combine(Konfig, "sshd_config")) With {.UseShellExecute = False})
             Warte(Port)
+            If Prozess.HasExited Then Throw New InvalidOperationException("sshd did not start (port " & Port & " in use?)")
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Prozess.Kill()
+            If Not Prozess.HasExited Then Prozess.Kill()
             Prozess.WaitForExit()
             Prozess.Dispose()
         End Sub
