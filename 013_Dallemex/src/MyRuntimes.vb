@@ -57,11 +57,8 @@ Public Class MyRuntimes
         ' Counts the processes whose name matches, ignoring case, minus those killed. The result
         ' is how many are still running afterwards.
         Dim Resultat As Long = 0
-        For Each p In Process.GetProcesses
-            ' A process that ends while the list is read has no name any more and is passed over.
-            Dim Name As String = ""
-            Try : Name = p.ProcessName : Catch ex As InvalidOperationException : End Try
-            If LCase(Name) = LCase(ProcessName) Then
+        For Each p In Process.GetProcessesByName(ProcessName)
+            If LCase(p.ProcessName) = LCase(ProcessName) Then
                 Resultat += 1
                 ' If killing or activating fails, the error is ignored and the process stays
                 ' counted.
