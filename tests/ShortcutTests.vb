@@ -188,6 +188,7 @@ Public Class ShortcutTests
 
     <Fact>
     Public Sub S5_EndetMitFlsdown()
+        BeendeTrayProgramme()
         Using P = Starte("FLS.exe", "")
             Threading.Thread.Sleep(4000)
             Assert.False(P.HasExited)

@@ -34,4 +34,15 @@ Public Module Umgebung
             Return P.ExitCode
         End Using
     End Function
+
+    ' Each FileLogger start also starts the tray program (under Mono it can't see one already running by name):
+    ' ends the tray programs of the install folder, so that a test of FLS meets only its own.
+    Public Sub BeendeTrayProgramme()
+        For Each Id In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(n) n.All(AddressOf Char.IsDigit))
+            Try
+                If File.ReadAllText("/proc/" & Id & "/cmdline").ToLower.Contains(Path.Combine(InstallOrdner, "fls.exe").ToLower) Then Process.GetProcessById(CInt(Id)).Kill()
+            Catch ex As Exception
+            End Try
+        Next
+    End Sub
 End Module
