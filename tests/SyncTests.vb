@@ -1,0 +1,168 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports Database
+Imports Xunit
+
+' FileLogger (006) compares and synchronises two folders in an unattended run, as FLS and shortcut files start it:
+' FileLogger.exe /db:<mdb> /profil:<id> /autostart ... on folders and a project database each test makes.
+<Collection("Datenbank")>
+Public Class SyncTests
+
+    Const SmtpPort As Integer = 2598
+
+    Private ReadOnly Ordner As String = NeuerOrdner("sync")
+    Private ReadOnly Db As String = Path.Combine(Ordner, "Projekt.mdb")
+    Private ReadOnly Links As String = Path.Combine(Ordner, "Quelle mit Ä")
+    Private ReadOnly Rechts As String = Path.Combine(Ordner, "Ziel")
+
+    ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts.
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
+        Directory.CreateDirectory(Rechts)
+        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        For Each Profil In {"2, 'P2', '1.2', 1", "3, 'P3', '1.3', 2"}
+            Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, profil, profil_path, synchrontyp, parent_id, quellordner, zielordner, rekursiv) " &
+                                      "SELECT " & Profil & ", 1, '" & Links & "', '" & Rechts & "', -1", False, False))
+        Next
+        Datenbank.DBC()
+    End Sub
+
+    Private Sub Schreibe(Datei As String, Text As String, Optional Minuten As Integer = 0)
+        File.WriteAllText(Datei, Text)
+        File.SetLastWriteTime(Datei, Now.AddMinutes(Minuten))
+    End Sub
+
+    Private Function Lauf(Profil As Integer, Optional Weitere As String = "") As Integer
+        Return Starte("FileLogger.exe", "/db:" & Db & " /profil:" & Profil & " /autostart" & Weitere, 90)
+    End Function
+
+    ' F7, F11: the first run copies the new files both ways; in the second each status is done as the SQL decides it:
+    ' changed left -> right, changed right -> left, deleted left -> deleted right, deleted right -> deleted left.
+    <Fact>
+    Public Sub ZweiWegeSynchronisation()
+        Schreibe(Path.Combine(Links, "geändert links.txt"), "1")
+        Schreibe(Path.Combine(Links, "Unter ordner", "gelöscht links.txt"), "1")
+        Schreibe(Path.Combine(Rechts, "geändert rechts.txt"), "1")
+        Schreibe(Path.Combine(Rechts, "gelöscht rechts.txt"), "1")
+        Assert.Equal(0, Lauf(2))
+        Assert.Equal("1", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "gelöscht links.txt")))
+        Assert.Equal("1", File.ReadAllText(Path.Combine(Links, "gelöscht rechts.txt")))
+
+        Schreibe(Path.Combine(Links, "geändert links.txt"), "links neu", 2)
+        Schreibe(Path.Combine(Rechts, "geändert rechts.txt"), "rechts neu", 2)
+        File.Delete(Path.Combine(Links, "Unter ordner", "gelöscht links.txt"))
+        File.Delete(Path.Combine(Rechts, "gelöscht rechts.txt"))
+        Assert.Equal(0, Lauf(2))
+        Assert.Equal("links neu", File.ReadAllText(Path.Combine(Rechts, "geändert links.txt")))
+        Assert.Equal("rechts neu", File.ReadAllText(Path.Combine(Links, "geändert rechts.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "Unter ordner", "gelöscht links.txt")))
+        Assert.False(File.Exists(Path.Combine(Links, "gelöscht rechts.txt")))
+        Datenbank.DataSource = Db
+        Assert.Equal(2L, Datenbank.DSCount("Dateien"))
+        Datenbank.DBC()
+    End Sub
+
+    ' F8: the mirror copies new and changed sources and deletes what the target holds beyond the source.
+    <Fact>
+    Public Sub Spiegelung()
+        Schreibe(Path.Combine(Links, "Unter ordner", "neu.txt"), "neu")
+        Schreibe(Path.Combine(Links, "geändert.txt"), "links", 2)
+        Schreibe(Path.Combine(Rechts, "geändert.txt"), "alt")
+        Schreibe(Path.Combine(Rechts, "nur im Ziel.txt"), "weg")
+        Assert.Equal(0, Lauf(3))
+        Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
+        Assert.Equal("links", File.ReadAllText(Path.Combine(Rechts, "geändert.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
+    End Sub
+
+    ' F8, F13: a mirror with generations writes each run into the next generation folder beside the target
+    ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu.
+    <Fact>
+    Public Sub SpiegelungMitGenerationen()
+        For Each Fassung In {"v1", "v2"}
+            Schreibe(Path.Combine(Links, "a.txt"), Fassung, If(Fassung = "v2", 2, 0))
+            Assert.Equal(0, Lauf(3, " /generation:3 /generationsuffix:Gen"))
+        Next
+        Assert.Equal("v1", File.ReadAllText(Path.Combine(Rechts & "Gen 1", "a.txt")))
+        Assert.Equal("v2", File.ReadAllText(Path.Combine(Rechts & "Gen 2", "a.txt")))
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DSO("SELECT zielordner_original FROM profile WHERE profil_id = 3", False))
+        Assert.True(Datenbank.Ds.Read())
+        Assert.Equal(Rechts, Datenbank.Ds(0))
+        Datenbank.DBC()
+    End Sub
+
+    ' F18: a program before and a URL after run (the URL through flb.exe), the run synchronises, writes its log and
+    ' mails it (zipped past /logfilesize) to the SMTP server of /smtpserver, then ends.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitMail()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Dim Vorher = Path.Combine(Ordner, "vorher.exe")
+        File.WriteAllText(Vorher, "#!/bin/sh" & vbLf & "touch '" & Vorher & ".lief'" & vbLf)
+        Process.Start("chmod", "+x """ & Vorher & """").WaitForExit()
+        Dim Web As New System.Text.StringBuilder, Post As New System.Text.StringBuilder
+        Using Http = Server("-m http.server 2597 --bind 127.0.0.1", Web), Smtp = Server("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, Post)
+            Try
+                WarteAufPort(2597)
+                WarteAufPort(SmtpPort)
+                Assert.Equal(0, Lauf(2, " /urlvorher:" & Vorher & " /urlvorherwait:1 /url:http://127.0.0.1:2597/nachher /urlwait:1" &
+                                        " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:1"))
+                Dim Ende = Now.AddSeconds(10)
+                While Not (Text(Post).Contains("END MESSAGE") AndAlso Text(Web).Contains("GET /nachher")) AndAlso Now < Ende
+                    Threading.Thread.Sleep(100)
+                End While
+            Finally
+                For Each P In {Http, Smtp}
+                    If Not P.HasExited Then P.Kill()
+                Next
+            End Try
+        End Using
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts, "a.txt")))
+        Assert.True(File.Exists(Vorher & ".lief"))
+        Assert.Contains("GET /nachher", Text(Web))
+        Assert.Contains("Subject: FileLogger: P2", Text(Post))
+        Assert.Contains("filename=logfile.zip", Text(Post))
+    End Sub
+
+    ' A local server (python3 with its module) whose output is kept.
+    Private Shared Function Server(Argumente As String, Ausgabe As System.Text.StringBuilder) As Process
+        Dim Info As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u " & Argumente)
+        Info.UseShellExecute = False
+        Info.RedirectStandardOutput = True
+        Info.RedirectStandardError = True
+        Info.WorkingDirectory = Path.GetTempPath()
+        Dim P = Process.Start(Info)
+        Dim Anhängen As DataReceivedEventHandler = Sub(s, e)
+                                                       SyncLock Ausgabe
+                                                           Ausgabe.AppendLine(e.Data)
+                                                       End SyncLock
+                                                   End Sub
+        AddHandler P.OutputDataReceived, Anhängen
+        AddHandler P.ErrorDataReceived, Anhängen
+        P.BeginOutputReadLine()
+        P.BeginErrorReadLine()
+        Return P
+    End Function
+
+    Private Shared Function Text(Ausgabe As System.Text.StringBuilder) As String
+        SyncLock Ausgabe
+            Return Ausgabe.ToString()
+        End SyncLock
+    End Function
+
+    Private Shared Sub WarteAufPort(Port As Integer)
+        Dim Ende = Now.AddSeconds(10)
+        Do
+            Try
+                Using C As New TcpClient("127.0.0.1", Port)
+                    Return
+                End Using
+            Catch ex As SocketException
+                If Now > Ende Then Throw
+                Threading.Thread.Sleep(100)
+            End Try
+        Loop
+    End Sub
+End Class
