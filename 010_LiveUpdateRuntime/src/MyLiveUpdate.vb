@@ -8,28 +8,28 @@ Public Class MyLiveUpdate
     ''' </summary>
     Public Shared Function entpacken(ByVal ZielOrdner As String, ByVal ZipDatei As String)
         Dim s As ZipInputStream
-        s = New ZipInputStream(File.OpenRead(ZielOrdner & "\" & ZipDatei))
+        s = New ZipInputStream(File.OpenRead(Path.Combine(ZielOrdner, ZipDatei)))
         Try
             Dim theEntry As ZipEntry = s.GetNextEntry
             Dim theFileName As String
             Dim Stream As FileStream
             Dim size As Integer
             Dim data(2048) As Byte
-            Dim basisPfad As String = Path.GetFullPath(ZielOrdner & "\")
+            Dim basisPfad As String = Path.GetFullPath(ZielOrdner) & Path.DirectorySeparatorChar
 
             While Not theEntry Is Nothing
 
                 ' Entries resolving outside the target, such as "..\x.exe", are skipped. basisPfad
-                ' ends in a backslash, so a sibling folder like "Ziel2" does not match "Ziel".
-                If Path.GetFullPath(ZielOrdner & "\" & theEntry.Name).StartsWith(basisPfad, StringComparison.OrdinalIgnoreCase) Then
+                ' ends in the path separator, so a sibling folder like "Ziel2" does not match "Ziel".
+                If Path.GetFullPath(Path.Combine(ZielOrdner, theEntry.Name)).StartsWith(basisPfad, StringComparison.OrdinalIgnoreCase) Then
                     ' File.Create fails when the parent folder is missing.
-                    If Directory.Exists(ZielOrdner & "\" & Path.GetDirectoryName(theEntry.Name)) = False Then
-                        Directory.CreateDirectory(ZielOrdner & "\" & Path.GetDirectoryName(theEntry.Name))
+                    If Directory.Exists(Path.Combine(ZielOrdner, Path.GetDirectoryName(theEntry.Name))) = False Then
+                        Directory.CreateDirectory(Path.Combine(ZielOrdner, Path.GetDirectoryName(theEntry.Name)))
                     End If
 
                     If theEntry.IsDirectory = False Then
                         theFileName = Path.GetFileName(theEntry.Name)
-                        Stream = File.Create(ZielOrdner & "\" & theEntry.Name)
+                        Stream = File.Create(Path.Combine(ZielOrdner, theEntry.Name))
 
                         While (True)
                             ' Read returns 0 at the end of the current entry.
