@@ -122,6 +122,29 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
+    Public Sub W5_VersionsPruefung_TraegtOrdnerUndThumbnailsInNeueVersionUm()
+        ' A Thumbnail database of version 1 and the new one of version 2 (ordner with one column more, one template row).
+        Dim Alt = Path.Combine(Ordner, "Thumbnails.cft"), Neu = Path.Combine(Ordner, "ThumbnailsNeu.cft")
+        For Each D In {Alt, Neu}
+            File.WriteAllBytes(D, {})
+            Ausfuehren(D, "CREATE TABLE Version ( version INTEGER )")
+            Ausfuehren(D, "CREATE TABLE thumbnails ( datei TEXT )")
+            Ausfuehren(D, "INSERT INTO Version ( version ) VALUES ( " & If(D = Alt, 1, 2) & " )")
+        Next
+        Ausfuehren(Alt, "CREATE TABLE ordner ( Titel TEXT )")
+        Ausfuehren(Alt, "INSERT INTO ordner ( Titel ) VALUES ( 'Urlaub' )")
+        Ausfuehren(Alt, "INSERT INTO thumbnails ( datei ) VALUES ( 'a.jpg' )")
+        Ausfuehren(Neu, "CREATE TABLE ordner ( Titel TEXT, Pfad TEXT )")
+        Ausfuehren(Neu, "INSERT INTO ordner ( Titel ) VALUES ( 'Vorlage' )")
+        ' DBW.vb:289-297: the Version reader stays open while the statements write into Temp\Thumbnails.cft.
+        StarteIn(Ordner, "dbw.exe", """projekt:Thumbnail|db:" & Alt & "|dbneu:" & Neu & "|versionschecktyp:Thumbnail|aktion:4|major:2""")
+        Assert.Equal(2L, CLng(Wert(Alt, "SELECT version FROM Version")))
+        Assert.Equal("Urlaub", Wert(Alt, "SELECT Titel FROM ordner WHERE Pfad IS NULL"))
+        Assert.Equal(1L, CLng(Wert(Alt, "SELECT count(*) FROM ordner")))
+        Assert.Equal("a.jpg", Wert(Alt, "SELECT datei FROM thumbnails"))
+    End Sub
+
+    <Fact>
     Public Sub W6_Wiederherstellen_KopiertSicherungZurueck()
         Dim Sicherung = Path.Combine(Ordner, "Sicherung.mdb")
         File.Copy(Db, Sicherung)
