@@ -64,6 +64,53 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
+    ' F9-F11 in the window: started with /profil: the program compares and lists; "alle Dateien > alle Quellen
+    ' wiederherstellen" decides for every file; F10 then copies as decided (the changed source is taken back from
+    ' the target, the new source still goes over) and the program ends.
+    <Fact>
+    Public Sub EntscheidungImFenster()
+        Schreibe(Path.Combine(Rechts, "gleich.txt"), "alt")
+        Schreibe(Path.Combine(Links, "gleich.txt"), "neu", 2)
+        Schreibe(Path.Combine(Links, "Unter ordner", "neu ü.txt"), "neu")
+        Dim Home = Path.Combine(Ordner, "home")
+        Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
+        ' The update check at the end asks this machine (nothing listens there).
+        File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"), "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2597/update.lst" & vbLf)
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """ /db:" & Db & " /profil:2")
+        Info.WorkingDirectory = InstallOrdner
+        Info.UseShellExecute = False
+        Info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Info.EnvironmentVariables("HOME") = Home
+        Using P = Process.Start(Info)
+            Try
+                Dim Fenster = Xdotool("search --sync --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
+                Threading.Thread.Sleep(6000)
+                Xdotool("windowactivate --sync " & Fenster & " key alt+k a q")
+                Threading.Thread.Sleep(2000)
+                Xdotool("windowactivate --sync " & Fenster & " key F10")
+                For Each Meldung In {"Info", "LiveUpdate"}
+                    Dim Id = Xdotool("search --sync --onlyvisible --name """ & Meldung & "$""").Split(ChrW(10))(0).Trim()
+                    Threading.Thread.Sleep(1000)
+                    Xdotool("windowactivate --sync " & Id & " key Return")
+                Next
+                Assert.True(P.WaitForExit(30000))
+            Finally
+                If Not P.HasExited Then P.Kill()
+            End Try
+        End Using
+        Assert.Equal("alt", File.ReadAllText(Path.Combine(Links, "gleich.txt")))
+        Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu ü.txt")))
+    End Sub
+
+    Private Shared Function Xdotool(Argumente As String) As String
+        Dim Info As New ProcessStartInfo("timeout", "30 xdotool " & Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using P = Process.Start(Info)
+            Dim Ausgabe = P.StandardOutput.ReadToEnd()
+            P.WaitForExit()
+            Return Ausgabe
+        End Using
+    End Function
+
     ' F8: the mirror copies new and changed sources and deletes what the target holds beyond the source.
     <Fact>
     Public Sub Spiegelung()
