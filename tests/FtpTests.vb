@@ -5,7 +5,6 @@ Imports Xunit
 
 ' FtpLoader (004) and FileLogger's FTP profiles (006) against a private sshd (127.0.0.1:2222) or pyftpdlib
 ' (127.0.0.1:2121) that each test starts and stops. The project databases are written through Database.Datenbank.
-<Collection("Datenbank")>
 Public Class FtpTests
 
     Const Port As Integer = 2222
@@ -256,10 +255,11 @@ Public Class FtpTests
         Sub New(Ordner As String)
             Prozess = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-m pyftpdlib -i 127.0.0.1 -p 2121 -w -d " & Ordner & " -u fl -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
             Warte(2121)
+            If Prozess.HasExited Then Throw New InvalidOperationException("pyftpdlib did not start (port 2121 in use?)")
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Prozess.Kill()
+            If Not Prozess.HasExited Then Prozess.Kill()
             Prozess.WaitForExit()
             Prozess.Dispose()
         End Sub
@@ -285,10 +285,11 @@ Public Class FtpTests
                 "AllowUsers " & Benutzer, "ForceCommand internal-sftp -d " & Ordner, "Subsystem sftp internal-sftp", ""))
             Prozess = Process.Start(New ProcessStartInfo("/usr/sbin/sshd", "-D -e -f " & Path.Combine(Konfig, "sshd_config")) With {.UseShellExecute = False})
             Warte(Port)
+            If Prozess.HasExited Then Throw New InvalidOperationException("sshd did not start (port " & Port & " in use?)")
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
-            Prozess.Kill()
+            If Not Prozess.HasExited Then Prozess.Kill()
             Prozess.WaitForExit()
             Prozess.Dispose()
         End Sub
