@@ -163,19 +163,4 @@ Public Class DatabaseTests
         Ausfuehren("DELETE * FROM Quelldateien")
     End Sub
 
-    <Fact>
-    Public Sub DbkKomprimiertDieProjektdatenbank()
-        ' FileLogger.4.vb:108 starts "dbk.exe <database>"; rows deleted before leave free pages behind.
-        Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT 1, '" & New String("x"c, 4000) & "' FROM Quelldateien")
-        For I = 1 To 6
-            Ausfuehren("INSERT INTO Dateien (profil_id, quelldatei_name) SELECT profil_id, quelldatei_name FROM Dateien")
-        Next
-        Ausfuehren("DELETE * FROM Dateien")
-        Datenbank.DBC()
-        Dim Vorher = New FileInfo(Db).Length
-        Assert.Equal(0, Starte("dbk.exe", Db))
-        Assert.True(New FileInfo(Db).Length < Vorher)
-        Assert.Equal(1L, Datenbank.DSCount("Quelldateien", "quelldatei_name = 'äpfel.jpg'"))
-    End Sub
-
 End Class

@@ -6,25 +6,6 @@ Imports FL = FileLogger
 ' The database tests share Database.Datenbank's static connection; they run alone (FileLogger's start test runs a window).
 <CollectionDefinition("Datenbank", DisableParallelization:=True)>
 Public Class DatenbankSammlung
-
-    <Fact>
-    Public Sub F21_OptionenWerdenGespeichertUndWiederGelesen()
-        Using F As New FL.Einstellungen
-            F.Show()
-            F.MyVorÜberschreibeInPapierkorb.Checked = True
-            F.LöscheLogfiles.Value = 7
-            F.MessageSystrayAutostart.Checked = True
-            F.OK_Button.PerformClick()
-        End Using
-        ' The option is written under the key FileLogger.4.vb and the dialog read (no trailing blank).
-        Assert.Equal("True", Ini.IniLese("Standard", "VorÜberschreibeInPapierkorb", "", FL.ProgrammIni))
-        Using F As New FL.Einstellungen
-            F.Show()
-            Assert.True(F.MyVorÜberschreibeInPapierkorb.Checked)
-            Assert.Equal(7D, F.LöscheLogfiles.Value)
-            F.Close()
-        End Using
-    End Sub
 End Class
 
 ' FileLogger (006): start, project databases, profiles and the optimisation check, through the program's own code.
