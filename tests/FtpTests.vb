@@ -121,6 +121,37 @@ Public Class FtpTests
         Assert.Equal("zwei neu", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
     End Sub
 
+    ' F15 with ftp_packen and ftp_setdate Original: each folder's files go up as file.zip with the unpack script, which
+    ' the project URL (php on 127.0.0.1:8093 over the FTP folder) unpacks; the files keep their dates, nothing else stays.
+    <Fact>
+    Public Sub FtpUploadGepackt()
+        Dim Server = NeuerOrdner("ftppack")
+        Dim Lokal = NeuerOrdner("quelle")
+        Directory.CreateDirectory(Path.Combine(Lokal, "sub"))
+        File.WriteAllText(Path.Combine(Lokal, "eins.txt"), "eins")
+        File.WriteAllText(Path.Combine(Lokal, "sub", "zwei.txt"), "zwei")
+        File.SetLastWriteTime(Path.Combine(Lokal, "eins.txt"), #3/4/2025 5:06:00 AM#)
+        Dim Home = NeuerOrdner("home")
+        Dim Db = Projekt(3, Lokal, "ziel/", False, 2121, "fl", "pw")
+        Assert.True(Datenbank.DBO())
+        Assert.True(Datenbank.DBE("UPDATE profile SET ftp_packen=-1, ftp_setdate=1, projekturl='http://127.0.0.1:8093/' WHERE profil_id=3", False, False))
+        Datenbank.DBC()
+        Dim Php = Process.Start(New ProcessStartInfo("php", "-S 127.0.0.1:8093 -t " & Server) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            Warte(8093)
+            Using New Ftpd(Server)
+                Assert.Equal({"lade hoch"}, Abgleich(Db, Home, 2).Distinct())
+                Assert.Empty(Abgleich(Db, Home, 0))
+            End Using
+        Finally
+            Php.Kill()
+        End Try
+        Assert.Contains("GET /ziel/sub/entpacken", Php.StandardError.ReadToEnd())
+        Assert.Equal({"eins.txt"}, Directory.GetFiles(Path.Combine(Server, "ziel")).Select(Function(d) Path.GetFileName(d)))
+        Assert.Equal("zwei", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
+        Assert.Equal(#3/4/2025#, File.GetLastWriteTime(Path.Combine(Server, "ziel", "eins.txt")).Date)
+    End Sub
+
     ' F16: an SFTP sync profile carries new and changed files both ways, then finds nothing more.
     <Fact>
     Public Sub FtpSynchronisationProfil()

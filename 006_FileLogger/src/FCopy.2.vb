@@ -8,16 +8,20 @@ Partial Public Class FCopy
     ''' Transfers the FTP rows of MySqlString (status 1/3: source to server, 2/4: server to source),
     ''' logging in whenever the host changes as FtpDelete does, creating the remote folders, and marks
     ''' each transferred row synchronised. Downloaded zips go to EntpackListe when the profile unpacks
-    ''' downloads. True = completed, False = cancelled or failed.
+    ''' downloads. With ftp_packen the uploads of each server folder go up as one file.zip (PaketHochladen).
+    ''' True = completed, False = cancelled or failed.
     ''' </summary>
     Private Function StartFtpUpload() As Boolean
         Dim FtpHost As String = ""
         Dim myStatus As Integer
         FtpLoop = 0
 VonVorne:
+        Paket.Clear()
+        PaketIds.Clear()
         Try
             DSO(MySqlString, True)
             Do While Ds.Read()
+                If Paket.Count > 0 AndAlso PaketOrdner <> Ds.Item("ftp_host") & Ds.Item("zieldatei_ordner") Then PaketHochladen()
                 If FtpHost <> Ds.Item("ftp_host") OrElse SecureFTPConnection.IsConnected = False Then
                     myFTPHost = Ds.Item("ftp_host")
                     myFTPUser = Ds.Item("ftp_user")
@@ -62,12 +66,21 @@ VonVorne:
                         End Try
                     Next
                     Logfile.Schreibe(MeinLogfile, "lade hoch " & Quelldatei, False, False, True, False)
-                    SecureFTPConnection.UploadFile(Quelldatei, Zieldatei)
-                    ' The server dates the upload itself: its listing date, to the minute as FtpLesen reads it,
-                    ' is recorded so the next compare finds the file unchanged.
-                    For Each Eintrag As EnterpriseDT.Net.Ftp.FTPFile In SecureFTPConnection.GetFileInfos(Backslash(Ds.Item("zieldatei_ordner"), True, False, False))
-                        If Eintrag.Name = Ds.Item("zieldatei_name") Then IstSynchronisiert(Ds.Item("datei_id"), FileDateTime(Quelldatei), FileLen(Quelldatei), Eintrag.LastModified.Date.AddMinutes(Int(Eintrag.LastModified.TimeOfDay.TotalMinutes)), Eintrag.Size)
-                    Next
+                    If Packen Then
+                        Paket.Add(Quelldatei)
+                        PaketIds.Add(Ds.Item("datei_id"))
+                        PaketOrdner = Ds.Item("ftp_host") & Ds.Item("zieldatei_ordner")
+                        PaketZiel = Backslash(Ds.Item("zieldatei_ordner"), True, False, False)
+                        PaketUrl = Backslash(Ds.Item("projekturl").ToString, True, False, False) & PaketZiel
+                    Else
+                        SecureFTPConnection.UploadFile(Quelldatei, Zieldatei)
+                        DatumSetzen(Quelldatei, Zieldatei)
+                        ' The server dates the upload itself: its listing date, to the minute as FtpLesen reads it,
+                        ' is recorded so the next compare finds the file unchanged.
+                        For Each Eintrag As EnterpriseDT.Net.Ftp.FTPFile In SecureFTPConnection.GetFileInfos(Backslash(Ds.Item("zieldatei_ordner"), True, False, False))
+                            If Eintrag.Name = Ds.Item("zieldatei_name") Then IstSynchronisiert(Ds.Item("datei_id"), FileDateTime(Quelldatei), FileLen(Quelldatei), Eintrag.LastModified.Date.AddMinutes(Int(Eintrag.LastModified.TimeOfDay.TotalMinutes)), Eintrag.Size)
+                        Next
+                    End If
                 Else
                     BytesDateiGesamt = Ds.Item("zieldatei_länge")
                     Directory.CreateDirectory(Ds.Item("quelldatei_ordner"))
@@ -84,10 +97,13 @@ VonVorne:
                     FtpLogout()
                     Return False
                 End If
-                FtpLoop = 0
-                Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Ds.Item("datei_id"))
-                DBE("", True, True)
+                If PaketIds.Contains(Ds.Item("datei_id")) = False Then
+                    FtpLoop = 0
+                    Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Ds.Item("datei_id"))
+                    DBE("", True, True)
+                End If
             Loop
+            If Paket.Count > 0 Then PaketHochladen()
             MarkiereSynchronisierteDateien()
             Return True
         Catch ex As Exception
@@ -100,4 +116,56 @@ VonVorne:
             Return False
         End Try
     End Function
+
+    Private Paket As New ArrayList
+    Private PaketIds As New ArrayList
+    Private PaketOrdner As String
+    Private PaketZiel As String
+    Private PaketUrl As String
+
+    ''' <summary>
+    ''' The ProfilForm.TestTransfer sequence for the packed files of one server folder: file.zip (file.zip.gz with
+    ''' ftp_zippen) and the unpack script go up, the script's URL under the project URL unpacks them; then the
+    ''' files' listing dates are recorded and their rows marked. Throws when the page lacks "Entpacken erfolgreich".
+    ''' </summary>
+    Private Sub PaketHochladen()
+        Dim Skript As String = "entpacken" & UnixZeit(Nothing) & ".php"
+        WriteRessource(My.Resources.entpacken, "entpacken.php")
+        DateiListeZippen(Paket, Zippen)
+        Dim DateiName As String = AppData & "Temp\file.zip.gz"
+        If File.Exists(DateiName) = False Then DateiName = AppData & "Temp\file.zip"
+        SecureFTPConnection.UploadFile(DateiName, PaketZiel & Path.GetFileName(DateiName))
+        SecureFTPConnection.UploadFile(AppData & "Temp\entpacken.php", PaketZiel & Skript)
+        Dim Web As New HttpBrowser
+        Web.Navigate(Replace(PaketUrl & Skript, "./", ""))
+        While Web.ReadyState <> WebBrowserReadyState.Complete
+            Doevent(0)
+        End While
+        SecureFTPConnection.DeleteFile(PaketZiel & Skript)
+        If Web.DocumentText.Contains("Entpacken erfolgreich") = False Then Throw New Exception("Das Entpacken der Dateien auf dem FTP-Server ist fehlgeschlagen (" & Web.Url.ToString & ").")
+        For Each Datei As String In Paket
+            DatumSetzen(Datei, PaketZiel & Path.GetFileName(Datei))
+        Next
+        For Each Eintrag As EnterpriseDT.Net.Ftp.FTPFile In SecureFTPConnection.GetFileInfos(PaketZiel)
+            For i As Integer = 0 To Paket.Count - 1
+                If Eintrag.Name = Path.GetFileName(Paket(i)) Then IstSynchronisiert(PaketIds(i), FileDateTime(Paket(i)), FileLen(Paket(i)), Eintrag.LastModified.Date.AddMinutes(Int(Eintrag.LastModified.TimeOfDay.TotalMinutes)), Eintrag.Size)
+            Next
+        Next
+        For Each Id As Object In PaketIds
+            Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Id)
+            DBE("", True, True)
+        Next
+        Paket.Clear()
+        PaketIds.Clear()
+        FtpLoop = 0
+    End Sub
+
+    ''' <summary>
+    ''' ftp_setdate: OriginalDate gives the server file the local file's date, EqualDate gives every file of the
+    ''' run one date (the run's start); UploadDate keeps the server's own upload date.
+    ''' </summary>
+    Private Sub DatumSetzen(ByVal Datei As String, ByVal Ziel As String)
+        If FtpSetDate = FtpSetDateProperties.OriginalDate Then SecureFTPConnection.SetLastWriteTime(Ziel, FileDateTime(Datei))
+        If FtpSetDate = FtpSetDateProperties.EqualDate Then SecureFTPConnection.SetLastWriteTime(Ziel, Startzeit)
+    End Sub
 End Class

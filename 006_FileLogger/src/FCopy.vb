@@ -297,6 +297,7 @@ Public Class FCopy
                     FTPConnectModus = .Item("ftp_connectmode")
                     FtpTransfertyp = .Item("ftp_transfertyp")
                     FtpLoeschen = .Item("ftp_loeschen")
+                    FtpSetDate = .Item("ftp_setdate")
 
                     Zippen = .Item("ftp_zippen")
                     Packen = .Item("ftp_packen")

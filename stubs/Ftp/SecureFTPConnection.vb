@@ -163,6 +163,11 @@ Namespace EnterpriseDT.Net.Ftp
             Return Liste.ToArray()
         End Function
 
+        ' Sets the server file's modification time (FTP: MFMT, taken as the listing shows it).
+        Public Sub SetLastWriteTime(remoteFile As String, lastWriteTime As Date)
+            If Sftp IsNot Nothing Then Sftp.SetLastWriteTime(remoteFile, lastWriteTime) Else Verbindung().SetModifiedTime(remoteFile, lastWriteTime)
+        End Sub
+
         ' The running transfer stops at its next block with an exception.
         Public Sub CancelTransfer()
             Abgebrochen = True
