@@ -7,6 +7,7 @@ Imports Xunit
 ' FileLogger.exe /db:<mdb> /profil:<id> /autostart ... on folders and a project database each test makes.
 <Collection("Datenbank")>
 Public Class SyncTests
+    Implements IDisposable
 
     Const SmtpPort As Integer = 2598
 
@@ -14,6 +15,7 @@ Public Class SyncTests
     Private ReadOnly Db As String = Path.Combine(Ordner, "Projekt.mdb")
     Private ReadOnly Links As String = Path.Combine(Ordner, "Quelle mit Ä")
     Private ReadOnly Rechts As String = Path.Combine(Ordner, "Ziel")
+    Private ReadOnly Home As String = Path.Combine(Ordner, "home")
 
     ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts.
     Public Sub New()
@@ -29,13 +31,35 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
+    ' Every FileLogger start also started a tray program.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BeendeTrayProgramme()
+    End Sub
+
     Private Sub Schreibe(Datei As String, Text As String, Optional Minuten As Integer = 0)
         File.WriteAllText(Datei, Text)
         File.SetLastWriteTime(Datei, Now.AddMinutes(Minuten))
     End Sub
 
+    ' The program started as its users start it, with a HOME of the test's own (ini, logs, Mono registry).
+    Private Function Programm(Argumente As String) As Process
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """ /db:" & Db & Argumente)
+        Info.WorkingDirectory = InstallOrdner
+        Info.UseShellExecute = False
+        Info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Info.EnvironmentVariables("HOME") = Home
+        Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
+        Return Process.Start(Info)
+    End Function
+
     Private Function Lauf(Profil As Integer, Optional Weitere As String = "") As Integer
-        Return Starte("FileLogger.exe", "/db:" & Db & " /profil:" & Profil & " /autostart" & Weitere, 90)
+        Using P = Programm(" /profil:" & Profil & " /autostart" & Weitere)
+            If Not P.WaitForExit(90000) Then
+                P.Kill()
+                Throw New TimeoutException("FileLogger.exe /profil:" & Profil & " /autostart" & Weitere)
+            End If
+            Return P.ExitCode
+        End Using
     End Function
 
     ' F7, F11: the first run copies the new files both ways; in the second each status is done as the SQL decides it:
@@ -72,26 +96,25 @@ Public Class SyncTests
         Schreibe(Path.Combine(Rechts, "gleich.txt"), "alt")
         Schreibe(Path.Combine(Links, "gleich.txt"), "neu", 2)
         Schreibe(Path.Combine(Links, "Unter ordner", "neu ü.txt"), "neu")
-        Dim Home = Path.Combine(Ordner, "home")
         Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
         ' The update check at the end asks this machine (nothing listens there).
         File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"), "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2597/update.lst" & vbLf)
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """ /db:" & Db & " /profil:2")
-        Info.WorkingDirectory = InstallOrdner
-        Info.UseShellExecute = False
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("HOME") = Home
-        Using P = Process.Start(Info)
+        Using P = Programm(" /profil:2")
             Try
-                Dim Fenster = Xdotool("search --sync --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
-                Threading.Thread.Sleep(6000)
-                Xdotool("windowactivate --sync " & Fenster & " key alt+k a q")
-                Threading.Thread.Sleep(2000)
-                Xdotool("windowactivate --sync " & Fenster & " key F10")
-                For Each Meldung In {"Info", "LiveUpdate"}
-                    Dim Id = Xdotool("search --sync --onlyvisible --name """ & Meldung & "$""").Split(ChrW(10))(0).Trim()
+                ' The main window shows once its Load has compared.
+                Dim Fenster = Xdotool("search --sync --onlyvisible --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
+                Threading.Thread.Sleep(3000)
+                For Each Taste In {"alt+k", "a", "q"}
+                    Xdotool("windowactivate --sync " & Fenster & " key " & Taste)
                     Threading.Thread.Sleep(1000)
-                    Xdotool("windowactivate --sync " & Id & " key Return")
+                Next
+                Threading.Thread.Sleep(1000)
+                Xdotool("windowactivate --sync " & Fenster & " key F10")
+                ' The messages that follow ("Alle Dateien sind auf aktuellem Stand", the update check's first question)
+                ' are answered with Return until the program ends.
+                For Versuch = 1 To 15
+                    If P.WaitForExit(2000) Then Exit For
+                    Xdotool("key Return")
                 Next
                 Assert.True(P.WaitForExit(30000))
             Finally
