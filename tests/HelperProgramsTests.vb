@@ -196,6 +196,30 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
+    Public Sub U3_LiveUpdate_LaedtNeuesSetupUndFuehrtEsAus()
+        ' The "setup" is LUC.exe: run in LiveUpdate's folder, it moves the staged marker there.
+        Dim Server = NeuerOrdner("setupserver")
+        Dim Ziel = "setup_" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        File.Copy(Path.Combine(InstallOrdner, "LUC.exe"), Path.Combine(Server, "setup.exe"))
+        File.WriteAllText(Path.Combine(Server, "update.lst"),
+            "/komponente:Setup /kategorie:setup /version:9.0.0 /vergleich:dbw.exe /url:http://127.0.0.1:8096/setup.exe /ziel:" & Ziel & vbLf)
+        Directory.CreateDirectory(Path.Combine(InstallOrdner, "LiveUpdate Fehler"))
+        File.WriteAllText(Path.Combine(InstallOrdner, "LiveUpdate Fehler", Ziel & ".txt"), "")
+        Dim Http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8096 --bind 127.0.0.1") With {.WorkingDirectory = Server, .UseShellExecute = False})
+        Try
+            Thread.Sleep(1000)
+            ' Return confirms the "Achtung" message, then presses Download.
+            StarteIn(InstallOrdner, "liveupdate.exe", "/projekt:SetupTest /kategorie:alle /programm:FileLogger.exe /url:http://127.0.0.1:8096/update.lst", "Achtung|SetupTest - LiveUpdate")
+            Assert.True(File.Exists(Path.Combine(InstallOrdner, Ziel, "setup.exe")))
+            Assert.True(Warte(Function() File.Exists(Path.Combine(InstallOrdner, Ziel & ".txt"))))
+        Finally
+            Http.Kill()
+            Directory.Delete(Path.Combine(InstallOrdner, Ziel), True)
+            File.Delete(Path.Combine(InstallOrdner, Ziel & ".txt"))
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub C1_LUC_VerschiebtBereitgelegteDateienUndStartetProgramm()
         Directory.CreateDirectory(Path.Combine(Ordner, "LiveUpdate Fehler", "Hilfe"))
         File.WriteAllText(Path.Combine(Ordner, "LiveUpdate Fehler", "Hilfe", "a.txt"), "neu")

@@ -358,10 +358,10 @@ Public Class LiveUpdate
         Dim SetupFile, UninstallFile As String
 
         Index = KomponenteAnzahl - 1
-        SetupFile = Backslash(Komponente(KomponenteTyp.Ziel, Index))
+        SetupFile = Backslash(Arbeitsverzeichnis + Komponente(KomponenteTyp.Ziel, Index))
         SetupFile = SetupFile + Path.GetFileName(Komponente(KomponenteTyp.Url, Index))
 
-        UninstallFile = Backslash(Path.GetDirectoryName(Environment.GetFolderPath(Environment.SpecialFolder.System)))
+        UninstallFile = Backslash(Environment.GetFolderPath(Environment.SpecialFolder.Windows))
         UninstallFile = UninstallFile + "uninstall\" + cmdProjekt + "\setup.exe"
         If File.Exists(UninstallFile) Then
             Meldung.Msg("Es wird jetzt das Programm für die " + cmdProjekt + "-Deinstallation gestartet.##Führen Sie die Deinstallation und anschließend eine erneute Installation durch.", Meldung.Stil.Information)
