@@ -122,6 +122,29 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
+    Public Sub W5_VersionsPruefung_TraegtOrdnerUndThumbnailsInNeueVersionUm()
+        ' A Thumbnail database of version 1 and the new one of version 2 (ordner with one column more, one template row).
+        Dim Alt = Path.Combine(Ordner, "Thumbnails.cft"), Neu = Path.Combine(Ordner, "ThumbnailsNeu.cft")
+        For Each D In {Alt, Neu}
+            File.WriteAllBytes(D, {})
+            Ausfuehren(D, "CREATE TABLE Version ( version INTEGER )")
+            Ausfuehren(D, "CREATE TABLE thumbnails ( datei TEXT )")
+            Ausfuehren(D, "INSERT INTO Version ( version ) VALUES ( " & If(D = Alt, 1, 2) & " )")
+        Next
+        Ausfuehren(Alt, "CREATE TABLE ordner ( Titel TEXT )")
+        Ausfuehren(Alt, "INSERT INTO ordner ( Titel ) VALUES ( 'Urlaub' )")
+        Ausfuehren(Alt, "INSERT INTO thumbnails ( datei ) VALUES ( 'a.jpg' )")
+        Ausfuehren(Neu, "CREATE TABLE ordner ( Titel TEXT, Pfad TEXT )")
+        Ausfuehren(Neu, "INSERT INTO ordner ( Titel ) VALUES ( 'Vorlage' )")
+        ' DBW.vb:289-297: the Version reader stays open while the statements write into Temp\Thumbnails.cft.
+        StarteIn(Ordner, "dbw.exe", """projekt:Thumbnail|db:" & Alt & "|dbneu:" & Neu & "|versionschecktyp:Thumbnail|aktion:4|major:2""")
+        Assert.Equal(2L, CLng(Wert(Alt, "SELECT version FROM Version")))
+        Assert.Equal("Urlaub", Wert(Alt, "SELECT Titel FROM ordner WHERE Pfad IS NULL"))
+        Assert.Equal(1L, CLng(Wert(Alt, "SELECT count(*) FROM ordner")))
+        Assert.Equal("a.jpg", Wert(Alt, "SELECT datei FROM thumbnails"))
+    End Sub
+
+    <Fact>
     Public Sub W6_Wiederherstellen_KopiertSicherungZurueck()
         Dim Sicherung = Path.Combine(Ordner, "Sicherung.mdb")
         File.Copy(Db, Sicherung)
@@ -169,6 +192,30 @@ Public Class HelperProgramsTests
             Http.Kill()
             File.Delete(Path.Combine(InstallOrdner, Name))
             DeleteSetting("DallemexLiveUpdate", Projekt)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub U3_LiveUpdate_LaedtNeuesSetupUndFuehrtEsAus()
+        ' The "setup" is LUC.exe: run in LiveUpdate's folder, it moves the staged marker there.
+        Dim Server = NeuerOrdner("setupserver")
+        Dim Ziel = "setup_" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        File.Copy(Path.Combine(InstallOrdner, "LUC.exe"), Path.Combine(Server, "setup.exe"))
+        File.WriteAllText(Path.Combine(Server, "update.lst"),
+            "/komponente:Setup /kategorie:setup /version:9.0.0 /vergleich:dbw.exe /url:http://127.0.0.1:8096/setup.exe /ziel:" & Ziel & vbLf)
+        Directory.CreateDirectory(Path.Combine(InstallOrdner, "LiveUpdate Fehler"))
+        File.WriteAllText(Path.Combine(InstallOrdner, "LiveUpdate Fehler", Ziel & ".txt"), "")
+        Dim Http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8096 --bind 127.0.0.1") With {.WorkingDirectory = Server, .UseShellExecute = False})
+        Try
+            Thread.Sleep(1000)
+            ' Return confirms the "Achtung" message, then presses Download.
+            StarteIn(InstallOrdner, "liveupdate.exe", "/projekt:SetupTest /kategorie:alle /programm:FileLogger.exe /url:http://127.0.0.1:8096/update.lst", "Achtung|SetupTest - LiveUpdate")
+            Assert.True(File.Exists(Path.Combine(InstallOrdner, Ziel, "setup.exe")))
+            Assert.True(Warte(Function() File.Exists(Path.Combine(InstallOrdner, Ziel & ".txt"))))
+        Finally
+            Http.Kill()
+            Directory.Delete(Path.Combine(InstallOrdner, Ziel), True)
+            File.Delete(Path.Combine(InstallOrdner, Ziel & ".txt"))
         End Try
     End Sub
 
@@ -235,5 +282,26 @@ Public Class HelperProgramsTests
         Finally
             Dallemex.Ini.ProgrammIniDatei = Alt
         End Try
+    End Sub
+    <Fact>
+    Public Sub D4_Schlafen_WartetSolangeEinGelisteterProzessLaeuft()
+        ' ShutDown reads its INI and the stand-in writes its record below HOME: a HOME of this test's own.
+        Dim Heim = NeuerOrdner("heim")
+        Dim Protokoll = Path.Combine(Heim, ".local", "share", "FileLogger", "shutdown-standin.log")
+        Directory.CreateDirectory(Path.Combine(Heim, ".config", "ShutDown"))
+        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=mono-sgen" & vbLf)
+        Dim Info As New ProcessStartInfo("mono", Path.Combine(InstallOrdner, "Shutdown.exe") & " schlafen:2") With {.WorkingDirectory = InstallOrdner, .UseShellExecute = False}
+        Info.EnvironmentVariables("HOME") = Heim
+        Using P = Process.Start(Info)
+            Dim Geendet = P.WaitForExit(6000)
+            If Not Geendet Then P.Kill()
+            Assert.False(Geendet)
+        End Using
+        Assert.False(File.Exists(Protokoll))
+        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=" & vbLf)
+        Using P = Process.Start(Info)
+            Assert.True(P.WaitForExit(15000))
+        End Using
+        Assert.Contains("SetSuspendState Suspend erzwungen", File.ReadAllText(Protokoll))
     End Sub
 End Class
