@@ -35,42 +35,15 @@ Public Class FileLoggerTests
         FL.Datenbank.DBC()
     End Function
 
-    ' Starts FileLogger.exe from the install folder with its own home; Bis decides when the run is far enough.
-    Private Function StarteFileLogger(Heim As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """")
-        Info.WorkingDirectory = InstallOrdner
-        Info.UseShellExecute = False
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("HOME") = Heim
-        Info.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
-        Return Process.Start(Info)
-    End Function
-
-    Private Function Warte(P As Process, Bis As Func(Of Boolean)) As Boolean
-        Dim Ende = Now.AddSeconds(60)
-        Do Until Bis() OrElse Now > Ende OrElse P.HasExited
-            Threading.Thread.Sleep(250)
-        Loop
-        Return Bis()
-    End Function
-
-    Private Function Xdotool(Argumente As String) As String
-        Dim Info As New ProcessStartInfo("xdotool", Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using X = Process.Start(Info)
-            Xdotool = X.StandardOutput.ReadToEnd()
-            X.WaitForExit()
-        End Using
-    End Function
-
     <Fact>
     Public Sub F1_ErsterStartLegtProjektAusDerVorlageAn()
         ' Started from the install folder with a fresh home: the project database is made and named in the ini.
         Dim Heim = NeuerOrdner("heim")
         Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
         Dim Projekt = Path.Combine(Heim, ".config", "FileLogger", "profile", "FileLogger.mdb")
-        Using P = StarteFileLogger(Heim)
+        Using P = StarteProgramm("FileLogger.exe", "", Heim)
             Try
-                Warte(P, Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "Projektdatenbank") <> "")
+                Warte(Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "Projektdatenbank") <> "", 60, P)
             Finally
                 If Not P.HasExited Then P.Kill()
             End Try
@@ -83,12 +56,12 @@ Public Class FileLoggerTests
     Public Sub F25_BeendenSpeichertDasLayout()
         Dim Heim = NeuerOrdner("heim")
         Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
-        Using P = StarteFileLogger(Heim)
+        Using P = StarteProgramm("FileLogger.exe", "", Heim)
             Try
                 ' The first start asks once how often to look for updates (OK); then Alt+F4 (Datei > Beenden).
-                Assert.True(Warte(P, Function() Xdotool("search --name ""LiveUpdate""") <> ""))
+                Assert.True(Warte(Function() Xdotool("search --name ""LiveUpdate""") <> "", 60, P))
                 Xdotool("search --name ""LiveUpdate"" windowactivate --sync key Return")
-                Assert.True(Warte(P, Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "NewsVersion") <> ""))
+                Assert.True(Warte(Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "NewsVersion") <> "", 60, P))
                 Xdotool("search --name ""FileLogger - Projekt"" windowactivate --sync key alt+F4")
                 Assert.True(P.WaitForExit(30000))
             Finally

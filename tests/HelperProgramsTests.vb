@@ -48,14 +48,6 @@ Public Class HelperProgramsTests
         End Using
     End Function
 
-    Private Shared Function Warte(Bedingung As Func(Of Boolean), Optional Sekunden As Integer = 15) As Boolean
-        For i = 1 To Sekunden * 10
-            If Bedingung() Then Return True
-            Thread.Sleep(100)
-        Next
-        Return Bedingung()
-    End Function
-
     Private Shared Function Protokollzeilen() As String()
         Return If(File.Exists(Herunterfahren.Protokoll), File.ReadAllLines(Herunterfahren.Protokoll), {})
     End Function

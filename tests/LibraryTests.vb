@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net.Sockets
 Imports Dallemex
 Imports Xunit
 
@@ -58,23 +57,8 @@ Public Class LibraryTests
     <Fact>
     Public Sub MAPI_SendetUeberSmtp()
         Dim Port = 2591
-        Dim Server As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:" & Port) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using Smtp = Process.Start(Server)
-            Dim Ausgabe As New Text.StringBuilder
-            AddHandler Smtp.OutputDataReceived, Sub(s, e)
-                                                    SyncLock Ausgabe
-                                                        Ausgabe.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            Smtp.BeginOutputReadLine()
-            For i = 1 To 50
-                Try
-                    Using New TcpClient("127.0.0.1", Port) : End Using
-                    Exit For
-                Catch ex As SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
+        Dim Ausgabe As New System.Text.StringBuilder
+        Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & Port, Port, Ausgabe)
             Dim Anhang = Path.Combine(NeuerOrdner("mail"), "log.txt")
             File.WriteAllText(Anhang, "Protokoll")
             Assert.True(MAPI.EmailSenden("Testbetreff", "Text", "an@example.org", "an@example.org", "127.0.0.1:" & Port, "", "", New ArrayList From {Anhang}), MAPI.Versandmeldung)
@@ -82,10 +66,9 @@ Public Class LibraryTests
             Threading.Thread.Sleep(300)
             Smtp.Kill()
             Smtp.WaitForExit()
-            Dim Text = Ausgabe.ToString
-            Assert.Contains("Subject: Testbetreff", Text)
-            Assert.Contains("From: an@example.org", Text)
-            Assert.Contains("log.txt", Text)
+            Assert.Contains("Subject: Testbetreff", Text(Ausgabe))
+            Assert.Contains("From: an@example.org", Text(Ausgabe))
+            Assert.Contains("log.txt", Text(Ausgabe))
         End Using
     End Sub
 

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports Dallemex
@@ -33,7 +32,7 @@ Public Class ShortcutTests
 
     <Fact>
     Public Sub L1_NeueVerknuepfungFuerProfil()
-        Using P = Starte("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Dokumente")
+        Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Dokumente", Home)
             Taste("Verkn.*pfung erstellen", "Return")
             Taste("Verkn.*pfung speichern", "Return")
             Assert.True(P.WaitForExit(20000))
@@ -48,7 +47,7 @@ Public Class ShortcutTests
         ' As FLS's "Bearbeiten" starts it: the switches are read, OK writes them back to the same file in FLL's order.
         Dim Link = Links & "Backup.filelogger"
         File.WriteAllText(Link, "/profil:3 /timer:07_30 /db:" & Db & " /autostart /drives:e:_f: /emailto1:a@example.org /smtpserver:127.0.0.1:25 /user:u /passwort:" & MyStrings.Verschlüsseln(Schlüssel, "Geheim") & vbCrLf)
-        Using P = Starte("FLL.exe", """FileLoggerLink:" & Link & """")
+        Using P = StarteProgramm("FLL.exe", """FileLoggerLink:" & Link & """", Home)
             Taste("Verkn.*pfung erstellen", "Return")
             Assert.True(P.WaitForExit(20000))
         End Using
@@ -61,23 +60,8 @@ Public Class ShortcutTests
 
     <Fact>
     Public Sub L3_TestmailUeberSmtp()
-        Dim Server As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u -m aiosmtpd -n -l 127.0.0.1:2596") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using Smtp = Process.Start(Server), F As New FLL.myVerknüpfung
-            Dim Ausgabe As New Text.StringBuilder
-            AddHandler Smtp.OutputDataReceived, Sub(s, e)
-                                                    SyncLock Ausgabe
-                                                        Ausgabe.AppendLine(e.Data)
-                                                    End SyncLock
-                                                End Sub
-            Smtp.BeginOutputReadLine()
-            For i = 1 To 50
-                Try
-                    Using New TcpClient("127.0.0.1", 2596) : End Using
-                    Exit For
-                Catch ex As SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
+        Dim Ausgabe As New System.Text.StringBuilder
+        Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:2596", 2596, Ausgabe), F As New FLL.myVerknüpfung
             Element(F, "EmailTo1").Text = "an@example.org"
             Element(F, "SmtpServer").Text = "127.0.0.1:2596"
             CType(Element(F, "smptmail"), CheckBox).Checked = True
@@ -86,7 +70,7 @@ Public Class ShortcutTests
             Smtp.Kill()
             Smtp.WaitForExit()
             Assert.Contains("erfolgreich eine Test-E-Mail an an@example.org", Meldungen.Single())
-            Assert.Contains("Subject: FileLogger-Testmail", Ausgabe.ToString)
+            Assert.Contains("Subject: FileLogger-Testmail", Text(Ausgabe))
             ' Without an SMTP account the mail goes to the mail client (MapiMail).
             Dim Vorher = Now.AddSeconds(-1)
             CType(Element(F, "smptmail"), CheckBox).Checked = False
@@ -100,7 +84,7 @@ Public Class ShortcutTests
     <Fact>
     Public Sub L4_ProfilAusDerDatenbankWaehlen()
         ' The profile list comes from the database (Büro, Dokumente, Fotos by path); the next one after Dokumente is Fotos.
-        Using P = Starte("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Auswahl")
+        Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Auswahl", Home)
             Taste("Verkn.*pfung erstellen", "Tab Down Return")
             Taste("Verkn.*pfung speichern", "Return")
             Assert.True(P.WaitForExit(20000))
@@ -169,7 +153,7 @@ Public Class ShortcutTests
         Directory.CreateDirectory(Path.Combine(Mount, "E"))
         Directory.CreateDirectory(Path.Combine(Mount, "stick"))
         File.WriteAllText(Links & "Stick.filelogger", "/db:" & Db & " /profil:4 /autoopen:E:" & vbCrLf)
-        Using P = Starte("FLS.exe", "")
+        Using P = StarteProgramm("FLS.exe", "", Home)
             Threading.Thread.Sleep(5000)
             Assert.Empty(FileLogger())
             Assert.Equal(0, Befehl("mount", "--bind """ & Path.Combine(Mount, "stick") & """ """ & Path.Combine(Mount, "E") & """"))
@@ -189,7 +173,7 @@ Public Class ShortcutTests
     <Fact>
     Public Sub S5_EndetMitFlsdown()
         BeendeTrayProgramme()
-        Using P = Starte("FLS.exe", "")
+        Using P = StarteProgramm("FLS.exe", "", Home)
             Threading.Thread.Sleep(4000)
             Assert.False(P.HasExited)
             File.WriteAllText(Path.Combine(InstallOrdner, "flsdown"), "")
@@ -232,27 +216,11 @@ Public Class ShortcutTests
         Return Formular.Controls.Find(Name, True)(0)
     End Function
 
-    Private Function Starte(Programm As String, Argumente As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
-        Info.WorkingDirectory = InstallOrdner
-        Info.UseShellExecute = False
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("HOME") = Home
-        Return Process.Start(Info)
-    End Function
-
     ' Waits for the window (its title as a pattern: xdotool matches bytes), then sends it the keys.
     Private Sub Taste(Fenster As String, Tasten As String)
         Assert.Equal(0, Befehl("timeout", "20 xdotool search --sync --name ""^" & Fenster & "$"" windowactivate --sync key --delay 100 " & Tasten))
         Threading.Thread.Sleep(500)
     End Sub
-
-    Private Shared Function Befehl(Programm As String, Argumente As String) As Integer
-        Using P = Process.Start(New ProcessStartInfo(Programm, Argumente) With {.UseShellExecute = False})
-            P.WaitForExit(30000)
-            Return P.ExitCode
-        End Using
-    End Function
 
     ' Command lines of the FileLogger processes this test's programs started.
     Private Function FileLogger() As String()

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Net.Sockets
 Imports Database
 Imports Xunit
 
@@ -43,13 +42,8 @@ Public Class SyncTests
 
     ' The program started as its users start it, with a HOME of the test's own (ini, logs, Mono registry).
     Private Function Programm(Argumente As String) As Process
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """ /db:" & Db & Argumente)
-        Info.WorkingDirectory = InstallOrdner
-        Info.UseShellExecute = False
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        Info.EnvironmentVariables("HOME") = Home
         Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
-        Return Process.Start(Info)
+        Return StarteProgramm("FileLogger.exe", "/db:" & Db & Argumente, Home)
     End Function
 
     Private Function Lauf(Profil As Integer, Optional Weitere As String = "") As Integer
@@ -125,15 +119,6 @@ Public Class SyncTests
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu ü.txt")))
     End Sub
 
-    Private Shared Function Xdotool(Argumente As String) As String
-        Dim Info As New ProcessStartInfo("timeout", "30 xdotool " & Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using P = Process.Start(Info)
-            Dim Ausgabe = P.StandardOutput.ReadToEnd()
-            P.WaitForExit()
-            Return Ausgabe
-        End Using
-    End Function
-
     ' F8: the mirror copies new and changed sources and deletes what the target holds beyond the source.
     <Fact>
     Public Sub Spiegelung()
@@ -173,10 +158,8 @@ Public Class SyncTests
         File.WriteAllText(Vorher, "#!/bin/sh" & vbLf & "touch '" & Vorher & ".lief'" & vbLf)
         Process.Start("chmod", "+x """ & Vorher & """").WaitForExit()
         Dim Web As New System.Text.StringBuilder, Post As New System.Text.StringBuilder
-        Using Http = Server("-m http.server 2597 --bind 127.0.0.1", Web), Smtp = Server("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, Post)
+        Using Http = StarteServer("-m http.server 2597 --bind 127.0.0.1", 2597, Web), Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, SmtpPort, Post)
             Try
-                WarteAufPort(2597)
-                WarteAufPort(SmtpPort)
                 Assert.Equal(0, Lauf(2, " /urlvorher:" & Vorher & " /urlvorherwait:1 /url:http://127.0.0.1:2597/nachher /urlwait:1" &
                                         " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:1"))
                 Dim Ende = Now.AddSeconds(10)
@@ -194,45 +177,5 @@ Public Class SyncTests
         Assert.Contains("GET /nachher", Text(Web))
         Assert.Contains("Subject: FileLogger: P2", Text(Post))
         Assert.Contains("filename=logfile.zip", Text(Post))
-    End Sub
-
-    ' A local server (python3 with its module) whose output is kept.
-    Private Shared Function Server(Argumente As String, Ausgabe As System.Text.StringBuilder) As Process
-        Dim Info As New ProcessStartInfo(If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3"), "-u " & Argumente)
-        Info.UseShellExecute = False
-        Info.RedirectStandardOutput = True
-        Info.RedirectStandardError = True
-        Info.WorkingDirectory = Path.GetTempPath()
-        Dim P = Process.Start(Info)
-        Dim Anhängen As DataReceivedEventHandler = Sub(s, e)
-                                                       SyncLock Ausgabe
-                                                           Ausgabe.AppendLine(e.Data)
-                                                       End SyncLock
-                                                   End Sub
-        AddHandler P.OutputDataReceived, Anhängen
-        AddHandler P.ErrorDataReceived, Anhängen
-        P.BeginOutputReadLine()
-        P.BeginErrorReadLine()
-        Return P
-    End Function
-
-    Private Shared Function Text(Ausgabe As System.Text.StringBuilder) As String
-        SyncLock Ausgabe
-            Return Ausgabe.ToString()
-        End SyncLock
-    End Function
-
-    Private Shared Sub WarteAufPort(Port As Integer)
-        Dim Ende = Now.AddSeconds(10)
-        Do
-            Try
-                Using C As New TcpClient("127.0.0.1", Port)
-                    Return
-                End Using
-            Catch ex As SocketException
-                If Now > Ende Then Throw
-                Threading.Thread.Sleep(100)
-            End Try
-        Loop
     End Sub
 End Class
