@@ -250,10 +250,10 @@ Public Class FtpTests
 
     ' Waits for the window, types Text into its focused field and presses Enter.
     Private Shared Sub Tippe(Fenster As String, Text As String)
-        Dim Id = Befehl("xdotool", "search --sync --name """ & Fenster & """").Split(ChrW(10))(0).Trim()
+        Dim Id = Xdotool("search --sync --name """ & Fenster & """").Split(ChrW(10))(0).Trim()
         Threading.Thread.Sleep(1000)
-        If Text <> "" Then Befehl("xdotool", "windowactivate --sync " & Id & " type --delay 50 """ & Text & """")
-        Befehl("xdotool", "windowactivate --sync " & Id & " key Return")
+        If Text <> "" Then Xdotool("windowactivate --sync " & Id & " type --delay 50 """ & Text & """")
+        Xdotool("windowactivate --sync " & Id & " key Return")
     End Sub
 
     ' Waits until a server listens on the port.
