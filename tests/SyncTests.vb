@@ -95,7 +95,8 @@ Public Class SyncTests
         File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"), "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2597/update.lst" & vbLf)
         Using P = Programm(" /profil:2")
             Try
-                ' The main window shows once its Load has compared.
+                ' A first start asks once how often to look for updates (R1); then the main window shows once its Load has compared.
+                Xdotool("search --sync --onlyvisible --name ""^LiveUpdate$"" windowactivate --sync key Return")
                 Dim Fenster = Xdotool("search --sync --onlyvisible --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
                 Threading.Thread.Sleep(3000)
                 For Each Taste In {"alt+k", "a", "q"}
