@@ -250,7 +250,7 @@ Public Class FtpTests
 
     ' Waits for the window, types Text into its focused field and presses Enter.
     Private Shared Sub Tippe(Fenster As String, Text As String)
-        Dim Id = Xdotool("search --sync --name """ & Fenster & """").Split(ChrW(10))(0).Trim()
+        Dim Id = Xdotool("search --sync --name """ & Fenster & """", 90).Split(ChrW(10))(0).Trim()
         Threading.Thread.Sleep(1000)
         If Text <> "" Then Xdotool("windowactivate --sync " & Id & " type --delay 50 """ & Text & """")
         Xdotool("windowactivate --sync " & Id & " key Return")

@@ -61,9 +61,9 @@ Public Module Umgebung
         End Using
     End Function
 
-    ' xdotool (30 s at most); its output.
-    Public Function Xdotool(Argumente As String) As String
-        Dim Info As New ProcessStartInfo("timeout", "30 xdotool " & Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+    ' xdotool (Sekunden at most); its output.
+    Public Function Xdotool(Argumente As String, Optional Sekunden As Integer = 30) As String
+        Dim Info As New ProcessStartInfo("timeout", Sekunden & " xdotool " & Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)
             Dim Ausgabe = P.StandardOutput.ReadToEnd()
             P.WaitForExit()
