@@ -233,6 +233,7 @@ Public Class FtpTests
     End Function
 
     Private Shared Function StarteAsync(Programm As String, Argumente As String, Optional Home As String = Nothing) As Process
+        BeendeTrayProgramme("")
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
         Info.WorkingDirectory = InstallOrdner
         Info.UseShellExecute = False

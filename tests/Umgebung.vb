@@ -110,11 +110,12 @@ Public Module Umgebung
     End Function
 
     ' Each FileLogger start also starts the tray program (under Mono it can't see one already running by name):
-    ' ends the tray programs of the install folder, so that a test of FLS meets only its own.
-    Public Sub BeendeTrayProgramme()
+    ' ends the tray programs of the install folder, so that a test of FLS meets only its own. With Programm = "",
+    ' every program of the install folder that an earlier test left open ends (its windows would take the keys).
+    Public Sub BeendeTrayProgramme(Optional Programm As String = "fls.exe")
         For Each Id In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(n) n.All(AddressOf Char.IsDigit))
             Try
-                If File.ReadAllText("/proc/" & Id & "/cmdline").ToLower.Contains(Path.Combine(InstallOrdner, "fls.exe").ToLower) Then Process.GetProcessById(CInt(Id)).Kill()
+                If File.ReadAllText("/proc/" & Id & "/cmdline").ToLower.Contains(Path.Combine(InstallOrdner, Programm).ToLower) Then Process.GetProcessById(CInt(Id)).Kill()
             Catch ex As Exception
             End Try
         Next
