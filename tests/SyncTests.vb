@@ -150,6 +150,21 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
+    ' F18: a shortcut file after the run is handed on to LinkStart.exe, which runs its profile (here the mirror
+    ' with generations) once this run has ended.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitFolgeverknuepfung()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Dim Link = Path.Combine(Ordner, "Folge 3.filelogger")
+        File.WriteAllText(Link, "/db:" & Db & " /profil:3 /autostart /generation:3 /generationsuffix:Gen" & vbCrLf)
+        Assert.Equal(0, Lauf(2, " /url:" & Link))
+        Dim Ende = Now.AddSeconds(60)
+        While Not File.Exists(Path.Combine(Rechts & "Gen 1", "a.txt")) AndAlso Now < Ende
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts & "Gen 1", "a.txt")))
+    End Sub
+
     ' F18: a program before and a URL after run (the URL through flb.exe), the run synchronises, writes its log and
     ' mails it (zipped past /logfilesize) to the SMTP server of /smtpserver, then ends.
     <Fact>

@@ -1362,11 +1362,11 @@ Module Standard
             End If
 
             ' All double quotes are removed. If what remains names an existing file, that file's
-            ' content is used as the command line.
+            ' content, without the line break FLL ends it with, is used as the command line.
             Kommandos = Replace(Kommandos, Chr(34), "")
 
             If File.Exists(Kommandos) Then
-                Kommandos = MyIO.FileInput(Kommandos)
+                Kommandos = Replace(MyIO.FileInput(Kommandos), vbNewLine, "")
             End If
 
         End If
