@@ -121,7 +121,8 @@ Public Class FtpTests
         Assert.Equal("zwei neu", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
     End Sub
 
-    ' F15 with ftp_packen and ftp_setdate Original: each folder's files go up as file.zip with the unpack script, which
+    ' F15 with ftp_packen, ftp_zippen and ftp_setdate Original: each folder's files go up as file.zip, compressed to
+    ' file.zip.gz by gzip.exe, with the unpack script, which
     ' the project URL (php on 127.0.0.1:8093 over the FTP folder) unpacks; the files keep their dates, nothing else stays.
     <Fact>
     Public Sub FtpUploadGepackt()
@@ -134,7 +135,7 @@ Public Class FtpTests
         Dim Home = NeuerOrdner("home")
         Dim Db = Projekt(3, Lokal, "ziel/", False, 2121, "fl", "pw")
         Assert.True(Datenbank.DBO())
-        Assert.True(Datenbank.DBE("UPDATE profile SET ftp_packen=-1, ftp_setdate=1, projekturl='http://127.0.0.1:8093/' WHERE profil_id=3", False, False))
+        Assert.True(Datenbank.DBE("UPDATE profile SET ftp_packen=-1, ftp_zippen=-1, ftp_setdate=1, projekturl='http://127.0.0.1:8093/' WHERE profil_id=3", False, False))
         Datenbank.DBC()
         Dim Php = Process.Start(New ProcessStartInfo("php", "-S 127.0.0.1:8093 -t " & Server) With {.UseShellExecute = False, .RedirectStandardError = True})
         Try
@@ -147,6 +148,7 @@ Public Class FtpTests
             Php.Kill()
         End Try
         Assert.Contains("GET /ziel/sub/entpacken", Php.StandardError.ReadToEnd())
+        Assert.True(File.Exists(Path.Combine(Home, ".config", "FileLogger", "Temp", "file.zip.gz")))
         Assert.Equal({"eins.txt"}, Directory.GetFiles(Path.Combine(Server, "ziel")).Select(Function(d) Path.GetFileName(d)))
         Assert.Equal("zwei", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
         Assert.Equal(#3/4/2025#, File.GetLastWriteTime(Path.Combine(Server, "ziel", "eins.txt")).Date)

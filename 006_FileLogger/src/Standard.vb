@@ -1849,7 +1849,7 @@ Module Standard
 
         If Komprimieren Then
             ' The last argument True makes Shell wait until gzip has finished.
-            Shell("gzip.exe " & Chr(34) & "Temp\file.zip" & Chr(34), AppWinStyle.Hide, True)
+            Shell("gzip.exe " & Chr(34) & AppData & "Temp\file.zip" & Chr(34), AppWinStyle.Hide, True)
         End If
 
     End Sub
