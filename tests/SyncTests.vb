@@ -133,6 +133,30 @@ Public Class SyncTests
         Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
     End Sub
 
+    ' F8 /directcopy: the mirror copies straight from the source's listing and deletes what the target holds beyond it.
+    <Fact>
+    Public Sub SpiegelungDirectCopy()
+        Schreibe(Path.Combine(Links, "Unter ordner", "neu.txt"), "neu")
+        Schreibe(Path.Combine(Rechts, "nur im Ziel.txt"), "weg")
+        Assert.Equal(0, Lauf(3, " /directcopy"))
+        Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
+    End Sub
+
+    ' F18 /shutdown: after the run Shutdown.exe counts down and asks for standby, which the stand-in only records.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitShutdown()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Assert.Equal(0, Lauf(3, " /shutdown:5"))
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts, "a.txt")))
+        Dim Protokoll = Path.Combine(Home, ".local", "share", "FileLogger", "shutdown-standin.log")
+        Dim Ende = Now.AddSeconds(40)
+        While Not File.Exists(Protokoll) AndAlso Now < Ende
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.Contains("Shutdown.exe SetSuspendState Suspend", File.ReadAllText(Protokoll))
+    End Sub
+
     ' F8, F13: a mirror with generations writes each run into the next generation folder beside the target
     ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu.
     <Fact>
