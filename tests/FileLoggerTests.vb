@@ -179,4 +179,119 @@ Public Class FileLoggerTests
             F.Close()
         End Using
     End Sub
+    ' ---- FileLogger.exe started from the install folder and driven through its window (F6, F19, F20, F22, F24) ----
+
+    ' A home of its own: the ini with the given [Standard] lines, LiveUpdate's check frequency
+    ' (-1 no check, 0 at each start with the last check long ago), and an xdg-open that notes what it opens.
+    Private Function NeuesHeim(Frequenz As Integer, ParamArray Zeilen() As String) As String
+        Dim Heim = NeuerOrdner("heim")
+        Directory.CreateDirectory(Path.Combine(Heim, ".config", "FileLogger"))
+        File.WriteAllText(IniIn(Heim), "[Standard]" & vbLf & String.Join(vbLf, Zeilen) & vbLf)
+        Dim Registry = Path.Combine(Heim, ".mono", "registry", "CurrentUser", "software", "vb and vba program settings", "dallemexliveupdate", "filelogger")
+        Directory.CreateDirectory(Registry)
+        File.WriteAllText(Path.Combine(Registry, "values.xml"), "<values><value name=""Datum"" type=""string"">2020-01-01 00:00:00</value><value name=""Frequenz"" type=""string"">" & Frequenz & "</value></values>")
+        Directory.CreateDirectory(Path.Combine(Heim, "bin"))
+        File.WriteAllText(Path.Combine(Heim, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Path.Combine(Heim, "geöffnet.txt") & """" & vbLf)
+        Befehl("chmod", "+x """ & Path.Combine(Heim, "bin", "xdg-open") & """")
+        Return Heim
+    End Function
+
+    Private Shared Function IniIn(Heim As String) As String
+        Return Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
+    End Function
+
+    ' A project database in Heim, named in its ini: group Büro (2) with the two-way profiles Dokumente (3, selected
+    ' at start) and Fotos (4), each with a stored file row; source and target are empty folders.
+    Private Function NeuesProjekt(Heim As String) As String
+        Dim Db = Path.Combine(Heim, "Projekt.mdb")
+        File.Copy(Vorlage, Db)
+        Directory.CreateDirectory(Path.Combine(Heim, "links"))
+        Directory.CreateDirectory(Path.Combine(Heim, "rechts"))
+        FL.Datenbank.DataSource = Db
+        Assert.True(FL.Datenbank.DBO())
+        For Each Anweisung In {"INSERT INTO Profile (profil_id, parent_id, profil, profil_path, gruppe, synchrontyp) VALUES (2, 1, 'Büro', '1.2', -1, 1)",
+                         "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (3, 2, 'Dokumente', '1.2.3', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
+                         "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (4, 2, 'Fotos', '1.2.4', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
+                         "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (3, 'a.txt', 1)",
+                         "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (4, 'b.txt', 2)",
+                         "UPDATE _projekt SET letztesProfil = 3"}
+            Assert.True(FL.Datenbank.DBE(Anweisung, False, False), Anweisung)
+        Next
+        FL.Datenbank.DBC()
+        Ini.IniSchreibe("Standard", "Projektdatenbank", Db, IniIn(Heim))
+        Return Db
+    End Function
+
+    Private Function WertIn(Db As String, Sql As String) As Object
+        FL.Datenbank.DataSource = Db
+        Return Wert(Sql)
+    End Function
+
+    ' Starts FileLogger.exe with Heim as its home and returns its main window once shown.
+    Private Function StarteFileLogger(Heim As String) As String
+        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """") With {.WorkingDirectory = InstallOrdner, .UseShellExecute = False}
+        Info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Info.EnvironmentVariables("HOME") = Heim
+        Info.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
+        Info.EnvironmentVariables.Remove("XDG_DATA_HOME")
+        Info.EnvironmentVariables("PATH") = Path.Combine(Heim, "bin") & ":" & Environment.GetEnvironmentVariable("PATH")
+        Process.Start(Info).Dispose()
+        Return Fenster("FileLogger - Projekt: .*")
+    End Function
+
+    ' The first visible window whose whole title matches Titel (a pattern), waited for.
+    Private Function Fenster(Titel As String) As String
+        Return Xdotool("search --sync --onlyvisible --name ""^" & Titel & "$""", 60).Split(ChrW(10))(0).Trim()
+    End Function
+
+    ' Waits for the window, then sends it the keys.
+    Private Sub Taste(Titel As String, Tasten As String)
+        Dim Id = Fenster(Titel)
+        Assert.NotEqual("", Id)
+        Threading.Thread.Sleep(1500)
+        Xdotool("windowactivate --sync " & Id & " key --delay 150 " & Tasten)
+        Threading.Thread.Sleep(700)
+    End Sub
+
+    ' Ends every program that runs with Heim as its home (FileLogger, the tray program, what they started).
+    Private Sub Beende(Heim As String)
+        For Each Eintrag In Directory.GetDirectories("/proc")
+            Dim Id As Integer
+            If Integer.TryParse(Path.GetFileName(Eintrag), Id) AndAlso Id <> Process.GetCurrentProcess.Id Then
+                Try
+                    If File.ReadAllText(Eintrag & "/environ").Contains("HOME=" & Heim & ChrW(0)) Then Process.GetProcessById(Id).Kill()
+                Catch ex As Exception
+                End Try
+            End If
+        Next
+    End Sub
+
+    ' F6: Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it, "Synchronstatus ... zurücksetzen" forgets its stored files, Löschen deletes it.
+    <Fact>
+    Public Sub F6_EigenschaftenUmbenennenZuruecksetzenLoeschen()
+        Dim Heim = NeuesHeim(-1)
+        Dim Db = NeuesProjekt(Heim)
+        Try
+            Dim Haupt = StarteFileLogger(Heim)
+            ' Bearbeiten > Eigenschaften: the new name in the dialog, OK.
+            Taste("FileLogger - Projekt: Projekt", "alt+b e")
+            Taste("Profileinstellungen", "ctrl+a B e l e g e Return")
+            Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege"))
+            ' F2 edits the node's label.
+            Taste("FileLogger - Projekt: Projekt", "F2 End space A l t Return")
+            Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege Alt"))
+            ' Bearbeiten > Synchronstatus im Profil ... zurücksetzen (the third item; the first is selected when the menu opens).
+            Taste("FileLogger - Projekt: Projekt", "alt+b Down Down Return")
+            Taste("  Warnung", "Return")
+            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=3")) = 0))
+            ' Bearbeiten > Löschen.
+            Taste("FileLogger - Projekt: Projekt", "alt+b l")
+            Taste("  Frage", "Return")
+            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id=3")) = 0))
+            Assert.Equal(1L, CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=4")))
+            Assert.Equal("Fotos", WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=4"))
+        Finally
+            Beende(Heim)
+        End Try
+    End Sub
 End Class
