@@ -244,11 +244,11 @@ Public Class FileLoggerTests
         Return Xdotool("search --sync --onlyvisible --name ""^" & Titel & "$""", 60).Split(ChrW(10))(0).Trim()
     End Function
 
-    ' Waits for the window, then sends it the keys.
-    Private Sub Taste(Titel As String, Tasten As String)
+    ' Waits for the window and Sekunden more (its Load and Activated), then sends it the keys.
+    Private Sub Taste(Titel As String, Tasten As String, Optional Sekunden As Integer = 1)
         Dim Id = Fenster(Titel)
         Assert.NotEqual("", Id)
-        Threading.Thread.Sleep(1500)
+        Threading.Thread.Sleep(500 + Sekunden * 1000)
         Xdotool("windowactivate --sync " & Id & " key --delay 150 " & Tasten)
         Threading.Thread.Sleep(700)
     End Sub
@@ -293,5 +293,39 @@ Public Class FileLoggerTests
         Finally
             Beende(Heim)
         End Try
+    End Sub
+    ' F19: Bearbeiten > Verknüpfung erstellen starts FLL for the selected profile (the shortcut it saves is the effect);
+    ' Datei > Verknüpfungen lists and runs it (the profile's compare writes its log); "Verknüpfungen bearbeiten..." starts FLL's file choice.
+    <Fact>
+    Public Sub F19_VerknuepfungErstellenStartenBearbeiten()
+        Dim Heim = NeuesHeim(-1)
+        Dim Db = NeuesProjekt(Heim)
+        Dim Link = Path.Combine(Heim, ".config", "FileLogger", "Verknüpfungen", "Dokumente.filelogger")
+        Dim Logfiles = Path.Combine(Heim, ".config", "FileLogger", "Logfiles")
+        Try
+            Dim Haupt = StarteFileLogger(Heim)
+            Taste("FileLogger - Projekt: Projekt", "alt+b v")
+            Taste("Verkn.*pfung erstellen", "Return", 4)
+            Taste("Verkn.*pfung speichern", "Return")
+            Assert.True(Warte(Function() File.Exists(Link)))
+            Assert.Equal("/db:" & Db & " /profil:3", File.ReadAllText(Link).TrimEnd())
+            Verknüpfungsmenü(Haupt, 134)
+            Taste("  Info", "Return")
+            Assert.True(Warte(Function() Directory.GetFiles(Logfiles, "*.log").Any(Function(d) File.ReadAllText(d).Contains("Dokumente (ID: 3)"))))
+            Verknüpfungsmenü(Haupt, 162)
+            Assert.NotEqual("", Fenster("Verkn.*pfung ausw.*hlen"))
+        Finally
+            Beende(Heim)
+        End Try
+    End Sub
+
+    ' Datei > Verknüpfungen > the item at height Y (first 134, last 162): by the mouse, as Mono opens this menu by no key
+    ' (matchbox shows the main window at the screen's top left).
+    Private Sub Verknüpfungsmenü(Haupt As String, Y As Integer)
+        Xdotool("windowactivate --sync " & Haupt)
+        For Each Schritt In {"mousemove 44 35 click 1", "mousemove 106 132", "mousemove 396 " & Y & " click 1"}
+            Threading.Thread.Sleep(1000)
+            Xdotool(Schritt)
+        Next
     End Sub
 End Class
