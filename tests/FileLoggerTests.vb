@@ -328,4 +328,35 @@ Public Class FileLoggerTests
             Xdotool(Schritt)
         Next
     End Sub
+    ' F20: Aktionen > Aufräumen > leere Ordner löschen (the folder offered is the last one chosen, from the ini) deletes the
+    ' empty folders below it and logs them; Papierkörbe leeren empties the trash.
+    <Fact>
+    Public Sub F20_LeereOrdnerUndPapierkorb()
+        Dim Heim = NeuesHeim(-1)
+        NeuesProjekt(Heim)
+        Dim Ordner = Path.Combine(Heim, "aufräumen")
+        Directory.CreateDirectory(Path.Combine(Ordner, "leer", "auch leer"))
+        Directory.CreateDirectory(Path.Combine(Ordner, "voll"))
+        File.WriteAllText(Path.Combine(Ordner, "voll", "datei.txt"), "x")
+        Ini.IniSchreibe("FileLogger - Projekt: Projekt", "LeereOrdnerLöschen", Ordner, IniIn(Heim))
+        Dim Papierkorb = Path.Combine(Heim, ".local", "share", "Trash")
+        Directory.CreateDirectory(Path.Combine(Papierkorb, "files"))
+        File.WriteAllText(Path.Combine(Papierkorb, "files", "alt.txt"), "x")
+        Try
+            StarteFileLogger(Heim)
+            Taste("FileLogger - Projekt: Projekt", "alt+k Up Right Return")
+            Taste("Browse For Folder", "Return")
+            Taste("  Frage", "Return")
+            Assert.True(Warte(Function() Not Directory.Exists(Path.Combine(Ordner, "leer"))))
+            Assert.True(File.Exists(Path.Combine(Ordner, "voll", "datei.txt")))
+            Assert.Contains(Path.Combine(Ordner, "leer", "auch leer"), File.ReadAllText(Directory.GetFiles(Path.Combine(Heim, ".config", "FileLogger", "Logfiles"), "*.log").Single()))
+            ' "Alle leeren Ordner wurden gelöscht." (OK), then Papierkörbe leeren.
+            Xdotool("key Return")
+            Taste("FileLogger - Projekt: Projekt", "alt+k Up Right Down Return")
+            Taste("  Frage", "Return")
+            Assert.True(Warte(Function() Directory.GetFiles(Path.Combine(Papierkorb, "files")).Length = 0))
+        Finally
+            Beende(Heim)
+        End Try
+    End Sub
 End Class
