@@ -227,8 +227,8 @@ Public Class FileLoggerTests
         Return Wert(Sql)
     End Function
 
-    ' Starts FileLogger.exe with Heim as its home and returns its main window once shown.
-    Private Function StarteFileLogger(Heim As String) As String
+    ' Starts FileLogger.exe with Heim as its home.
+    Private Sub StarteFileLogger(Heim As String)
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, "FileLogger.exe") & """") With {.WorkingDirectory = InstallOrdner, .UseShellExecute = False}
         Info.EnvironmentVariables("MONO_IOMAP") = "all"
         Info.EnvironmentVariables("HOME") = Heim
@@ -236,8 +236,7 @@ Public Class FileLoggerTests
         Info.EnvironmentVariables.Remove("XDG_DATA_HOME")
         Info.EnvironmentVariables("PATH") = Path.Combine(Heim, "bin") & ":" & Environment.GetEnvironmentVariable("PATH")
         Process.Start(Info).Dispose()
-        Return Fenster("FileLogger - Projekt: .*")
-    End Function
+    End Sub
 
     ' The first visible window whose whole title matches Titel (a pattern), waited for.
     Private Function Fenster(Titel As String) As String
@@ -272,7 +271,7 @@ Public Class FileLoggerTests
         Dim Heim = NeuesHeim(-1)
         Dim Db = NeuesProjekt(Heim)
         Try
-            Dim Haupt = StarteFileLogger(Heim)
+            StarteFileLogger(Heim)
             ' Bearbeiten > Eigenschaften: the new name in the dialog, OK.
             Taste("FileLogger - Projekt: Projekt", "alt+b e")
             Taste("Profileinstellungen", "ctrl+a B e l e g e Return")
@@ -303,7 +302,8 @@ Public Class FileLoggerTests
         Dim Link = Path.Combine(Heim, ".config", "FileLogger", "Verknüpfungen", "Dokumente.filelogger")
         Dim Logfiles = Path.Combine(Heim, ".config", "FileLogger", "Logfiles")
         Try
-            Dim Haupt = StarteFileLogger(Heim)
+            StarteFileLogger(Heim)
+            Dim Haupt = Fenster("FileLogger - Projekt: Projekt")
             Taste("FileLogger - Projekt: Projekt", "alt+b v")
             Taste("Verkn.*pfung erstellen", "Return", 4)
             Taste("Verkn.*pfung speichern", "Return")
@@ -358,5 +358,45 @@ Public Class FileLoggerTests
         Finally
             Beende(Heim)
         End Try
+    End Sub
+    ' F22: the check at start finds a component newer than the installed one in the list at [Standard] UpdateUrl and,
+    ' confirmed, starts LiveUpdate.exe on that list; Hilfe > LiveUpdate starts it again.
+    <Fact>
+    Public Sub F22_UpdatePruefungBeimStartUndAusDemMenue()
+        Dim Server = NeuerOrdner("updateliste")
+        File.WriteAllText(Path.Combine(Server, "update.lst"), "/komponente:Probe /kategorie:alle /version:1.0.0 /vergleich:fehlt_" & Guid.NewGuid().ToString("N") & ".txt /url:http://127.0.0.1:2680/probe.txt /ziel:" & vbLf)
+        Dim Heim = NeuesHeim(0, "UpdateUrl=http://127.0.0.1:2680/update.lst")
+        NeuesProjekt(Heim)
+        Dim Ausgabe As New System.Text.StringBuilder
+        Using Http = StarteServer("-m http.server 2680 --bind 127.0.0.1 --directory " & Server, 2680, Ausgabe)
+            Try
+                StarteFileLogger(Heim)
+                ' "Möchten Sie das LiveUpdate starten?" (Ja): LiveUpdate shows its window and reads the same list.
+                Dim Abrufe = Function() Text(Ausgabe).Split(ChrW(10)).Count(Function(z) z.Contains("GET /update.lst"))
+                Fenster("  Frage")
+                Dim Vorher = Abrufe()
+                Taste("  Frage", "Return")
+                Assert.NotEqual("", Fenster("FileLogger - LiveUpdate"))
+                Assert.True(Warte(Function() Abrufe() > Vorher))
+                BeendeLiveUpdate(Heim)
+                Vorher = Abrufe()
+                Taste("FileLogger - Projekt: Projekt", "alt+h l")
+                Assert.NotEqual("", Fenster("FileLogger - LiveUpdate"))
+                Assert.True(Warte(Function() Abrufe() > Vorher))
+            Finally
+                Beende(Heim)
+                If Not Http.HasExited Then Http.Kill()
+            End Try
+        End Using
+    End Sub
+
+    Private Sub BeendeLiveUpdate(Heim As String)
+        For Each Eintrag In Directory.GetDirectories("/proc")
+            Try
+                If File.ReadAllText(Eintrag & "/environ").Contains("HOME=" & Heim & ChrW(0)) AndAlso File.ReadAllText(Eintrag & "/cmdline").Contains("liveupdate.exe") Then Process.GetProcessById(CInt(Path.GetFileName(Eintrag))).Kill()
+            Catch ex As Exception
+            End Try
+        Next
+        Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^FileLogger - LiveUpdate$""", 5) = ""))
     End Sub
 End Class
