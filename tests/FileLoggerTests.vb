@@ -399,4 +399,29 @@ Public Class FileLoggerTests
         Next
         Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^FileLogger - LiveUpdate$""", 5) = ""))
     End Sub
+    ' F22: a FileLogger.exe of another date in the folder [Standard] UpdateOrdnerLokal makes the start hand over to
+    ' DBW.exe (local update), which copies the folder's newer files into the program folder.
+    <Fact>
+    Public Sub F22_LokalesUpdateStartetDBW()
+        Dim Lokal = NeuerOrdner("lokal")
+        Dim Name = "probe_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
+        File.WriteAllText(Path.Combine(Lokal, "FileLogger.exe"), "alt")
+        File.SetLastWriteTime(Path.Combine(Lokal, "FileLogger.exe"), #1/1/2001#)
+        Directory.CreateDirectory(Path.Combine(Lokal, "Hilfe"))
+        File.WriteAllText(Path.Combine(Lokal, "Hilfe", Name), "neu")
+        Dim Heim = NeuesHeim(-1, "UpdateOrdnerLokal=" & Lokal)
+        Dim Ziel = Path.Combine(InstallOrdner, "Hilfe", Name)
+        Try
+            StarteFileLogger(Heim)
+            ' "Es wurden aktualisierte Programmkomponenten gefunden." (OK)
+            Taste("  Info", "Return")
+            Assert.True(Warte(Function() File.Exists(Ziel) AndAlso File.ReadAllText(Ziel) = "neu"))
+            ' The older FileLogger.exe of the folder is not copied.
+            Assert.True(New FileInfo(Path.Combine(InstallOrdner, "FileLogger.exe")).Length > 3)
+        Finally
+            ' DBW restarts FileLogger through luc.exe, which asks again.
+            Beende(Heim)
+            File.Delete(Ziel)
+        End Try
+    End Sub
 End Class
