@@ -244,6 +244,23 @@ Public Class HelperProgramsTests
         Assert.Contains("Win32Shutdown 4 Abmelden erzwungen", Protokollzeilen()(Vorher + 1))
     End Sub
 
+    ' F23, S1: Info... starts FLI.exe in the program folder: FileLogger's about box with the licence state and the
+    ' version of each component beside it; OK ends it.
+    <Fact>
+    Public Sub F23_S1_Info_ZeigtLizenzUndKomponenten()
+        Using P = StarteProgramm("FLI.exe", "")
+            Try
+                Assert.NotEqual("", Xdotool("search --sync --name ""^FileLogger - Version 3\.0\.0\.0"""))
+                Assert.NotEqual("", Xdotool("search --name ""FLS - Version """))
+                Assert.NotEqual("", Xdotool("search --name ""^nicht registrierte Demoversion$"""))
+                Xdotool("key Return")
+                Assert.True(P.WaitForExit(15000))
+            Finally
+                If Not P.HasExited Then P.Kill()
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub D2_ShutDown_KontextmenueWaehltNeustart()
         Dim Vorher = Protokollzeilen().Length
