@@ -515,17 +515,17 @@ Partial Public Class FileLogger
         Database.Datenbank.DSO("", True)
         Database.Datenbank.Ds.Read()
         Datenbank = Database.Datenbank.Ds.Item("profil_path")
-        ' When the flag is set, the drive and name replace the first two characters of the
-        ' original path, e.g. "C:\Backup\X" with drive D and name Gen1 gives "D:\Gen1" &
+        ' When the flag is set, the drive and name replace the drive part of the original path
+        ' (its first two characters; on Linux the drive's folder), e.g. "C:\Backup\X" with drive D and name Gen1 gives "D:\Gen1" &
         ' "\Backup\X" = "D:\Gen1\Backup\X".
         If CBool(Item(3)) Then
             Database.Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" _
-                                      & Replace(Item(1), "'", "''") & ":\" & Replace(Item(2), "'", "''") & "' & Mid([zielordner_original],3)")
+                                      & Replace(Laufwerkswurzel(Item(1)), "'", "''") & "\" & Replace(Item(2), "'", "''") & "' & Mid([zielordner_original]," & Len(Laufwerkswurzel(Item(1))) + 1 & ")")
         Else
             ' When the flag is not set, only the drive letter is swapped and the name is appended
             ' with no separator, e.g. "C:\Backup\X" gives "D:\Backup\XGen1".
             Database.Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" _
-                                      & Replace(Item(1), "'", "''") & "' & Mid([zielordner_original],2) & '" & Replace(Item(2), "'", "''") & "'")
+                                      & Replace(Laufwerkswurzel(Item(1)), "'", "''") & "' & Mid([zielordner_original]," & Len(Laufwerkswurzel(Item(1))) + 1 & ") & '" & Replace(Item(2), "'", "''") & "'")
         End If
 
         ' The update hits every profile whose profil_path starts with the selected profile's path,

@@ -502,14 +502,14 @@ Module Standard
                 If Not cmdGenerationUmbenennen Then
 
                     GenerationenZähler = 1
-                    FileOpen(1, cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.tmp", OpenMode.Output)
+                    FileOpen(1, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.tmp", OpenMode.Output)
                     ' Line format on the target drive: time stamp, tab, suffix and generation
                     ' number, e.g. "Sicherung 2" after the tab.
                     PrintLine(1, NowText & vbTab & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
                     TextGen = ""
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then
-                        FileOpen(2, cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log", OpenMode.Input)   'Datei öffnen
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then
+                        FileOpen(2, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log", OpenMode.Input)   'Datei öffnen
 
                         Do While Not EOF(2)
 
@@ -530,16 +530,16 @@ Module Standard
                     End If
                     FileClose()
 
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
-                        Kill(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
+                        Kill(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
                     End If
 
-                    Rename(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.tmp", cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    Rename(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.tmp", Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
 
                 Else
 
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
-                        Kill(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
+                        Kill(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
                     End If
 
                 End If

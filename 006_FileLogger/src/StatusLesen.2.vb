@@ -236,7 +236,7 @@ Wiederholung:
                     If cmdDriveAround = True Then
                         'CriteriaTexte eliminieren die ein Laufwerk aus der Suche ausschließen
                         Einzelprofil = Not Directory.Exists(LaufwerkVon(Zielordner)) _
-                                       Or InStr(Laufwerke, Zielordner.Substring(0, 2)) _
+                                       Or InStr(Laufwerke, Laufwerksname(Zielordner)) _
                                        Or Laufwerke = ""
                     Else
                         Laufwerke = ""
@@ -247,7 +247,7 @@ Wiederholung:
                         'Zielordner auswählen
                         If Not IsNothing((cmdDrives)) Then
 
-                            cmdDriveAlt = UCase(Zielordner.Substring(0, 2))
+                            cmdDriveAlt = UCase(Laufwerksname(Zielordner))
                             cmdDriveNeu = ""
                             LaufwerkZustand = ""
                             LaufwerkMirror = ""
@@ -278,13 +278,13 @@ Wiederholung:
                                     LaufwerkMirror = LaufwerkMirror & Lok & ": "
                                 End If
 
-                                If Directory.Exists(Lok & ":") Then
+                                If Directory.Exists(Laufwerkswurzel(Lok)) Then
                                     LaufwerkZustand = Lok & ":"
                                 Else
                                     Laufwerke = Laufwerke & Lok & ":"
                                 End If
 
-                                If InStr(Laufwerke, Lok & ":") = 0 And Directory.Exists(Lok & ":") Then
+                                If InStr(Laufwerke, Lok & ":") = 0 And Directory.Exists(Laufwerkswurzel(Lok)) Then
                                     cmdDriveNeu = Lok & ":"
                                     Laufwerke = Laufwerke & Lok & ":"
                                     StatusMaxValue += 2
@@ -312,7 +312,7 @@ Wiederholung:
                             End If
 
                             If cmdDriveNeu = "" Then
-                                FehlerString = "Das Ziellaufwerk " & UCase(Zielordner.Substring(0, 2)) & " und Alternativlaufwerk(e) " & LaufwerkMirror & " konnte(n) nicht gefunden werden! Überprüfen Sie, ob eine Netzwerkverbindung besteht bzw. die entsprechenden externen Datenträger ordnungsgemäß angeschlossen und in Bereitschaft sind."
+                                FehlerString = "Das Ziellaufwerk " & UCase(Laufwerksname(Zielordner)) & " und Alternativlaufwerk(e) " & LaufwerkMirror & " konnte(n) nicht gefunden werden! Überprüfen Sie, ob eine Netzwerkverbindung besteht bzw. die entsprechenden externen Datenträger ordnungsgemäß angeschlossen und in Bereitschaft sind."
                                 Abbruch = True
                                 Exit While
                             End If
@@ -321,7 +321,7 @@ Wiederholung:
                             If Zielordner.StartsWith("\\") Then
                                 FehlerString = "Auf der Netzwerkpfad '" & Zielordner & "' konnte nicht zugegriffen werden!"
                             Else
-                                FehlerString = "Das Laufwerk " & UCase(Zielordner.Substring(0, 2)) & " konnte nicht gefunden werden!"
+                                FehlerString = "Das Laufwerk " & UCase(Laufwerksname(Zielordner)) & " konnte nicht gefunden werden!"
                             End If
 
                             Abbruch = True
@@ -356,17 +356,17 @@ Weiter:
 
             ' Targets are first restored from zielordner_original, so the letter swap always
             ' starts from the configured paths. Then sources on the old drive and all pool targets
-            ' get the new letter; Mid from position 3 keeps everything after "X:".
+            ' get the new letter; Mid keeps everything after the drive part ("X:", on Linux its folder).
             Datenbank.Sql("UPDATE Profile SET zielordner = zielordner_original ")
             Datenbank.DBE("", True, True)
 
-            Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.quellordner = '" & cmdDriveNeu & "' & Mid([quellordner],3)")
-            Datenbank.Sql("WHERE (((Left([quellordner],2))='" & cmdDriveAlt & "'));")
+            Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.quellordner = '" & Laufwerkswurzel(cmdDriveNeu) & "' & Mid([quellordner]," & Len(LaufwerkVon(Zielordner)) + 1 & ")")
+            Datenbank.Sql("WHERE (((Left([quellordner]," & Len(LaufwerkVon(Zielordner)) & "))='" & LaufwerkVon(Zielordner) & "'));")
             Datenbank.DBE("", True, True)
 
             L = L + Datenbank.DBEResult
 
-            Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.zielordner = '" & cmdDriveNeu & "' & Mid([zielordner],3)")
+            Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.zielordner = '" & Laufwerkswurzel(cmdDriveNeu) & "' & Mid([zielordner]," & Len(LaufwerkVon(Zielordner)) + 1 & ")")
             Datenbank.DBE("", True, True)
 
             L = L + Datenbank.DBEResult
@@ -375,12 +375,12 @@ Weiter:
             ' new letter back to the old one.
             If L <= 0 Then
 
-                Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.quellordner = '" & cmdDriveAlt & "' & Mid([quellordner],3)")
-                Datenbank.Sql("WHERE (((Left([quellordner],2))='" & cmdDriveNeu & "'));")
+                Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.quellordner = '" & LaufwerkVon(Zielordner) & "' & Mid([quellordner]," & Len(Laufwerkswurzel(cmdDriveNeu)) + 1 & ")")
+                Datenbank.Sql("WHERE (((Left([quellordner]," & Len(Laufwerkswurzel(cmdDriveNeu)) & "))='" & Laufwerkswurzel(cmdDriveNeu) & "'));")
                 Datenbank.DBE("", True, True)
 
-                Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.zielordner = '" & cmdDriveAlt & "' & Mid([zielordner],3)")
-                Datenbank.Sql("WHERE (((Left([zielordner],2))='" & cmdDriveNeu & "'));")
+                Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.zielordner = '" & LaufwerkVon(Zielordner) & "' & Mid([zielordner]," & Len(Laufwerkswurzel(cmdDriveNeu)) + 1 & ")")
+                Datenbank.Sql("WHERE (((Left([zielordner]," & Len(Laufwerkswurzel(cmdDriveNeu)) & "))='" & Laufwerkswurzel(cmdDriveNeu) & "'));")
 
                 Datenbank.DBE("", True, True)
 
@@ -402,10 +402,10 @@ Weiter:
             If cmdDriveNeu <> "" Then
                 Laufwerk = cmdDriveNeu.Substring(0, 1)
             Else
-                Laufwerk = Zielordner.Substring(0, 1)
+                Laufwerk = Laufwerksname(Zielordner).Substring(0, 1)
             End If
 
-            ' From here cmdDriveNeu is a bare letter; the paths below add ":" again.
+            ' From here cmdDriveNeu is a bare letter; the paths below start at its root folder.
             cmdDriveNeu = Laufwerk
 
             Datenbank.Sql("select guid from _projekt")
@@ -418,7 +418,7 @@ Weiter:
             If cmdGenerationenFullHD = True Then
 
                 cmdAktuelleGeneration = 1
-                GenerationenOrdner = Directory.GetDirectories(cmdDriveNeu & ":\", cmdGenerationSuffix & " *")
+                GenerationenOrdner = Directory.GetDirectories(Laufwerkswurzel(cmdDriveNeu) & "\", cmdGenerationSuffix & " *")
                 Array.Sort(GenerationenOrdner)
                 ' In full-disk mode the allowed number of generations starts from the folders that
                 ' already exist and is then adjusted by free space.
@@ -427,8 +427,8 @@ Weiter:
                 FreierSpeicher = MyIO.FreierSpeicherplatz(cmdDriveNeu.Substring(0, 1)) / 1024 / 1024
 
                 FileSize = 0
-                If File.Exists(cmdDriveNeu & ":\" & cmdGenerationSuffix & ".ini") Then
-                    FileSize = Ini.IniLese(FileLogger.Text, "FileSize", 0, cmdDriveNeu & ":\" & cmdGenerationSuffix & ".ini")
+                If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & ".ini") Then
+                    FileSize = Ini.IniLese(FileLogger.Text, "FileSize", 0, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & ".ini")
                 End If
 
                 ' The size of one generation is cached in the suffix INI on the drive. Only when
@@ -455,7 +455,7 @@ Weiter:
                     Dallemex.Status.Show(Dallemex.Status.StatusAktion.Abschluss, 100, "", "Status", False, "", "", False, 0, Nothing, False, 0, True)
 
                     FileSize = FileSize / 1024 / 1024
-                    Ini.IniSchreibe(FileLogger.Text, "FileSize", FileSize.ToString, cmdDriveNeu & ":\" & cmdGenerationSuffix & ".ini")
+                    Ini.IniSchreibe(FileLogger.Text, "FileSize", FileSize.ToString, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & ".ini")
 
                 End If
 
@@ -492,7 +492,7 @@ Weiter:
                     '   Umbenennungsphase 1:
                     '
                     ' Die Generationsordner vom höchsten Wert her in 3 Ziffern konvertieren, um Verwechslungen zu vermeiden
-                    GenerationenOrdner = Directory.GetDirectories(cmdDriveNeu & ":\", cmdGenerationSuffix & " *")
+                    GenerationenOrdner = Directory.GetDirectories(Laufwerkswurzel(cmdDriveNeu) & "\", cmdGenerationSuffix & " *")
                     LB = New ListBox
                     EntwicklungsOrdner = UnixZeit(Nothing)
                     LocalIndex = ""
@@ -520,7 +520,7 @@ Weiter:
                             LString = LString.Substring(0, LString.Length - 1)
                         Loop
 
-                        LString = System.IO.Path.GetDirectoryName(LB.Items(i)) & cmdGenerationSuffix
+                        LString = Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix
 
                         ' A tail that is not numeric falls back to the list position, and the loop
                         ' below then steps past names that are already taken.
@@ -533,7 +533,7 @@ Weiter:
 
                         While Directory.Exists(LString)
                             LocalIndex += 1
-                            LString = System.IO.Path.GetDirectoryName(LB.Items(i)) & cmdGenerationSuffix
+                            LString = Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix
                             LString = LString & " " & EntwicklungsOrdner & " " & (1000 + CInt(LocalIndex) - 1).ToString
                         End While
 
@@ -544,7 +544,7 @@ Weiter:
                     '   Umbenennungsphase 2:
                     '
                     ' Generationsordner auf dem Speichermedium ermitteln
-                    GenerationenOrdner = Directory.GetDirectories(cmdDriveNeu & ":\", cmdGenerationSuffix & " *")
+                    GenerationenOrdner = Directory.GetDirectories(Laufwerkswurzel(cmdDriveNeu) & "\", cmdGenerationSuffix & " *")
 
                     'Generationsordner auf aktuellen Stand bringen
                     LB.Items.Clear()
@@ -627,7 +627,7 @@ Weiter:
                         Else
 
                             'Quelle neue Generationsnummer
-                            LString = Path.GetDirectoryName(LB.Items(i)) & cmdGenerationSuffix & " " & UmGeneration
+                            LString = Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & UmGeneration
 
                             If Directory.Exists(LB.Items(i)) Then
                                 Rename(LB.Items(i), LString)
@@ -649,23 +649,23 @@ Weiter:
                     ' here.
                     If cmdAktuelleGeneration > cmdGenerationen Then
 
-                        Directory.CreateDirectory(cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & "1")
-                        GenerationenOrdner = Directory.GetDirectories(cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
+                        Directory.CreateDirectory(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
+                        GenerationenOrdner = Directory.GetDirectories(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
                         For Each April In GenerationenOrdner
-                            LString = Replace(April, cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & "1")
+                            LString = Replace(April, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
                             Rename(April, LString)
                         Next
 
-                        GenerationenOrdner = Directory.GetFiles(cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
+                        GenerationenOrdner = Directory.GetFiles(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
                         For Each Q In GenerationenOrdner
-                            LString = Replace(Q, cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & "1")
+                            LString = Replace(Q, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
                             Rename(Q, LString)
                         Next
 
                         Try
-                            System.IO.Directory.Delete(cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, True)
+                            System.IO.Directory.Delete(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, True)
                         Catch ex As Exception
                         End Try
 
@@ -697,17 +697,17 @@ Weiter:
             Datenbank.DBE("", True, True)
 
             ' Example with original "D:\Backup", drive E, suffix "Gen" and generation 1: root mode
-            ' gives "E:\Gen 1\Backup". The other mode gives "E:\BackupGen 1", because Mid from
-            ' position 2 keeps the colon.
+            ' gives "E:\Gen 1\Backup". The other mode gives "E:\BackupGen 1", because Mid keeps
+            ' the original after its drive part.
             If cmdSuffixIsRoot = True Then
                 'Zielordner aktualisieren
 
-                Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" & cmdDriveNeu & ":\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration & "' & Mid([zielordner_original],3)")
+                Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" & Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration & "' & Mid([zielordner_original]," & Len(LaufwerkVon(Zielordner)) + 1 & ")")
 
             Else
 
                 'Zielordner aktualisieren
-                Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" & cmdDriveNeu & "' & Mid([zielordner_original],2) & '" & cmdGenerationSuffix & " " & cmdAktuelleGeneration & "'")
+                Datenbank.Sql("UPDATE Profile SET Profile.zielordner = '" & Laufwerkswurzel(cmdDriveNeu) & "' & Mid([zielordner_original]," & Len(LaufwerkVon(Zielordner)) + 1 & ") & '" & cmdGenerationSuffix & " " & cmdAktuelleGeneration & "'")
 
             End If
 

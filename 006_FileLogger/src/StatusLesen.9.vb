@@ -244,7 +244,7 @@ Partial Public Class StatusLesen
         If Abbruch = False And cmdGenerationenFullHD Then
             ' Total source size in MB, e.g. 5,242,880 bytes gives 5. It is written to an ini named
             ' after cmdGenerationlogName on the drive letter of cmdDriveNeu.
-            Ini.IniSchreibe(My.Forms.FileLogger.Text, "FileSize", (VolleSize / 1024 / 1024).ToString, cmdDriveNeu.Substring(0, 1) & ":\" & Trim(cmdGenerationlogName) & ".ini")
+            Ini.IniSchreibe(My.Forms.FileLogger.Text, "FileSize", (VolleSize / 1024 / 1024).ToString, Laufwerkswurzel(cmdDriveNeu) & "\" & Trim(cmdGenerationlogName) & ".ini")
         End If
         LabelStatusQuelle.Text = ""
         ' A full disk skips the delete pass, so nothing is removed from a target that is
