@@ -179,4 +179,105 @@ Public Class SyncTests
         Assert.Contains("Subject: FileLogger: P2", Text(Post))
         Assert.Contains("filename=logfile.zip", Text(Post))
     End Sub
+
+    ' Drive X: on Linux is a mounted folder named X (as FLS lists drives): a folder bind-mounted on Laufwerke/X.
+    Private ReadOnly Eingehängt As New List(Of String)
+
+    Private Function Laufwerk(Buchstabe As String) As String
+        Dim Wurzel = Path.Combine(Ordner, "Laufwerke", Buchstabe)
+        Directory.CreateDirectory(Wurzel)
+        Directory.CreateDirectory(Wurzel & " Datenträger")
+        Assert.Equal(0, Befehl("mount", "--bind """ & Wurzel & " Datenträger"" """ & Wurzel & """"))
+        Eingehängt.Add(Wurzel)
+        Return Wurzel
+    End Function
+
+    Private Sub Aushängen()
+        For Each Wurzel In Eingehängt
+            Befehl("umount", """" & Wurzel & """")
+        Next
+    End Sub
+
+    ' The mirror profile's target as the profile form stores it (zielordner_original too), and runs of it, one per
+    ' version of a.txt, each two minutes newer.
+    Private Sub Spiegelziel(Ziel As String)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        Assert.True(Datenbank.DBE("UPDATE profile SET zielordner = '" & Ziel & "', zielordner_original = '" & Ziel & "' WHERE profil_id = 3", False, False))
+        Datenbank.DBC()
+    End Sub
+
+    Private Geschrieben As Integer
+
+    Private Sub Läufe(Optionen As String, ParamArray Fassungen() As String)
+        For Each Fassung In Fassungen
+            Geschrieben += 2
+            Schreibe(Path.Combine(Links, "a.txt"), Fassung, Geschrieben)
+            Assert.Equal(0, Lauf(3, Optionen))
+        Next
+    End Sub
+
+    ' F8 drive rotation: with the target's drive K: missing the mirror goes to the first alternative of /drives:;
+    ' /drivearound takes the drives in turn and logs each choice.
+    <Fact>
+    Public Sub SpiegelungMitLaufwerkswechsel()
+        Try
+            Dim M = Laufwerk("M"), N = Laufwerk("N")
+            Spiegelziel(Path.Combine(Ordner, "Laufwerke", "K", "Sicherung"))
+            Läufe(" /drives:M_N", "v1")
+            Assert.Equal("v1", File.ReadAllText(Path.Combine(M, "Sicherung", "a.txt")))
+            Läufe(" /drives:M_N /drivearound", "v2", "v3")
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(M, "Sicherung", "a.txt")))
+            Assert.Equal("v3", File.ReadAllText(Path.Combine(N, "Sicherung", "a.txt")))
+            Assert.EndsWith("gesichert wird: N:", File.ReadLines(Path.Combine(Home, ".config", "FileLogger", "Logfiles", "DriveAround.log")).Last())
+        Finally
+            Aushängen()
+        End Try
+    End Sub
+
+    ' F8, F13 root mode: each run writes into "<suffix> <n>" at the root of the target's drive and lists it in
+    ' Generationen_<profile>_<letter>.log and in the list on the drive.
+    <Fact>
+    Public Sub GenerationenImLaufwerk()
+        Try
+            Dim M = Laufwerk("M")
+            Spiegelziel(Path.Combine(M, "Sicherung"))
+            Läufe(" /generation:3 /generationsuffix:Gen /suffixisroot", "v1", "v2")
+            Assert.Equal("v1", File.ReadAllText(Path.Combine(M, "Gen 1", "Sicherung", "a.txt")))
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(M, "Gen 2", "Sicherung", "a.txt")))
+            Assert.EndsWith(";M:;Gen 2;True", File.ReadLines(Path.Combine(Home, ".config", "FileLogger", "Logfiles", "Generationen_3_M.log")).First())
+            Assert.EndsWith(vbTab & "Gen 2", File.ReadLines(Path.Combine(M, "Gen Generationen.log")).First())
+        Finally
+            Aushängen()
+        End Try
+    End Sub
+
+    ' /generationumbenennen: the newest run is always "<suffix> 1", older ones move up, the oldest past /generation: goes.
+    <Fact>
+    Public Sub GenerationenUmbenennen()
+        Try
+            Dim M = Laufwerk("M")
+            Spiegelziel(Path.Combine(M, "Sicherung"))
+            Läufe(" /generation:2 /generationsuffix:Gen /suffixisroot /generationumbenennen", "v1", "v2", "v3")
+            Assert.Equal("v3", File.ReadAllText(Path.Combine(M, "Gen 1", "Sicherung", "a.txt")))
+            Assert.Equal("v2", File.ReadAllText(Path.Combine(M, "Gen 2", "Sicherung", "a.txt")))
+            Assert.False(Directory.Exists(Path.Combine(M, "Gen 3")))
+        Finally
+            Aushängen()
+        End Try
+    End Sub
+
+    ' /generationenfullhd: as many generations as the drive holds; the size of one is measured into <suffix>.ini on it.
+    <Fact>
+    Public Sub GenerationenBisLaufwerkVoll()
+        Try
+            Dim M = Laufwerk("M")
+            Spiegelziel(Path.Combine(M, "Sicherung"))
+            Läufe(" /generationenfullhd /generationsuffix:Gen /suffixisroot", "v1", "v2", "v3")
+            Assert.Equal("v3", File.ReadAllText(Path.Combine(M, "Gen 3", "Sicherung", "a.txt")))
+            Assert.Contains("FileSize=", File.ReadAllText(Path.Combine(M, "Gen.ini")))
+        Finally
+            Aushängen()
+        End Try
+    End Sub
 End Class
