@@ -191,7 +191,7 @@ Public Class FileLoggerTests
         Directory.CreateDirectory(Registry)
         File.WriteAllText(Path.Combine(Registry, "values.xml"), "<values><value name=""Datum"" type=""string"">2020-01-01 00:00:00</value><value name=""Frequenz"" type=""string"">" & Frequenz & "</value></values>")
         Directory.CreateDirectory(Path.Combine(Heim, "bin"))
-        File.WriteAllText(Path.Combine(Heim, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Path.Combine(Heim, "geöffnet.txt") & """" & vbLf)
+        File.WriteAllText(Path.Combine(Heim, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> """ & Path.Combine(Heim, "geöffnet.txt") & """" & vbLf)
         Befehl("chmod", "+x """ & Path.Combine(Heim, "bin", "xdg-open") & """")
         Return Heim
     End Function
@@ -422,6 +422,38 @@ Public Class FileLoggerTests
             ' DBW restarts FileLogger through luc.exe, which asks again.
             Beende(Heim)
             File.Delete(Ziel)
+        End Try
+    End Sub
+    ' F24: after a run with errors ([Standard] Fehler) the start says so, opens Logfiles/fehler.log and deletes it on Ja;
+    ' the log of the last unattended run ([Standard] LetztesLogfile) is offered and opened once; Extras > Logfiles opens
+    ' the folder. What the program opens goes to xdg-open (the home's own, which notes it).
+    <Fact>
+    Public Sub F24_FehlerlogLetztesLogUndLogordner()
+        Dim Heim = NeuesHeim(-1, "Fehler=True")
+        NeuesProjekt(Heim)
+        Dim Logfiles = Path.Combine(Heim, ".config", "FileLogger", "Logfiles")
+        Directory.CreateDirectory(Logfiles)
+        File.WriteAllText(Path.Combine(Logfiles, "fehler.log"), "Fehler")
+        File.WriteAllText(Path.Combine(Logfiles, "letztes.log"), "Lauf")
+        Ini.IniSchreibe("Standard", "LetztesLogfile", Path.Combine(Logfiles, "letztes.log"), IniIn(Heim))
+        Dim Geöffnet = Function() If(File.Exists(Path.Combine(Heim, "geöffnet.txt")), File.ReadAllLines(Path.Combine(Heim, "geöffnet.txt")), {})
+        Try
+            StarteFileLogger(Heim)
+            ' "Bei der letzten Synchronisation sind Fehler aufgetreten." (OK), "Fehler-Logdatei löschen?" (Ja),
+            ' "Soll die Log-Datei der letzten automatischen Synchronisation angezeigt werden?" (Ja).
+            Taste("  Info", "Return")
+            Taste("  Frage", "Return")
+            Assert.True(Warte(Function() Not File.Exists(Path.Combine(Logfiles, "fehler.log"))))
+            Taste("  Frage", "Return")
+            Assert.True(Warte(Function() Geöffnet().Length = 2))
+            Assert.Equal({Path.Combine(Logfiles, "fehler.log"), Path.Combine(Logfiles, "letztes.log")}, Geöffnet())
+            Taste("FileLogger - Projekt: Projekt", "alt+x l")
+            Assert.True(Warte(Function() Geöffnet().Length = 3))
+            Assert.Equal(Logfiles, Geöffnet()(2).TrimEnd("/"c))
+            Assert.Equal("False", Ini.IniLese("Standard", "Fehler", "", IniIn(Heim)))
+            Assert.Equal("", Ini.IniLese("Standard", "LetztesLogfile", "", IniIn(Heim)))
+        Finally
+            Beende(Heim)
         End Try
     End Sub
 End Class

@@ -19,6 +19,9 @@ Public Class MyRuntimes
     Public Shared Sub Autostart(ByVal Path As String)
         Try
             Process.Start(Path)
+        Catch ex As System.ComponentModel.Win32Exception When Environment.OSVersion.Platform = PlatformID.Unix
+            ' Mono's shell execute opens no document, folder or URL here: the desktop's opener does (with / for \).
+            Process.Start("xdg-open", """" & Path.Replace("\", "/") & """")
         Catch ex As Exception
             Meldung.Fehlermeldung(ex.Message)
         End Try
