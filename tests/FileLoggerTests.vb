@@ -201,7 +201,7 @@ Public Class FileLoggerTests
     End Function
 
     ' A project database in Heim, named in its ini: group Büro (2) with the two-way profiles Dokumente (3, selected
-    ' at start) and Fotos (4), each with a stored file row; source and target are empty folders.
+    ' at start) and Fotos (4), and beside it Musik (5), each with a stored file row; source and target are empty folders.
     Private Function NeuesProjekt(Heim As String) As String
         Dim Db = Path.Combine(Heim, "Projekt.mdb")
         File.Copy(Vorlage, Db)
@@ -213,7 +213,9 @@ Public Class FileLoggerTests
                          "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (3, 2, 'Dokumente', '1.2.3', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
                          "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (4, 2, 'Fotos', '1.2.4', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
                          "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (3, 'a.txt', 1)",
+                         "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (5, 1, 'Musik', '1.5', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
                          "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (4, 'b.txt', 2)",
+                         "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (5, 'c.txt', 3)",
                          "UPDATE _projekt SET letztesProfil = 3"}
             Assert.True(FL.Datenbank.DBE(Anweisung, False, False), Anweisung)
         Next
@@ -265,7 +267,8 @@ Public Class FileLoggerTests
         Next
     End Sub
 
-    ' F6: Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it, "Synchronstatus ... zurücksetzen" forgets its stored files, Löschen deletes it.
+    ' F6: Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it; for its group "Synchronstatus ... zurücksetzen"
+    ' forgets the stored files and Löschen deletes it with its profiles.
     <Fact>
     Public Sub F6_EigenschaftenUmbenennenZuruecksetzenLoeschen()
         Dim Heim = NeuesHeim(-1)
@@ -274,21 +277,28 @@ Public Class FileLoggerTests
             StarteFileLogger(Heim)
             ' Bearbeiten > Eigenschaften: the new name in the dialog, OK.
             Taste("FileLogger - Projekt: Projekt", "alt+b e")
-            Taste("Profileinstellungen", "ctrl+a B e l e g e Return")
+            Taste("Profileinstellungen", "ctrl+a B e l e g e Return", 3)
             Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege"))
             ' F2 edits the node's label.
-            Taste("FileLogger - Projekt: Projekt", "F2 End space A l t Return")
+            Taste("FileLogger - Projekt: Projekt", "F2")
+            Fenster("Belege")
+            Threading.Thread.Sleep(1000)
+            Xdotool("key --delay 150 End space A l t Return")
             Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege Alt"))
-            ' Bearbeiten > Synchronstatus im Profil ... zurücksetzen (the third item; the first is selected when the menu opens).
-            Taste("FileLogger - Projekt: Projekt", "alt+b Down Down Return")
+            Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^Belege""", 5) = ""))
+            ' Up selects the group Büro; Bearbeiten > Synchronstatus in Gruppe "Büro" zurücksetzen (OK) forgets its profiles' files.
+            Taste("FileLogger - Projekt: Projekt", "Up")
+            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT letztesProfil FROM _projekt")) = 2))
+            Taste("FileLogger - Projekt: Projekt", "alt+b z")
             Taste("  Warnung", "Return")
-            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=3")) = 0))
-            ' Bearbeiten > Löschen.
+            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id IN (3, 4)")) = 0))
+            Assert.Equal(3L, CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")))
+            ' Bearbeiten > Löschen (Ja) deletes the group with its profiles.
             Taste("FileLogger - Projekt: Projekt", "alt+b l")
             Taste("  Frage", "Return")
-            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id=3")) = 0))
-            Assert.Equal(1L, CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=4")))
-            Assert.Equal("Fotos", WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=4"))
+            Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")) = 0))
+            Assert.Equal(1L, CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=5")))
+            Assert.Equal("Musik", WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=5"))
         Finally
             Beende(Heim)
         End Try
