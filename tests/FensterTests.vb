@@ -1,0 +1,236 @@
+Imports System.IO
+Imports Database
+Imports Xunit
+
+' F9, F12-F14 in FileLogger's window, driven as its users do (keys and clicks through xdotool), on folders and a
+' project database each test makes; the results are read in the folders, the database and the window names.
+<Collection("Datenbank")>
+Public Class FensterTests
+    Implements IDisposable
+
+    Private ReadOnly Ordner As String = NeuerOrdner("fenster")
+    Private ReadOnly Db As String = Path.Combine(Ordner, "Projekt.mdb")
+    Private ReadOnly Links As String = Path.Combine(Ordner, "Quelle mit Ä")
+    Private ReadOnly Rechts As String = Path.Combine(Ordner, "Ziel")
+    Private ReadOnly Home As String = Path.Combine(Ordner, "home")
+    Private Programm As Process
+
+    ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts;
+    ' the ini names it as the project to open, and the update check asks this machine (nothing listens there).
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
+        Directory.CreateDirectory(Rechts)
+        Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
+        File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"),
+                          "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2640/update.lst" & vbLf & "Projektdatenbank=" & Db & vbLf)
+        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        For Each Profil In {"2, 'P2', '1.2', 1", "3, 'P3', '1.3', 2"}
+            Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, profil, profil_path, synchrontyp, parent_id, quellordner, zielordner, rekursiv) " &
+                                      "SELECT " & Profil & ", 1, '" & Links & "', '" & Rechts & "', -1", False, False))
+        Next
+        Datenbank.DBC()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Programm IsNot Nothing AndAlso Not Programm.HasExited Then Programm.Kill()
+        BeendeTrayProgramme()
+    End Sub
+
+    Private Sub Schreibe(Datei As String, Text As String, Optional Minuten As Integer = 0)
+        File.WriteAllText(Datei, Text)
+        File.SetLastWriteTime(Datei, Now.AddMinutes(Minuten))
+    End Sub
+
+    ' An unattended run (the state a window test starts from).
+    Private Sub Lauf(Profil As Integer, Optional Weitere As String = "")
+        Using P = StarteProgramm("FileLogger.exe", "/db:" & Db & " /profil:" & Profil & " /autostart" & Weitere, Home)
+            Assert.True(P.WaitForExit(90000))
+            Assert.Equal(0, P.ExitCode)
+        End Using
+    End Sub
+
+    ' The first column of the first row of Abfrage in the project database (Nothing without a row).
+    Private Function Wert(Abfrage As String) As Object
+        Datenbank.DataSource = Db
+        Try
+            Assert.True(Datenbank.DSO(Abfrage, False))
+            Return If(Datenbank.Ds.Read(), Datenbank.Ds(0), Nothing)
+        Finally
+            Datenbank.DBC()
+        End Try
+    End Function
+
+    ' The first visible window whose name matches Name (waits up to 60 s).
+    Private Function Fenster(Name As String) As String
+        Return Xdotool("search --sync --onlyvisible --name """ & Name & """", 60).Split(ChrW(10))(0).Trim()
+    End Function
+
+    Private Function Gibt(Name As String, Optional Sichtbar As Boolean = False) As Boolean
+        Return Xdotool("search " & If(Sichtbar, "--onlyvisible ", "") & "--name """ & Name & """").Trim() <> ""
+    End Function
+
+    ' Waits for a message whose text is Text and answers it with Taste (the message has the focus).
+    Private Sub Antworte(Text As String, Taste As String)
+        Assert.NotEqual("", Fenster("^" & Text & "$"))
+        Threading.Thread.Sleep(500)
+        Xdotool("key " & Taste)
+    End Sub
+
+    Private Sub Tasten(Id As String, ParamArray Folge() As String)
+        For Each Taste In Folge
+            Xdotool("windowactivate --sync " & Id & " key " & Taste)
+            Threading.Thread.Sleep(500)
+        Next
+    End Sub
+
+    ' Starts the program with Argumente and returns its main window once shown; a first start asks once how
+    ' often to look for updates (R1): that question is answered, and so is a message Meldung shown before the window.
+    Private Function Hauptfenster(Argumente As String, Optional Meldung As String = Nothing) As String
+        Programm = StarteProgramm("FileLogger.exe", Argumente, Home)
+        Dim Ende = Now.AddSeconds(60)
+        Do
+            Dim Frage = Xdotool("search --onlyvisible --name ""^ *LiveUpdate$""").Trim()
+            If Frage <> "" Then Tasten(Frage.Split(ChrW(10))(0), "Return")
+            If Meldung IsNot Nothing AndAlso Xdotool("search --onlyvisible --name """ & Meldung & """").Trim() <> "" Then Xdotool("key Return")
+            Dim Haupt = Xdotool("search --onlyvisible --pid " & Programm.Id & " --name ""FileLogger - Projekt""").Trim()
+            If Haupt <> "" Then
+                Threading.Thread.Sleep(2000)
+                Return Haupt.Split(ChrW(10))(0)
+            End If
+            Assert.True(Now < Ende AndAlso Not Programm.HasExited, "no main window")
+            Threading.Thread.Sleep(300)
+        Loop
+    End Function
+
+    ' After F10 in a window started with /profil: the messages that follow are answered with Return until the program ends.
+    Private Sub BisZumEnde()
+        For Versuch = 1 To 15
+            If Programm.WaitForExit(2000) Then Exit For
+            Xdotool("key Return")
+        Next
+        Assert.True(Programm.WaitForExit(30000))
+    End Sub
+
+    ' F9: the tabs count the differences per kind (window names of the tab pages); the folder tab splits the source
+    ' folders on the separator into the tree (table Ordner), and choosing a folder there shows only its files.
+    <Fact>
+    Public Sub TabsUndOrdnerbaum()
+        Schreibe(Path.Combine(Rechts, "gleich.txt"), "alt")
+        Schreibe(Path.Combine(Links, "gleich.txt"), "neu", 2)
+        Schreibe(Path.Combine(Links, "Unter ordner", "neu ü.txt"), "neu")
+        Schreibe(Path.Combine(Rechts, "rechts.txt"), "r")
+        Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
+        Assert.True(Warte(Function() Gibt("^Alle \(3\)$")))
+        ' The list's tabs (focus starts on them): changed, then new.
+        ' (a key while a tab loads its list is lost: each waits 2 s; xdotool's pattern takes the umlaut byte-wise)
+        For Each Reiter In {"^Ge.*nderte \(1\)$", "^Neue \(2\)$"}
+            Tasten(Haupt, "ctrl+Tab")
+            Assert.True(Warte(Function() Gibt(Reiter, True)), Reiter & ": " & Xdotool("search --onlyvisible --name ""[(]"" getwindowname %@"))
+            Threading.Thread.Sleep(2000)
+        Next
+        ' Back to the profile tabs, on to "Ordner", into its tree; down to "Unter ordner" level by level from the root.
+        Tasten(Haupt, "shift+Tab", "shift+Tab", "ctrl+Tab")
+        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Ordner WHERE parent = '" & Links & "/' AND ordner = 'Unter ordner/'")) = 1))
+        Tasten(Haupt, "Tab", "Home")
+        For Each Ebene In Path.Combine(Links, "Unter ordner").Split("/"c).Skip(1)
+            Tasten(Haupt, "Right", "Down")
+        Next
+        Assert.True(Warte(Function() Gibt("^Alle \(1\)$") AndAlso Gibt("^Neue \(1\)$")))
+        Assert.Equal("neu ü.txt", Wert("SELECT quelldatei_name FROM Quelldateien WHERE anzeigen = -1"))
+        Assert.Equal(1L, CLng(Wert("SELECT Count(*) FROM Quelldateien WHERE anzeigen = -1")))
+    End Sub
+
+    ' F12: "eingelesene Dateien als aktuellen Stand übernehmen" copies nothing and keeps the read files as the synchronised
+    ' state: a new compare (F5) judges against it (the file new in the source now counts as deleted in the target).
+    <Fact>
+    Public Sub StandÜbernehmen()
+        Schreibe(Path.Combine(Links, "neu.txt"), "n")
+        Schreibe(Path.Combine(Rechts, "rechts.txt"), "r")
+        Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
+        Assert.True(Warte(Function() Gibt("^Alle \(2\)$")))
+        ' The menu "Bearbeiten" is opened with the mouse: its items' states are set on that click.
+        Xdotool("mousemove --window " & Fenster("^MenuStrip1$") & " 120 15 click 1")
+        Threading.Thread.Sleep(700)
+        Xdotool("key a")
+        Tasten(Fenster("Frage$"), "alt+j")
+        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Quelldateien")) = 0))
+        Assert.Equal(2L, CLng(Wert("SELECT Count(*) FROM Dateien")))
+        Tasten(Haupt, "F5")
+        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Quelldateien WHERE synchronstatus_original = 8 AND quelldatei_name = 'neu.txt'")) = 1))
+        Assert.Equal(7, CInt(Wert("SELECT synchronstatus_original FROM Quelldateien WHERE zieldatei_name = 'rechts.txt'")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "neu.txt")))
+        Assert.False(File.Exists(Path.Combine(Links, "rechts.txt")))
+    End Sub
+
+    ' F13: "alle Dateien > kompletten Quellordner wiederherstellen" and F10 put the source back as the target holds it:
+    ' a deleted file returns, a changed one is taken back, a new one is deleted; the target stays.
+    <Fact>
+    Public Sub QuellordnerWiederherstellen()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Schreibe(Path.Combine(Links, "Unter ordner", "b.txt"), "b")
+        Lauf(2)
+        File.Delete(Path.Combine(Links, "Unter ordner", "b.txt"))
+        Schreibe(Path.Combine(Links, "a.txt"), "geändert", 2)
+        Schreibe(Path.Combine(Links, "neu.txt"), "neu")
+        Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
+        Assert.True(Warte(Function() Gibt("^Alle \(3\)$")))
+        Tasten(Haupt, "alt+k", "a", "Return")
+        Tasten(Haupt, "F10")
+        BisZumEnde()
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Links, "a.txt")))
+        Assert.Equal("b", File.ReadAllText(Path.Combine(Links, "Unter ordner", "b.txt")))
+        Assert.False(File.Exists(Path.Combine(Links, "neu.txt")))
+        Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts, "a.txt")))
+        Assert.False(File.Exists(Path.Combine(Rechts, "neu.txt")))
+    End Sub
+
+    ' F13: two mirror runs with generations; "Aktionen > Generation wiederherstellen" lists them, the older one chosen
+    ' becomes the profile's target and is compared; "alle Quellen wiederherstellen" and F10 take its file back.
+    <Fact>
+    Public Sub GenerationWiederherstellen()
+        For Each Fassung In {"v1", "v2"}
+            Schreibe(Path.Combine(Links, "a.txt"), Fassung, If(Fassung = "v2", 2, 0))
+            Lauf(3, " /generation:3 /generationsuffix:Gen")
+        Next
+        ' Source and newest generation are alike: the compare at the start says so.
+        Dim Haupt = Hauptfenster("/db:" & Db & " /profil:3", "^Alle Dateien sind auf aktuellem Stand.$")
+        ' The menu's last items from its first: Aufräumen, FastSynch, Generation wiederherstellen; its second entry (Gen 1).
+        Tasten(Haupt, "alt+k", "Up", "Up", "Up", "Right", "Down", "Return")
+        Tasten(Fenster("Frage$"), "alt+j")
+        Assert.True(Warte(Function() Gibt("^Alle \(1\)$")))
+        Assert.Equal(Rechts & "Gen 1", Wert("SELECT zielordner FROM profile WHERE profil_id = 3"))
+        Tasten(Haupt, "alt+k", "a", "q")
+        Tasten(Haupt, "F10")
+        BisZumEnde()
+        Assert.Equal("v1", File.ReadAllText(Path.Combine(Links, "a.txt")))
+    End Sub
+
+    ' F14: FastSynch (Ctrl+F5) makes the profile 'FastSynch', asks for the two folders (typed; the empty target field
+    ' opens a folder browser, which is closed), compares them; "Start" mirrors the source to the target.
+    <Fact>
+    Public Sub FastSynch()
+        Dim Quelle = Path.Combine(Ordner, "fast quelle"), Ziel = Path.Combine(Ordner, "fast ziel")
+        Directory.CreateDirectory(Quelle)
+        Directory.CreateDirectory(Ziel)
+        Schreibe(Path.Combine(Quelle, "neu.txt"), "neu")
+        Schreibe(Path.Combine(Ziel, "alt.txt"), "alt")
+        Dim Haupt = Hauptfenster("")
+        Tasten(Haupt, "ctrl+F5")
+        Dim Dialog = Fenster("^FastSynch$")
+        Threading.Thread.Sleep(1000)
+        Xdotool("windowactivate --sync " & Dialog & " type --delay 20 """ & Quelle & """")
+        Xdotool("key Tab")
+        Tasten(Fenster("^Browse For Folder$"), "Escape")
+        Xdotool("windowactivate --sync " & Dialog & " type --delay 20 """ & Ziel & """")
+        Xdotool("key Return")
+        Assert.True(Warte(Function() Gibt("^Alle \(2\)$"), 30))
+        Assert.Equal(Quelle & "/", Wert("SELECT quellordner FROM profile WHERE profil = 'FastSynch'"))
+        ' Under Mono the keys no longer reach the main window after this dialog: the toolbar's "Start" is clicked.
+        Xdotool("mousemove --window " & Fenster("^ToolStrip1$") & " 649 13 click 1")
+        Antworte("Alle Dateien sind auf aktuellem Stand.", "Return")
+        Assert.Equal("neu", File.ReadAllText(Path.Combine(Ziel, "neu.txt")))
+        Assert.False(File.Exists(Path.Combine(Ziel, "alt.txt")))
+    End Sub
+End Class
