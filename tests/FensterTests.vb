@@ -51,20 +51,26 @@ Public Class FensterTests
         End Using
     End Sub
 
-    ' The first column of the first row of Abfrage in the project database (Nothing without a row).
+    ' The first column of the first row of Abfrage in the project database, read while the program runs (Nothing
+    ' without a row or when the read fails).
     Private Function Wert(Abfrage As String) As Object
         Datenbank.DataSource = Db
         Try
-            Assert.True(Datenbank.DSO(Abfrage, False))
-            Return If(Datenbank.Ds.Read(), Datenbank.Ds(0), Nothing)
+            Return If(Datenbank.DSO(Abfrage, False) AndAlso Datenbank.Ds.Read(), Datenbank.Ds(0), Nothing)
         Finally
             Datenbank.DBC()
         End Try
     End Function
 
-    ' The first visible window whose name matches Name (waits up to 60 s).
-    Private Function Fenster(Name As String) As String
-        Return Xdotool("search --sync --onlyvisible --name """ & Name & """", 60).Split(ChrW(10))(0).Trim()
+    ' The rows of a table (Bedingung: a WHERE clause); -1 when the read fails.
+    Private Function Anzahl(Tabelle As String, Optional Bedingung As String = "1 = 1") As Long
+        Dim Zahl = Wert("SELECT Count(*) FROM " & Tabelle & " WHERE " & Bedingung)
+        Return If(Zahl Is Nothing, -1, CLng(Zahl))
+    End Function
+
+    ' The first visible window (or control: Mono names each by its text) whose name matches Name (waits up to Sekunden; 0: does not wait).
+    Private Function Fenster(Name As String, Optional Sekunden As Integer = 60) As String
+        Return Xdotool("search " & If(Sekunden > 0, "--sync ", "") & "--onlyvisible --name """ & Name & """", Math.Max(Sekunden, 5)).Split(ChrW(10))(0).Trim()
     End Function
 
     Private Function Gibt(Name As String, Optional Sichtbar As Boolean = False) As Boolean
@@ -93,8 +99,8 @@ Public Class FensterTests
         Do
             Dim Frage = Xdotool("search --onlyvisible --name ""^ *LiveUpdate$""").Trim()
             If Frage <> "" Then Tasten(Frage.Split(ChrW(10))(0), "Return")
-            If Meldung IsNot Nothing AndAlso Xdotool("search --onlyvisible --name """ & Meldung & """").Trim() <> "" Then Xdotool("key Return")
-            Dim Haupt = Xdotool("search --onlyvisible --pid " & Programm.Id & " --name ""FileLogger - Projekt""").Trim()
+            If Meldung IsNot Nothing AndAlso Gibt(Meldung, True) Then Xdotool("key Return")
+            Dim Haupt = Fenster("FileLogger - Projekt", 0)
             If Haupt <> "" Then
                 Threading.Thread.Sleep(2000)
                 Return Haupt.Split(ChrW(10))(0)
@@ -132,14 +138,14 @@ Public Class FensterTests
         Next
         ' Back to the profile tabs, on to "Ordner", into its tree; down to "Unter ordner" level by level from the root.
         Tasten(Haupt, "shift+Tab", "shift+Tab", "ctrl+Tab")
-        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Ordner WHERE parent = '" & Links & "/' AND ordner = 'Unter ordner/'")) = 1))
+        Assert.True(Warte(Function() Anzahl("Ordner", "parent = '" & Links & "/' AND ordner = 'Unter ordner/'") = 1))
         Tasten(Haupt, "Tab", "Home")
         For Each Ebene In Path.Combine(Links, "Unter ordner").Split("/"c).Skip(1)
             Tasten(Haupt, "Right", "Down")
         Next
         Assert.True(Warte(Function() Gibt("^Alle \(1\)$") AndAlso Gibt("^Neue \(1\)$")))
         Assert.Equal("neu ü.txt", Wert("SELECT quelldatei_name FROM Quelldateien WHERE anzeigen = -1"))
-        Assert.Equal(1L, CLng(Wert("SELECT Count(*) FROM Quelldateien WHERE anzeigen = -1")))
+        Assert.Equal(1L, Anzahl("Quelldateien", "anzeigen = -1"))
     End Sub
 
     ' F12: "eingelesene Dateien als aktuellen Stand übernehmen" copies nothing and keeps the read files as the synchronised
@@ -155,10 +161,10 @@ Public Class FensterTests
         Threading.Thread.Sleep(700)
         Xdotool("key a")
         Tasten(Fenster("Frage$"), "alt+j")
-        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Quelldateien")) = 0))
-        Assert.Equal(2L, CLng(Wert("SELECT Count(*) FROM Dateien")))
+        Assert.True(Warte(Function() Anzahl("Quelldateien") = 0))
+        Assert.Equal(2L, Anzahl("Dateien"))
         Tasten(Haupt, "F5")
-        Assert.True(Warte(Function() CLng(Wert("SELECT Count(*) FROM Quelldateien WHERE synchronstatus_original = 8 AND quelldatei_name = 'neu.txt'")) = 1))
+        Assert.True(Warte(Function() Anzahl("Quelldateien", "synchronstatus_original = 8 AND quelldatei_name = 'neu.txt'") = 1))
         Assert.Equal(7, CInt(Wert("SELECT synchronstatus_original FROM Quelldateien WHERE zieldatei_name = 'rechts.txt'")))
         Assert.False(File.Exists(Path.Combine(Rechts, "neu.txt")))
         Assert.False(File.Exists(Path.Combine(Links, "rechts.txt")))
