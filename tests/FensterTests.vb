@@ -18,6 +18,8 @@ Public Class FensterTests
     ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts;
     ' the ini names it as the project to open, and the update check asks this machine (nothing listens there).
     Public Sub New()
+        ' Forms an in-process test closed leave the screen (and the focus) only once this process pumps its messages.
+        Windows.Forms.Application.DoEvents()
         Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
         Directory.CreateDirectory(Rechts)
         Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
@@ -46,7 +48,10 @@ Public Class FensterTests
     ' An unattended run (the state a window test starts from).
     Private Sub Lauf(Profil As Integer, Optional Weitere As String = "")
         Using P = StarteProgramm("FileLogger.exe", "/db:" & Db & " /profil:" & Profil & " /autostart" & Weitere, Home)
-            Assert.True(P.WaitForExit(90000))
+            If Not P.WaitForExit(90000) Then
+                P.Kill()
+                Assert.True(False, "unattended run: " & Xdotool("search --onlyvisible --name . getwindowname %@"))
+            End If
             Assert.Equal(0, P.ExitCode)
         End Using
     End Sub
