@@ -179,6 +179,7 @@ Public Class FileLoggerTests
             F.Close()
         End Using
     End Sub
+
     ' ---- FileLogger.exe started from the install folder and driven through its window (F6, F19, F20, F22, F24) ----
 
     ' A home of its own: the ini with the given [Standard] lines, LiveUpdate's check frequency
@@ -212,8 +213,8 @@ Public Class FileLoggerTests
         For Each Anweisung In {"INSERT INTO Profile (profil_id, parent_id, profil, profil_path, gruppe, synchrontyp) VALUES (2, 1, 'Büro', '1.2', -1, 1)",
                          "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (3, 2, 'Dokumente', '1.2.3', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
                          "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (4, 2, 'Fotos', '1.2.4', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
-                         "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (3, 'a.txt', 1)",
                          "INSERT INTO Profile (profil_id, parent_id, profil, profil_path, synchrontyp, quellordner, zielordner) VALUES (5, 1, 'Musik', '1.5', 1, '" & Heim & "/links/', '" & Heim & "/rechts/')",
+                         "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (3, 'a.txt', 1)",
                          "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (4, 'b.txt', 2)",
                          "INSERT INTO Dateien (profil_id, quelldatei_name, datei_id) VALUES (5, 'c.txt', 3)",
                          "UPDATE _projekt SET letztesProfil = 3"}
