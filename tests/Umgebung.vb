@@ -3,15 +3,6 @@ Imports Xunit
 
 ' Mono's WinForms serves one thread at a time, and the programs' shared forms are process-wide: no test runs beside another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-' FtpTests drive FtpLoader's dialogs: they run first, before the other tests change the install folder.
-<Assembly: TestCollectionOrderer("Tests.Reihenfolge", "Tests")>
-
-Public Class Reihenfolge
-    Implements ITestCollectionOrderer
-    Public Function OrderTestCollections(Sammlungen As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
-        Return Sammlungen.OrderBy(Function(s) If(s.DisplayName.Contains("FtpTests"), 0, 1))
-    End Function
-End Class
 
 ' Shared by the tests: where the programs are installed, and how to start one as its users do.
 Public Module Umgebung
