@@ -178,8 +178,5 @@ Public Class FileLoggerTests
             Assert.Equal(7D, F.LöscheLogfiles.Value)
             F.Close()
         End Using
-        ' Mono's X11 driver sends the closed windows' destruction to the display when its queue next runs: run it, so that
-        ' no window of the test process stays on the display and keeps the focus from the dialogs of programs tested later.
-        Windows.Forms.Application.DoEvents()
     End Sub
 End Class

@@ -234,12 +234,7 @@ Public Class FtpTests
 
     Private Shared Function StarteAsync(Programm As String, Argumente As String, Optional Home As String = Nothing) As Process
         BeendeTrayProgramme("")
-        Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
-        Info.WorkingDirectory = InstallOrdner
-        Info.UseShellExecute = False
-        Info.EnvironmentVariables("MONO_IOMAP") = "all"
-        If Home IsNot Nothing Then Info.EnvironmentVariables("HOME") = Home
-        Return Process.Start(Info)
+        Return StarteProgramm(Programm, Argumente, Home)
     End Function
 
     ' Waits up to a minute for the program's end; one still running then is stopped.

@@ -33,6 +33,10 @@ Public Module Umgebung
 
     ' Starts Programm from the install folder as Starte does, with Home as its HOME where given (ini, logs, Mono registry), and returns it.
     Public Function StarteProgramm(Programm As String, Argumente As String, Optional Home As String = Nothing) As Process
+        ' Mono's WinForms sends the test process's own window changes (forms of earlier tests closed or hidden, e.g. the
+        ' Status form) to the display only when its queue runs: run it, else such a window stays there, keeps the focus
+        ' from the program's windows and takes the keys meant for them.
+        Windows.Forms.Application.DoEvents()
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
         Info.WorkingDirectory = InstallOrdner
         Info.UseShellExecute = False
