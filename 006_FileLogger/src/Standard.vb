@@ -502,14 +502,14 @@ Module Standard
                 If Not cmdGenerationUmbenennen Then
 
                     GenerationenZähler = 1
-                    FileOpen(1, cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.tmp", OpenMode.Output)
+                    FileOpen(1, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.tmp", OpenMode.Output)
                     ' Line format on the target drive: time stamp, tab, suffix and generation
                     ' number, e.g. "Sicherung 2" after the tab.
                     PrintLine(1, NowText & vbTab & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
                     TextGen = ""
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then
-                        FileOpen(2, cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log", OpenMode.Input)   'Datei öffnen
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then
+                        FileOpen(2, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log", OpenMode.Input)   'Datei öffnen
 
                         Do While Not EOF(2)
 
@@ -530,16 +530,16 @@ Module Standard
                     End If
                     FileClose()
 
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
-                        Kill(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
+                        Kill(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
                     End If
 
-                    Rename(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.tmp", cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    Rename(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.tmp", Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
 
                 Else
 
-                    If File.Exists(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
-                        Kill(cmdDriveNeu.Substring(0, 1) & ":\" & cmdGenerationlogName & "Generationen.log")
+                    If File.Exists(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log") Then 'Generationen.log löschen
+                        Kill(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationlogName & "Generationen.log")
                     End If
 
                 End If
@@ -1362,11 +1362,11 @@ Module Standard
             End If
 
             ' All double quotes are removed. If what remains names an existing file, that file's
-            ' content is used as the command line.
+            ' content, without the line break FLL ends it with, is used as the command line.
             Kommandos = Replace(Kommandos, Chr(34), "")
 
             If File.Exists(Kommandos) Then
-                Kommandos = MyIO.FileInput(Kommandos)
+                Kommandos = Replace(MyIO.FileInput(Kommandos), vbNewLine, "")
             End If
 
         End If
@@ -1849,7 +1849,7 @@ Module Standard
 
         If Komprimieren Then
             ' The last argument True makes Shell wait until gzip has finished.
-            Shell("gzip.exe " & Chr(34) & "Temp\file.zip" & Chr(34), AppWinStyle.Hide, True)
+            Shell("gzip.exe " & Chr(34) & AppData & "Temp\file.zip" & Chr(34), AppWinStyle.Hide, True)
         End If
 
     End Sub
