@@ -3,15 +3,6 @@ Imports Xunit
 
 ' Mono's WinForms serves one thread at a time, and the programs' shared forms are process-wide: no test runs beside another.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-' FtpTests drive FtpLoader's dialogs: they run first, before the other tests change the install folder.
-<Assembly: TestCollectionOrderer("Tests.Reihenfolge", "Tests")>
-
-Public Class Reihenfolge
-    Implements ITestCollectionOrderer
-    Public Function OrderTestCollections(Sammlungen As IEnumerable(Of Abstractions.ITestCollection)) As IEnumerable(Of Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
-        Return Sammlungen.OrderBy(Function(s) If(s.DisplayName.Contains("FtpTests"), 0, 1))
-    End Function
-End Class
 
 ' Shared by the tests: where the programs are installed, and how to start one as its users do.
 Public Module Umgebung
@@ -42,6 +33,10 @@ Public Module Umgebung
 
     ' Starts Programm from the install folder as Starte does, with Home as its HOME where given (ini, logs, Mono registry), and returns it.
     Public Function StarteProgramm(Programm As String, Argumente As String, Optional Home As String = Nothing) As Process
+        ' Mono's WinForms sends the test process's own window changes (forms of earlier tests closed or hidden, e.g. the
+        ' Status form) to the display only when its queue runs: run it, else such a window stays there, keeps the focus
+        ' from the program's windows and takes the keys meant for them.
+        Windows.Forms.Application.DoEvents()
         Dim Info As New ProcessStartInfo("mono", """" & Path.Combine(InstallOrdner, Programm) & """ " & Argumente)
         Info.WorkingDirectory = InstallOrdner
         Info.UseShellExecute = False
