@@ -154,6 +154,51 @@ Public Class FtpTests
         Assert.Equal(#3/4/2025#, File.GetLastWriteTime(Path.Combine(Server, "ziel", "eins.txt")).Date)
     End Sub
 
+    ' ProfilForm's connection test (OK with "Dateien pro Ordner als Paket senden" asks whether to test): in the properties
+    ' of an FTP profile the stored wrong password gets "Login nicht möglich"; the right one typed in its place uploads the
+    ' unpack test, which the project URL (php over the FTP folder) runs: "Das Entpacken war erfolgreich".
+    <Fact>
+    Public Sub ProfilFormVerbindungstest()
+        Dim Server = NeuerOrdner("ftptest")
+        Dim Home = NeuerOrdner("home")
+        Dim Db = Projekt(3, NeuerOrdner("quelle"), "ziel/", False, 2121, "fl", "falsch")
+        Assert.True(Datenbank.DBO())
+        Assert.True(Datenbank.DBE("UPDATE profile SET ftp_packen=-1, projekturl='http://127.0.0.1:8093/' WHERE profil_id=3", False, False))
+        Assert.True(Datenbank.DBE("UPDATE _projekt SET letztesProfil=3", False, False))
+        Datenbank.DBC()
+        ' The project of the ini opens with its last profile selected (a command line must name a profile to run);
+        ' the update check asks this machine.
+        Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
+        File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"), "[Standard]" & vbLf & "Projektdatenbank=" & Db & vbLf & "UpdateUrl=http://127.0.0.1:2597/update.lst" & vbLf)
+        Dim Php = Process.Start(New ProcessStartInfo("php", "-S 127.0.0.1:8093 -t " & Server) With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            Warte(8093)
+            Using Ftp As New Ftpd(Server), P = StarteAsync("FileLogger.exe", "", Home)
+                Try
+                    ' The first start's update question, then Bearbeiten > Eigenschaften, OK and Ja to the test.
+                    Tippe("LiveUpdate", "")
+                    Dim Fenster = Xdotool("search --sync --onlyvisible --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
+                    Threading.Thread.Sleep(1000)
+                    Xdotool("windowactivate --sync " & Fenster & " key alt+b sleep 1 key e")
+                    Tippe("^Profileinstellungen$", "")
+                    Tippe("^  Frage$", "")
+                    Assert.NotEqual("", Xdotool("search --sync --name ""^Login nicht m""", 20))
+                    Tippe("^  Fehler$", "")
+                    ' The right password typed over the wrong one (the field right of its label).
+                    Dim Passwort = Xdotool("search --onlyvisible --name ""^Passwort:$""").Split(ChrW(10))(0).Trim()
+                    Xdotool("mousemove --window " & Passwort & " 184 12 click 1 key Home shift+End type pw")
+                    Tippe("^Profileinstellungen$", "")
+                    Tippe("^  Frage$", "")
+                    Assert.NotEqual("", Xdotool("search --sync --name ""^Das Entpacken war erfolgreich$""", 20))
+                Finally
+                    If Not P.HasExited Then P.Kill()
+                End Try
+            End Using
+        Finally
+            Php.Kill()
+        End Try
+    End Sub
+
     ' F16: an SFTP sync profile carries new and changed files both ways, then finds nothing more.
     <Fact>
     Public Sub FtpSynchronisationProfil()
