@@ -153,6 +153,24 @@ Public Class FensterTests
         Assert.Equal(1L, Anzahl("Quelldateien", "anzeigen = -1"))
     End Sub
 
+    ' F10 per file: the file clicked in the list is set to "Aktionen > markierte Dateien > Ignorieren"; F10 then copies
+    ' only the other new file.
+    <Fact>
+    Public Sub EntscheidungProDatei()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Schreibe(Path.Combine(Links, "b.txt"), "b")
+        Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
+        ' The first file's row (a.txt) lies under the folder's row.
+        Xdotool("mousemove --window " & Fenster("^Alle \(2\)$") & " 40 75 click 1")
+        Threading.Thread.Sleep(700)
+        Tasten(Haupt, "alt+k", "m", "i")
+        Assert.True(Warte(Function() Anzahl("Quelldateien", "quelldatei_name = 'a.txt' AND synchronstatus_aktuell = 9") = 1))
+        Tasten(Haupt, "F10")
+        Assert.True(Warte(Function() File.Exists(Path.Combine(Rechts, "b.txt")), 30))
+        Threading.Thread.Sleep(2000)
+        Assert.False(File.Exists(Path.Combine(Rechts, "a.txt")))
+    End Sub
+
     ' F12: "eingelesene Dateien als aktuellen Stand übernehmen" copies nothing and keeps the read files as the synchronised
     ' state: a new compare (F5) judges against it (the file new in the source now counts as deleted in the target).
     <Fact>
