@@ -160,8 +160,8 @@ Public Class FensterTests
         Schreibe(Path.Combine(Links, "a.txt"), "a")
         Schreibe(Path.Combine(Links, "b.txt"), "b")
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
-        ' The first file's row (a.txt) lies under the folder's row.
-        Xdotool("mousemove --window " & Fenster("^Alle \(2\)$") & " 40 75 click 1")
+        ' The first file's row (a.txt) lies under the folder's row; the pointer then leaves the menus' way.
+        Xdotool("mousemove --window " & Fenster("^Alle \(2\)$") & " 40 75 click 1 mousemove 1270 1010")
         Threading.Thread.Sleep(700)
         Tasten(Haupt, "alt+k", "m", "i")
         Assert.True(Warte(Function() Anzahl("Quelldateien", "quelldatei_name = 'a.txt' AND synchronstatus_aktuell = 9") = 1))
