@@ -18,21 +18,10 @@ Public Class FensterTests
     ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts;
     ' the ini names it as the project to open, and the update check asks this machine (nothing listens there).
     Public Sub New()
-        ' Forms an in-process test closed leave the screen (and the focus) only once this process pumps its messages.
-        Windows.Forms.Application.DoEvents()
-        Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
-        Directory.CreateDirectory(Rechts)
         Directory.CreateDirectory(Path.Combine(Home, ".config", "FileLogger"))
         File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"),
                           "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2640/update.lst" & vbLf & "Projektdatenbank=" & Db & vbLf)
-        File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
-        Datenbank.DataSource = Db
-        Assert.True(Datenbank.DBO())
-        For Each Profil In {"2, 'P2', '1.2', 1", "3, 'P3', '1.3', 2"}
-            Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, profil, profil_path, synchrontyp, parent_id, quellordner, zielordner, rekursiv) " &
-                                      "SELECT " & Profil & ", 1, '" & Links & "', '" & Rechts & "', -1", False, False))
-        Next
-        Datenbank.DBC()
+        SyncTests.Projekt(Db, Links, Rechts)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -16,8 +16,12 @@ Public Class SyncTests
     Private ReadOnly Rechts As String = Path.Combine(Ordner, "Ziel")
     Private ReadOnly Home As String = Path.Combine(Ordner, "home")
 
-    ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts.
     Public Sub New()
+        Projekt(Db, Links, Rechts)
+    End Sub
+
+    ' A project database from the template with a two-way profile (2) and a mirror profile (3) from Links to Rechts.
+    Friend Shared Sub Projekt(Db As String, Links As String, Rechts As String)
         Directory.CreateDirectory(Path.Combine(Links, "Unter ordner"))
         Directory.CreateDirectory(Rechts)
         File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
