@@ -288,7 +288,7 @@ Module DBW
                 DBO(DataSource)
                 DSR("Version")
                 If Ds("version") < Major Then
-                    Dim lTEMP As String = "Temp\" & "Thumbnails.cft"
+                    Dim lTEMP As String = IO.Path.Combine("Temp", "Thumbnails.cft")
                     IO.Directory.CreateDirectory("Temp")
                     FileCopy(NeueDb, lTEMP)
                     DBE("DELETE * FROM [" & lTEMP & "].ordner;", True)

@@ -34,8 +34,11 @@ Public Class AlternativProfil
     Private Function Profilname(ByVal ProfilId As Long) As String
         Profilname = "Profil " & ProfilId
         Database.Datenbank.DBO("")
-        Database.Datenbank.DSO("select profil from profile where profil_id=" & ProfilId, True)
-        If Database.Datenbank.Ds.Read() Then Profilname = Database.Datenbank.Ds("profil")
+        Dim Befehl As New Jet.OleDb.OleDbCommand("select profil from profile where profil_id = ?", Database.Datenbank.Db)
+        Befehl.Parameters.Add("profil_id", Jet.OleDb.OleDbType.Integer).Value = ProfilId
+        Dim Leser As Jet.OleDb.OleDbDataReader = Befehl.ExecuteReader()
+        If Leser.Read() Then Profilname = Leser("profil")
+        Leser.Close()
         Database.Datenbank.DBC()
     End Function
 

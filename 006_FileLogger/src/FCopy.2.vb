@@ -99,8 +99,7 @@ VonVorne:
                 End If
                 If PaketIds.Contains(Ds.Item("datei_id")) = False Then
                     FtpLoop = 0
-                    Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Ds.Item("datei_id"))
-                    DBE("", True, True)
+                    MarkiereSynchronisiert(Ds.Item("datei_id"))
                 End If
             Loop
             If Paket.Count > 0 Then PaketHochladen()
@@ -116,6 +115,13 @@ VonVorne:
             Return False
         End Try
     End Function
+
+    ''' <summary>Marks the quelldateien row of Id synchronised, on the connection the open reader uses.</summary>
+    Private Sub MarkiereSynchronisiert(ByVal Id As Object)
+        Dim Befehl As New Jet.OleDb.OleDbCommand("update quelldateien set synchronisiert=-1 where datei_id = ?", Db)
+        Befehl.Parameters.Add("datei_id", Jet.OleDb.OleDbType.Integer).Value = Id
+        Befehl.ExecuteNonQuery()
+    End Sub
 
     Private Paket As New ArrayList
     Private PaketIds As New ArrayList
@@ -137,12 +143,13 @@ VonVorne:
         SecureFTPConnection.UploadFile(DateiName, PaketZiel & Path.GetFileName(DateiName))
         SecureFTPConnection.UploadFile(AppData & "Temp\entpacken.php", PaketZiel & Skript)
         Dim Web As New HttpBrowser
-        Web.Navigate(Replace(PaketUrl & Skript, "./", ""))
+        Dim Adresse As String = Replace(PaketUrl & Skript, "./", "")
+        Web.Navigate(Adresse)
         While Web.ReadyState <> WebBrowserReadyState.Complete
             Doevent(0)
         End While
         SecureFTPConnection.DeleteFile(PaketZiel & Skript)
-        If Web.DocumentText.Contains("Entpacken erfolgreich") = False Then Throw New Exception("Das Entpacken der Dateien auf dem FTP-Server ist fehlgeschlagen (" & Web.Url.ToString & ").")
+        If Web.DocumentText.Contains("Entpacken erfolgreich") = False Then Throw New Exception("Das Entpacken der Dateien auf dem FTP-Server ist fehlgeschlagen (" & Adresse & ").")
         For Each Datei As String In Paket
             DatumSetzen(Datei, PaketZiel & Path.GetFileName(Datei))
         Next
@@ -152,8 +159,7 @@ VonVorne:
             Next
         Next
         For Each Id As Object In PaketIds
-            Sql("update quelldateien set synchronisiert=-1 where datei_id = " & Id)
-            DBE("", True, True)
+            MarkiereSynchronisiert(Id)
         Next
         Paket.Clear()
         PaketIds.Clear()

@@ -262,9 +262,9 @@ Weiter:
                 End If
                 Schreibe(MeinLogfile, "E-Mail-Versand Logfile: " & Dallemex.MAPI.Versandmeldung, False, True, False, False)
             End If
-            ' With cmdEmailTo2Error, the second recipient gets an error mail instead. cmdFehler is
-            ' not checked here, so it is sent on every run.
-            If cmdEmailTo2 <> "" And cmdEmailTo2Error = True And cmdFehlerLogSeparat = False Then
+            ' With cmdEmailTo2Error, the second recipient gets an error mail instead, only after a run
+            ' with errors.
+            If cmdEmailTo2 <> "" And cmdEmailTo2Error = True And cmdFehler = True And cmdFehlerLogSeparat = False Then
                 If File.Exists(AppData & "Logfiles\fehler.log") Then
                     AnhängeFehler.Add(AppData & "Logfiles\fehler.log")
                     Drop(1) = AppData & "Logfiles\fehler.log"

@@ -147,8 +147,8 @@ Public Class FtpLesen
                             .TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.BINARY
                     End Select
 
-                    ' The protocol is always SFTP, whatever the profile's sftp column holds.
-                    .Protocol = EnterpriseDT.Net.Ftp.FileTransferProtocol.SFTP
+                    ' The protocol follows the profile's sftp column.
+                    .Protocol = If(Sftp, EnterpriseDT.Net.Ftp.FileTransferProtocol.SFTP, EnterpriseDT.Net.Ftp.FileTransferProtocol.FTP)
                     .Connect()
                 End With
                 Return True

@@ -304,8 +304,8 @@ Public Class FormSystray
         DateiItem = New ToolStripMenuItem
         DateiItem.Text = "Projekte"
         DateiItem.Image = ImageList.Images(6)
-        If IO.Directory.Exists(AppData & "Profile") Then
-            For Each Laufwerk In IO.Directory.GetFiles(AppData & "Profile", "*.mdb")
+        If IO.Directory.Exists(AppData & "profile") Then
+            For Each Laufwerk In IO.Directory.GetFiles(AppData & "profile", "*.mdb")
                 DateiItem.DropDownItems.Add(IO.Path.GetFileNameWithoutExtension(Laufwerk), Nothing, AddressOf projekte_Click)
             Next
         End If
@@ -353,7 +353,7 @@ Public Class FormSystray
         Dim projekt As New ToolStripMenuItem
         projekt = sender
 
-        Dim projektpfad As String = AppData & "Profile\" & projekt.Text.ToString & ".mdb"
+        Dim projektpfad As String = AppData & "profile\" & projekt.Text.ToString & ".mdb"
 
         If Not IO.File.Exists(projektpfad) Then
             Meldung.Msg("Projekt ist nicht mehr vorhanden.", Stil.Fehler)

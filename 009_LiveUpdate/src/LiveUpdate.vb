@@ -189,7 +189,7 @@ Public Class LiveUpdate
                         If InStr(LCase(KomponenteWert), "kategorie:") Then Komponente(KomponenteTyp.Kategorie, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
                         If InStr(LCase(KomponenteWert), "komponente:") Then Komponente(KomponenteTyp.Name, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                         If InStr(LCase(KomponenteWert), "version:") Then Komponente(KomponenteTyp.Version, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
-                        If InStr(LCase(KomponenteWert), "vergleich:") Then Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
+                        If InStr(LCase(KomponenteWert), "vergleich:") Then Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                         If InStr(LCase(KomponenteWert), "url:") Then Komponente(KomponenteTyp.Url, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
                         If InStr(LCase(KomponenteWert), "ziel:") Then Komponente(KomponenteTyp.Ziel, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                     Next

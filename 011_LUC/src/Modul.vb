@@ -109,10 +109,12 @@ Module Modul
         Next
     End Sub
 
-    ' Under Mono a process that ends after GetProcesses has no name any more: it counts as ended.
+    ' Under Mono a process that ends after GetProcesses has no name any more: it counts as ended. Mono runs every
+    ' .NET program as mono (mono-sgen): there the name is that of the .exe its command line runs.
     Function Prozessname(ByVal P As Process) As String
         Try
-            Return P.ProcessName
+            If P.ProcessName <> "mono" And P.ProcessName <> "mono-sgen" Then Return P.ProcessName
+            Return Path.GetFileNameWithoutExtension(File.ReadAllText("/proc/" & P.Id & "/cmdline").Split(ChrW(0)).First(Function(Teil) LCase(Teil).EndsWith(".exe")))
         Catch ex As Exception
             Return ""
         End Try

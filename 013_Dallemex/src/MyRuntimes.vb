@@ -60,8 +60,8 @@ Public Class MyRuntimes
         ' Counts the processes whose name matches, ignoring case, minus those killed. The result
         ' is how many are still running afterwards.
         Dim Resultat As Long = 0
-        For Each p In Process.GetProcessesByName(ProcessName)
-            If LCase(p.ProcessName) = LCase(ProcessName) Then
+        For Each p In Process.GetProcesses
+            If LCase(Prozessname(p)) = LCase(ProcessName) Then
                 Resultat += 1
                 ' If killing or activating fails, the error is ignored and the process stays
                 ' counted.
@@ -93,6 +93,19 @@ Public Class MyRuntimes
             End If
         Next
         Return CInt(Resultat)
+    End Function
+
+    ''' <summary>
+    ''' The name GetProcess compares. Mono runs every .NET program as mono (mono-sgen): there it is the name of the .exe
+    ''' its command line runs. A process that ended meanwhile has none ("").
+    ''' </summary>
+    Private Shared Function Prozessname(ByVal p As Process) As String
+        Try
+            If p.ProcessName <> "mono" And p.ProcessName <> "mono-sgen" Then Return p.ProcessName
+            Return IO.Path.GetFileNameWithoutExtension(IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").Split(ChrW(0)).First(Function(Teil) LCase(Teil).EndsWith(".exe")))
+        Catch ex As Exception
+            Return ""
+        End Try
     End Function
 
     ' Boolean umkehren

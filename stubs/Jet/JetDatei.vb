@@ -28,7 +28,7 @@ Namespace OleDb
 
         Friend Function Oeffne(Datei As String, Optional Neu As Boolean = False) As SqliteConnection
             If Not Registriert Then
-                For Each Typ In {GetType(JetVergleich), GetType(JetLike), GetType(JetLikeEscape), GetType(JetMid), GetType(JetMid3), GetType(JetLeft),
+                For Each Typ In {GetType(JetVergleich), GetType(JetLike), GetType(JetMid), GetType(JetLeft),
                                  GetType(JetDateDiff), GetType(JetHour), GetType(JetMinute), GetType(JetSecond), GetType(JetCDate)}
                     SqliteFunction.RegisterFunction(Typ)
                 Next

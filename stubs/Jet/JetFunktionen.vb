@@ -22,19 +22,16 @@ Namespace OleDb
         Private Shared ReadOnly Muster As New Dictionary(Of String, Regex)
         Public Overrides Function Invoke(args As Object()) As Object
             If TypeOf args(0) Is DBNull OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
-            Return If(Passt(CStr(args(0)), CStr(args(1)), Nothing), 1L, 0L)
+            Return If(Passt(CStr(args(0)), CStr(args(1))), 1L, 0L)
         End Function
-        Friend Shared Function Passt(Vorlage As String, Wert As String, Escape As String) As Boolean
+        Private Shared Function Passt(Vorlage As String, Wert As String) As Boolean
             Dim R As Regex = Nothing
-            Dim Schluessel = Vorlage & ChrW(0) & Escape
-            If Not Muster.TryGetValue(Schluessel, R) Then
+            If Not Muster.TryGetValue(Vorlage, R) Then
                 Dim S As New StringBuilder("^")
                 Dim I = 0
                 While I < Vorlage.Length
                     Dim C = Vorlage(I)
-                    If Escape <> "" AndAlso C = Escape(0) AndAlso I + 1 < Vorlage.Length Then
-                        I += 1 : S.Append(Regex.Escape(Vorlage(I)))
-                    ElseIf C = "%"c Then
+                    If C = "%"c Then
                         S.Append(".*")
                     ElseIf C = "_"c Then
                         S.Append(".")
@@ -50,18 +47,9 @@ Namespace OleDb
                     I += 1
                 End While
                 R = New Regex(S.Append("$").ToString(), RegexOptions.IgnoreCase Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
-                Muster(Schluessel) = R
+                Muster(Vorlage) = R
             End If
             Return R.IsMatch(Wert)
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="like", Arguments:=3, FuncType:=FunctionType.Scalar)>
-    Friend Class JetLikeEscape
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(args As Object()) As Object
-            If TypeOf args(0) Is DBNull OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
-            Return If(JetLike.Passt(CStr(args(0)), CStr(args(1)), Convert.ToString(args(2))), 1L, 0L)
         End Function
     End Class
 
@@ -71,15 +59,6 @@ Namespace OleDb
         Public Overrides Function Invoke(args As Object()) As Object
             If TypeOf args(0) Is DBNull Then Return DBNull.Value
             Return Mid(Convert.ToString(args(0)), CInt(args(1)))
-        End Function
-    End Class
-
-    <SqliteFunction(Name:="Mid", Arguments:=3, FuncType:=FunctionType.Scalar)>
-    Friend Class JetMid3
-        Inherits SqliteFunction
-        Public Overrides Function Invoke(args As Object()) As Object
-            If TypeOf args(0) Is DBNull Then Return DBNull.Value
-            Return Mid(Convert.ToString(args(0)), CInt(args(1)), CInt(args(2)))
         End Function
     End Class
 
@@ -152,13 +131,12 @@ Namespace OleDb
             Return D.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
         End Function
 
-        Friend Function Datum(Wert As Object, Optional Format As String = Nothing) As Date?
+        Friend Function Datum(Wert As Object) As Date?
             If Wert Is Nothing OrElse TypeOf Wert Is DBNull Then Return Nothing
             If TypeOf Wert Is Date Then Return CDate(Wert)
             Dim S = Convert.ToString(Wert, CultureInfo.InvariantCulture).Trim()
             If S = "" Then Return Nothing
             Dim D As Date
-            If Format IsNot Nothing AndAlso Date.TryParseExact(S, Format, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, D) Then Return D
             If Date.TryParseExact(S, Formate, CultureInfo.InvariantCulture, DateTimeStyles.AllowWhiteSpaces, D) Then Return D
             If Date.TryParse(S, CultureInfo.CurrentCulture, DateTimeStyles.AllowWhiteSpaces, D) Then Return D
             If Date.TryParse(S, CultureInfo.GetCultureInfo("de-DE"), DateTimeStyles.AllowWhiteSpaces, D) Then Return D

@@ -22,9 +22,7 @@ Namespace OleDb
     End Class
 
     Friend Class Spalte
-        Friend Name, Typ, Vorgabe As String
-        Friend Nummer As Long
-        Friend NichtNull As Boolean
+        Friend Name As String
     End Class
 
     Friend Module JetSql
@@ -166,21 +164,11 @@ Namespace OleDb
             Using Cmd As New SqliteCommand("PRAGMA """ & Schema & """.table_info(""" & Tabelle & """)", Db)
                 Using R = Cmd.ExecuteReader()
                     While R.Read()
-                        Liste.Add(New Spalte With {.Nummer = R.GetInt64(0) + 1, .Name = R.GetString(1), .Typ = R.GetString(2).ToUpperInvariant(),
-                                                   .NichtNull = R.GetInt64(3) <> 0, .Vorgabe = If(R.IsDBNull(4), Nothing, R.GetString(4))})
+                        Liste.Add(New Spalte With {.Name = R.GetString(1)})
                     End While
                 End Using
             End Using
             Return Liste
-        End Function
-
-        ' DATA_TYPE as the Jet provider reports it (OleDbType numbers).
-        Friend Function OleDbTyp(Typ As String) As Integer
-            If Typ.Contains("INT") Then Return OleDbType.Integer
-            If Typ.Contains("BOOL") Then Return OleDbType.Boolean
-            If Typ.Contains("DATE") OrElse Typ.Contains("TIME") Then Return OleDbType.Date
-            If Typ.Contains("REAL") OrElse Typ.Contains("DOUB") OrElse Typ.Contains("FLOA") OrElse Typ.Contains("NUM") Then Return OleDbType.Double
-            Return OleDbType.WChar
         End Function
 
         ' One run of a statement: the databases attached and the text files read for it.
@@ -254,9 +242,7 @@ Namespace OleDb
             While I < T.Count
                 If T(I).Art = "k"c AndAlso I + 2 < T.Count AndAlso T(I + 1).Text = "." Then
                     If T(I).Name.StartsWith("Text;", StringComparison.OrdinalIgnoreCase) Then
-                        Dim Ziel As List(Of Spalte) = Nothing
-                        If T(0).Ist("INSERT") AndAlso T.Count > 2 Then Ziel = L.Spalten(T, 2)
-                        Dim Name = JetText.Lesen(L.Db, T(I).Name, T(I + 2).Name, Ziel)
+                        Dim Name = JetText.Lesen(L.Db, T(I).Name, T(I + 2).Name)
                         L.Textdateien.Add(Name)
                         T.RemoveRange(I, 3)
                         T.Insert(I, New Tok("w"c, Name))

@@ -27,12 +27,10 @@ Namespace OleDb
 
     Public Class OleDbParameter
         Public ReadOnly ParameterName As String
-        Public ReadOnly OleDbType As OleDbType
         Public Value As Object
 
-        Friend Sub New(Name As String, Typ As OleDbType)
+        Friend Sub New(Name As String)
             ParameterName = Name
-            OleDbType = Typ
         End Sub
     End Class
 
@@ -41,34 +39,16 @@ Namespace OleDb
         Friend ReadOnly Liste As New List(Of OleDbParameter)
 
         Public Function Add(parameterName As String, oleDbType As OleDbType) As OleDbParameter
-            Dim P As New OleDbParameter(parameterName, oleDbType)
+            Dim P As New OleDbParameter(parameterName)
             Liste.Add(P)
             Return P
         End Function
     End Class
 
+    ' The types the code names (Jet's numbers).
     Public Enum OleDbType
-        Empty = 0
-        SmallInt = 2
         [Integer] = 3
-        [Single] = 4
-        [Double] = 5
-        Currency = 6
-        [Date] = 7
-        BSTR = 8
-        [Boolean] = 11
-        [Decimal] = 14
-        TinyInt = 16
-        UnsignedTinyInt = 17
-        BigInt = 20
-        Binary = 128
-        [Char] = 129
-        WChar = 130
-        Numeric = 131
-        VarChar = 200
-        LongVarChar = 201
         VarWChar = 202
-        LongVarWChar = 203
     End Enum
 
 End Namespace

@@ -46,12 +46,11 @@ Namespace OleDb
             Return Sqlite
         End Function
 
-        ' Schema rowsets as the Jet provider gives them: "Tables" (TABLE_TYPE TABLE/VIEW/SYSTEM TABLE) and "Columns".
+        ' Schema rowsets as the Jet provider gives them, with the columns the code reads: "Tables" (TABLE_NAME, TABLE_TYPE
+        ' TABLE/VIEW/SYSTEM TABLE) and "Columns" (TABLE_NAME, COLUMN_NAME).
         Public Function GetSchema(collectionName As String) As DataTable
             Dim Tabelle As New DataTable(collectionName)
-            For Each Name In {"TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME"}
-                Tabelle.Columns.Add(Name, GetType(String))
-            Next
+            Tabelle.Columns.Add("TABLE_NAME", GetType(String))
             Dim Objekte As New List(Of String())
             Using Cmd As New SqliteCommand("SELECT name, type FROM sqlite_master WHERE type IN ('table','view') ORDER BY name COLLATE NOCASE", Geoeffnet())
                 Using R = Cmd.ExecuteReader()
@@ -64,18 +63,14 @@ Namespace OleDb
                 Case "tables"
                     Tabelle.Columns.Add("TABLE_TYPE", GetType(String))
                     For Each O In Objekte
-                        Tabelle.Rows.Add(Nothing, Nothing, O(0), If(O(1) = "view", "VIEW", If(O(0).StartsWith("sqlite_"), "SYSTEM TABLE", "TABLE")))
+                        Tabelle.Rows.Add(O(0), If(O(1) = "view", "VIEW", If(O(0).StartsWith("sqlite_"), "SYSTEM TABLE", "TABLE")))
                     Next
                 Case "columns"
                     Tabelle.Columns.Add("COLUMN_NAME", GetType(String))
-                    Tabelle.Columns.Add("ORDINAL_POSITION", GetType(Long))
-                    Tabelle.Columns.Add("COLUMN_DEFAULT", GetType(String))
-                    Tabelle.Columns.Add("IS_NULLABLE", GetType(Boolean))
-                    Tabelle.Columns.Add("DATA_TYPE", GetType(Integer))
                     For Each O In Objekte
                         If O(0).StartsWith("sqlite_") Then Continue For
                         For Each S In JetSql.Spalten(Sqlite, "main", O(0))
-                            Tabelle.Rows.Add(Nothing, Nothing, O(0), S.Name, S.Nummer, S.Vorgabe, Not S.NichtNull, JetSql.OleDbTyp(S.Typ))
+                            Tabelle.Rows.Add(O(0), S.Name)
                         Next
                     Next
                 Case Else

@@ -30,10 +30,7 @@ Namespace OleDb
 
     ' The code only attaches it to its adapter; it never writes back through it.
     Public Class OleDbCommandBuilder
-        Public ReadOnly DataAdapter As OleDbDataAdapter
-
         Public Sub New(adapter As OleDbDataAdapter)
-            DataAdapter = adapter
         End Sub
     End Class
 

@@ -7,13 +7,18 @@ Namespace Global.Management
             Me.Abfrage = Abfrage
         End Sub
 
-        ''' <summary>One object for the drive named by DeviceID; a drive letter or "/" means the root file system, a path its file system.</summary>
+        ''' <summary>
+        ''' One object for the drive named by DeviceID "X:": the mounted folder named by that letter (as FileLogger and FLS
+        ''' take drives on Linux), the root file system where none is.
+        ''' </summary>
         Public Function [Get]() As List(Of ManagementObject)
             Dim Laufwerk As String = Text.RegularExpressions.Regex.Match(Abfrage, "DeviceID\s*=\s*""(.*?):?""").Groups(1).Value
-            If Laufwerk.Length <= 1 Then Laufwerk = "/"
-            Dim Info As New IO.DriveInfo(Laufwerk)
+            Dim Wurzel As String = "/"
+            For Each Ordner In Environment.GetLogicalDrives
+                If UCase(IO.Path.GetFileName(Ordner)) = UCase(Laufwerk) Then Wurzel = Ordner
+            Next
+            Dim Info As New IO.DriveInfo(Wurzel)
             Dim Ergebnis As New ManagementObject
-            Ergebnis.Werte("Caption") = Info.Name
             Ergebnis.Werte("FreeSpace") = CULng(Info.AvailableFreeSpace)
             Return New List(Of ManagementObject) From {Ergebnis}
         End Function
