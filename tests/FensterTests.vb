@@ -64,39 +64,43 @@ Public Class FensterTests
 
     ' The first visible window (or control: Mono names each by its text) whose name matches Name (waits up to Sekunden; 0: does not wait).
     Private Function Fenster(Name As String, Optional Sekunden As Integer = 60) As String
-        Return Xdotool("search " & If(Sekunden > 0, "--sync ", "") & "--onlyvisible --name """ & Name & """", Math.Max(Sekunden, 5)).Split(ChrW(10))(0).Trim()
+        Return SucheFenster(Name, Sekunden)
     End Function
 
     Private Function Gibt(Name As String, Optional Sichtbar As Boolean = False) As Boolean
         Return Xdotool("search " & If(Sichtbar, "--onlyvisible ", "") & "--name """ & Name & """").Trim() <> ""
     End Function
 
-    ' Waits for a message whose text is Text and answers it with Taste (the message has the focus).
+    ' Waits for a message whose text is Text, answers it with Taste (the message has the focus) and waits for its end.
     Private Sub Antworte(Text As String, Taste As String)
         Assert.NotEqual("", Fenster("^" & Text & "$"))
-        Threading.Thread.Sleep(500)
         Xdotool("key " & Taste)
+        Assert.True(Warte(Function() Not Gibt("^" & Text & "$", True)), Text)
     End Sub
 
     Private Sub Tasten(Id As String, ParamArray Folge() As String)
-        For Each Taste In Folge
-            Xdotool("windowactivate --sync " & Id & " key " & Taste)
-            Threading.Thread.Sleep(500)
-        Next
+        Xdotool("windowactivate --sync " & Id & " key --delay 150 " & String.Join(" ", Folge))
     End Sub
 
     ' Starts the program with Argumente and returns its main window once shown; a first start asks once how
-    ' often to look for updates (R1): that question is answered, and so is a message Meldung shown before the window.
+    ' often to look for updates (R1): that question is answered, and so is a message Meldung the start shows (the window
+    ' is returned once it is answered).
     Private Function Hauptfenster(Argumente As String, Optional Meldung As String = Nothing) As String
         Programm = StarteProgramm("FileLogger.exe", Argumente, Home)
         Dim Ende = Now.AddSeconds(60)
         Do
             Dim Frage = Xdotool("search --onlyvisible --name ""^ *LiveUpdate$""").Trim()
-            If Frage <> "" Then Tasten(Frage.Split(ChrW(10))(0), "Return")
-            If Meldung IsNot Nothing AndAlso Gibt(Meldung, True) Then Xdotool("key Return")
+            If Frage <> "" Then
+                Tasten(Frage.Split(ChrW(10))(0), "Return")
+                Warte(Function() Not Gibt("^ *LiveUpdate$", True), 5)
+            End If
+            If Meldung IsNot Nothing AndAlso Gibt(Meldung, True) Then
+                Xdotool("key Return")
+                If Warte(Function() Not Gibt(Meldung, True), 5) Then Meldung = Nothing
+            End If
             Dim Haupt = Fenster("FileLogger - Projekt", 0)
-            If Haupt <> "" Then
-                Threading.Thread.Sleep(2000)
+            If Haupt <> "" AndAlso Meldung Is Nothing Then
+                WarteAufTrayProgramm()
                 Return Haupt.Split(ChrW(10))(0)
             End If
             Assert.True(Now < Ende AndAlso Not Programm.HasExited, "no main window")
@@ -123,12 +127,10 @@ Public Class FensterTests
         Schreibe(Path.Combine(Rechts, "rechts.txt"), "r")
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
         Assert.True(Warte(Function() Gibt("^Alle \(3\)$")))
-        ' The list's tabs (focus starts on them): changed, then new.
-        ' (a key while a tab loads its list is lost: each waits 2 s; xdotool's pattern takes the umlaut byte-wise)
+        ' The list's tabs (focus starts on them): changed, then new (xdotool's pattern takes the umlaut byte-wise).
         For Each Reiter In {"^Ge.*nderte \(1\)$", "^Neue \(2\)$"}
             Tasten(Haupt, "ctrl+Tab")
             Assert.True(Warte(Function() Gibt(Reiter, True)), Reiter & ": " & Xdotool("search --onlyvisible --name ""[(]"" getwindowname %@"))
-            Threading.Thread.Sleep(2000)
         Next
         ' Back to the profile tabs, on to "Ordner", into its tree; down to "Unter ordner" level by level from the root.
         Tasten(Haupt, "shift+Tab", "shift+Tab", "ctrl+Tab")
@@ -149,14 +151,13 @@ Public Class FensterTests
         Schreibe(Path.Combine(Links, "a.txt"), "a")
         Schreibe(Path.Combine(Links, "b.txt"), "b")
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
-        ' The first file's row (a.txt) lies under the folder's row; the pointer then leaves the menus' way.
-        Xdotool("mousemove --window " & Fenster("^Alle \(2\)$") & " 40 75 click 1 mousemove 1270 1010")
-        Threading.Thread.Sleep(700)
-        Tasten(Haupt, "alt+k", "m", "i")
+        ' The first file's row (a.txt) lies under the folder's row.
+        Xdotool("mousemove --window " & Fenster("^Alle \(2\)$") & " 40 75 click 1")
+        Menü(Haupt, "key alt+k", "key m", "key i")
         Assert.True(Warte(Function() Anzahl("Quelldateien", "quelldatei_name = 'a.txt' AND synchronstatus_aktuell = 9") = 1))
         Tasten(Haupt, "F10")
-        Assert.True(Warte(Function() File.Exists(Path.Combine(Rechts, "b.txt")), 30))
-        Threading.Thread.Sleep(2000)
+        ' The copy window ("Synchronisation ...") closes once it is done with the files.
+        Assert.True(Warte(Function() File.Exists(Path.Combine(Rechts, "b.txt")) AndAlso Not Gibt("^Synchronisation", True), 30))
         Assert.False(File.Exists(Path.Combine(Rechts, "a.txt")))
     End Sub
 
@@ -169,10 +170,8 @@ Public Class FensterTests
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
         Assert.True(Warte(Function() Gibt("^Alle \(2\)$")))
         ' The menu "Bearbeiten" is opened with the mouse: its items' states are set on that click.
-        Xdotool("mousemove --window " & Fenster("^MenuStrip1$") & " 120 15 click 1")
-        Threading.Thread.Sleep(700)
-        Xdotool("key a")
-        Tasten(Fenster("Frage$"), "alt+j")
+        Menü(Haupt, "mousemove --window " & Fenster("^MenuStrip1$") & " 120 15 click 1", "key a")
+        TasteBis("Frage$", "Return", Function() Not Gibt("Frage$", True))
         Assert.True(Warte(Function() Anzahl("Quelldateien") = 0))
         Assert.Equal(2L, Anzahl("Dateien"))
         Tasten(Haupt, "F5")
@@ -194,7 +193,7 @@ Public Class FensterTests
         Schreibe(Path.Combine(Links, "neu.txt"), "neu")
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:2")
         Assert.True(Warte(Function() Gibt("^Alle \(3\)$")))
-        Tasten(Haupt, "alt+k", "a", "Return")
+        Menü(Haupt, "key alt+k", "key a", "key Return")
         Tasten(Haupt, "F10")
         BisZumEnde()
         Assert.Equal("a", File.ReadAllText(Path.Combine(Links, "a.txt")))
@@ -215,11 +214,11 @@ Public Class FensterTests
         ' Source and newest generation are alike: the compare at the start says so.
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:3", "^Alle Dateien sind auf aktuellem Stand.$")
         ' The menu's last items from its first: Aufräumen, FastSynch, Generation wiederherstellen; its second entry (Gen 1).
-        Tasten(Haupt, "alt+k", "Up", "Up", "Up", "Right", "Down", "Return")
-        Tasten(Fenster("Frage$"), "alt+j")
+        Menü(Haupt, "key alt+k", "key --delay 150 Up Up Up Right", "key --delay 150 Down Return")
+        TasteBis("Frage$", "Return", Function() Not Gibt("Frage$", True))
         Assert.True(Warte(Function() Gibt("^Alle \(1\)$")))
         Assert.Equal(Rechts & "Gen 1", Wert("SELECT zielordner FROM profile WHERE profil_id = 3"))
-        Tasten(Haupt, "alt+k", "a", "q")
+        Menü(Haupt, "key alt+k", "key a", "key q")
         Tasten(Haupt, "F10")
         BisZumEnde()
         Assert.Equal("v1", File.ReadAllText(Path.Combine(Links, "a.txt")))
@@ -237,7 +236,6 @@ Public Class FensterTests
         Dim Haupt = Hauptfenster("")
         Tasten(Haupt, "ctrl+F5")
         Dim Dialog = Fenster("^FastSynch$")
-        Threading.Thread.Sleep(1000)
         Xdotool("windowactivate --sync " & Dialog & " type --delay 20 """ & Quelle & """")
         Xdotool("key Tab")
         Tasten(Fenster("^Browse For Folder$"), "Escape")

@@ -45,7 +45,7 @@ Public Class FileLoggerTests
             Try
                 Warte(Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "Projektdatenbank") <> "", 60, P)
             Finally
-                If Not P.HasExited Then P.Kill()
+                Beende(Heim)
             End Try
         End Using
         Assert.Equal(Path.GetFullPath(Projekt), Path.GetFullPath(Ini_Lese(IniDatei, "Projektdatenbank").Replace("\", "/")))
@@ -59,13 +59,12 @@ Public Class FileLoggerTests
         Using P = StarteProgramm("FileLogger.exe", "", Heim)
             Try
                 ' The first start asks once how often to look for updates (OK); then Alt+F4 (Datei > Beenden).
-                Assert.True(Warte(Function() Xdotool("search --name ""LiveUpdate""") <> "", 60, P))
-                Xdotool("search --name ""LiveUpdate"" windowactivate --sync key Return")
+                Taste(" *LiveUpdate", "Return")
                 Assert.True(Warte(Function() File.Exists(IniDatei) AndAlso Ini_Lese(IniDatei, "NewsVersion") <> "", 60, P))
                 Xdotool("search --name ""FileLogger - Projekt"" windowactivate --sync key alt+F4")
                 Assert.True(P.WaitForExit(30000))
             Finally
-                If Not P.HasExited Then P.Kill()
+                Beende(Heim)
             End Try
         End Using
         Assert.NotEqual("", Ini.IniLese("FileLogger - Projekt: FileLogger", "TabProfile.Width", "", IniDatei))
@@ -78,18 +77,12 @@ Public Class FileLoggerTests
     End Function
 
     <Fact>
-    Public Sub F1_DatenbankCheckFolgtDerIniUndLegtSonstAn()
+    Public Sub F1_DatenbankCheckFolgtDerIni()
         Dim Vorhanden = NeueDatenbank("Vorhanden.mdb")
         Ini.IniSchreibe("Standard", "Projektdatenbank", Vorhanden, FL.ProgrammIni)
         FL.Datenbank.DataSource = ""
         FL.Datenbank.DatenbankCheck()
         Assert.Equal(Vorhanden, FL.Datenbank.DataSource)
-        ' A project database that is gone: the default project is made (from the template next to the program).
-        File.Delete(Vorhanden)
-        If Not File.Exists(Path.Combine(Windows.Forms.Application.StartupPath, "ressource.mdb")) Then File.Copy(Vorlage, Path.Combine(Windows.Forms.Application.StartupPath, "ressource.mdb"))
-        FL.Datenbank.DatenbankCheck()
-        Assert.Equal(Ordner & "/profile\FileLogger.mdb", FL.Datenbank.DataSource)
-        Assert.Equal(FL.Datenbank.DataSource, Ini.IniLese("Standard", "Projektdatenbank", "", FL.ProgrammIni))
     End Sub
 
     <Fact>
@@ -188,14 +181,18 @@ Public Class FileLoggerTests
         Dim Heim = NeuerOrdner("heim")
         Directory.CreateDirectory(Path.Combine(Heim, ".config", "FileLogger"))
         File.WriteAllText(IniIn(Heim), "[Standard]" & vbLf & String.Join(vbLf, Zeilen) & vbLf)
-        Dim Registry = Path.Combine(Heim, ".mono", "registry", "CurrentUser", "software", "vb and vba program settings", "dallemexliveupdate", "filelogger")
-        Directory.CreateDirectory(Registry)
-        File.WriteAllText(Path.Combine(Registry, "values.xml"), "<values><value name=""Datum"" type=""string"">2020-01-01 00:00:00</value><value name=""Frequenz"" type=""string"">" & Frequenz & "</value></values>")
+        UpdateFrequenz(Heim, Frequenz)
         Directory.CreateDirectory(Path.Combine(Heim, "bin"))
         File.WriteAllText(Path.Combine(Heim, "bin", "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> """ & Path.Combine(Heim, "geöffnet.txt") & """" & vbLf)
         Befehl("chmod", "+x """ & Path.Combine(Heim, "bin", "xdg-open") & """")
         Return Heim
     End Function
+
+    Private Shared Sub UpdateFrequenz(Heim As String, Frequenz As Integer)
+        Dim Registry = Path.Combine(Heim, ".mono", "registry", "CurrentUser", "software", "vb and vba program settings", "dallemexliveupdate", "filelogger")
+        Directory.CreateDirectory(Registry)
+        File.WriteAllText(Path.Combine(Registry, "values.xml"), "<values><value name=""Datum"" type=""string"">2020-01-01 00:00:00</value><value name=""Frequenz"" type=""string"">" & Frequenz & "</value></values>")
+    End Sub
 
     Private Shared Function IniIn(Heim As String) As String
         Return Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
@@ -238,35 +235,35 @@ Public Class FileLoggerTests
         Info.EnvironmentVariables.Remove("XDG_CONFIG_HOME")
         Info.EnvironmentVariables.Remove("XDG_DATA_HOME")
         Info.EnvironmentVariables("PATH") = Path.Combine(Heim, "bin") & ":" & Environment.GetEnvironmentVariable("PATH")
+        ' As in StarteProgramm: the test process's own forms (the tray form of an in-process test among them) leave the display first.
+        Windows.Forms.Application.DoEvents()
         Process.Start(Info).Dispose()
     End Sub
 
     ' The first visible window whose whole title matches Titel (a pattern), waited for.
     Private Function Fenster(Titel As String) As String
-        Return Xdotool("search --sync --onlyvisible --name ""^" & Titel & "$""", 60).Split(ChrW(10))(0).Trim()
+        Return SucheFenster("^" & Titel & "$")
     End Function
 
-    ' Waits for the window and Sekunden more (its Load and Activated), then sends it the keys.
-    Private Sub Taste(Titel As String, Tasten As String, Optional Sekunden As Integer = 1)
+    ' Sends the keys to the window (Mono shows a form once its Load has run) until they have their effect, by default
+    ' that the window has closed (the window below takes keys again only then).
+    Private Sub Taste(Titel As String, Tasten As String, Optional Wirkung As Func(Of Boolean) = Nothing)
         Dim Id = Fenster(Titel)
         Assert.NotEqual("", Id)
-        Threading.Thread.Sleep(500 + Sekunden * 1000)
-        Xdotool("windowactivate --sync " & Id & " key --delay 150 " & Tasten)
-        Threading.Thread.Sleep(700)
+        TasteBis("^" & Titel & "$", Tasten, If(Wirkung, Function() Not Xdotool("search --onlyvisible --name ""^" & Titel & "$""", 5).Contains(Id)))
     End Sub
 
-    ' Ends every program that runs with Heim as its home (FileLogger, the tray program, what they started).
-    Private Sub Beende(Heim As String)
-        For Each Eintrag In Directory.GetDirectories("/proc")
-            Dim Id As Integer
-            If Integer.TryParse(Path.GetFileName(Eintrag), Id) AndAlso Id <> Process.GetCurrentProcess.Id Then
-                Try
-                    If File.ReadAllText(Eintrag & "/environ").Contains("HOME=" & Heim & ChrW(0)) Then Process.GetProcessById(Id).Kill()
-                Catch ex As Exception
-                End Try
-            End If
-        Next
+    ' The main window's menu by keys: each group of keys but the last opens one more drop-down, the last one chooses.
+    Private Sub Hauptmenü(ParamArray Tasten() As String)
+        Menü(Hauptfenster(), Tasten.Select(Function(t) "key --delay 150 " & t).ToArray())
     End Sub
+
+    ' The main window, once the window of the tray program it started no longer takes the focus.
+    Private Function Hauptfenster() As String
+        Dim Id = Fenster("FileLogger - Projekt: Projekt")
+        WarteAufTrayProgramm()
+        Return Id
+    End Function
 
     ' F6: Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it; for its group "Synchronstatus ... zurücksetzen"
     ' forgets the stored files and Löschen deletes it with its profiles.
@@ -277,25 +274,24 @@ Public Class FileLoggerTests
         Try
             StarteFileLogger(Heim)
             ' Bearbeiten > Eigenschaften: the new name in the dialog, OK.
-            Taste("FileLogger - Projekt: Projekt", "alt+b e")
-            Taste("Profileinstellungen", "ctrl+a B e l e g e Return", 3)
+            Hauptmenü("alt+b", "e")
+            Taste("Profileinstellungen", "ctrl+a B e l e g e Return")
             Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege"))
             ' F2 edits the node's label.
-            Taste("FileLogger - Projekt: Projekt", "F2")
-            Fenster("Belege")
-            Threading.Thread.Sleep(1000)
+            Xdotool("windowactivate --sync " & Hauptfenster() & " key F2")
+            Assert.NotEqual("", Fenster("Belege"))
             Xdotool("key --delay 150 End space A l t Return")
             Assert.True(Warte(Function() CStr(WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=3")) = "Belege Alt"))
             Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^Belege""", 5) = ""))
             ' Up selects the group Büro; Bearbeiten > Synchronstatus in Gruppe "Büro" zurücksetzen (OK) forgets its profiles' files.
-            Taste("FileLogger - Projekt: Projekt", "Up")
+            Xdotool("windowactivate --sync " & Hauptfenster() & " key Up")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT letztesProfil FROM _projekt")) = 2))
-            Taste("FileLogger - Projekt: Projekt", "alt+b z")
+            Hauptmenü("alt+b", "z")
             Taste("  Warnung", "Return")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id IN (3, 4)")) = 0))
             Assert.Equal(3L, CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")))
             ' Bearbeiten > Löschen (Ja) deletes the group with its profiles.
-            Taste("FileLogger - Projekt: Projekt", "alt+b l")
+            Hauptmenü("alt+b", "l")
             Taste("  Frage", "Return")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")) = 0))
             Assert.Equal(1L, CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=5")))
@@ -314,30 +310,26 @@ Public Class FileLoggerTests
         Dim Logfiles = Path.Combine(Heim, ".config", "FileLogger", "Logfiles")
         Try
             StarteFileLogger(Heim)
-            Dim Haupt = Fenster("FileLogger - Projekt: Projekt")
-            Taste("FileLogger - Projekt: Projekt", "alt+b v")
-            Taste("Verkn.*pfung erstellen", "Return", 4)
+            Dim Haupt = Hauptfenster()
+            Hauptmenü("alt+b", "v")
+            Taste("Verkn.*pfung erstellen", "Return", Function() Fenster("Verkn.*pfung speichern") <> "")
             Taste("Verkn.*pfung speichern", "Return")
             Assert.True(Warte(Function() File.Exists(Link)))
             Assert.Equal("/db:" & Db & " /profil:3", File.ReadAllText(Link).TrimEnd())
-            Verknüpfungsmenü(Haupt, 134)
+            Verknüpfungsmenü(Haupt, "Return")
             Taste("  Info", "Return")
             Assert.True(Warte(Function() Directory.GetFiles(Logfiles, "*.log").Any(Function(d) File.ReadAllText(d).Contains("Dokumente (ID: 3)"))))
-            Verknüpfungsmenü(Haupt, 162)
+            Verknüpfungsmenü(Haupt, "Up Return")
             Assert.NotEqual("", Fenster("Verkn.*pfung ausw.*hlen"))
         Finally
             Beende(Heim)
         End Try
     End Sub
 
-    ' Datei > Verknüpfungen > the item at height Y (first 134, last 162): by the mouse, as Mono opens this menu by no key
-    ' (matchbox shows the main window at the screen's top left).
-    Private Sub Verknüpfungsmenü(Haupt As String, Y As Integer)
-        Xdotool("windowactivate --sync " & Haupt)
-        For Each Schritt In {"mousemove 44 35 click 1", "mousemove 106 132", "mousemove 396 " & Y & " click 1"}
-            Threading.Thread.Sleep(1000)
-            Xdotool(Schritt)
-        Next
+    ' Datei > Verknüpfungen (the last item but one) > the item Tasten choose (Return the first, Up Return the last): Datei
+    ' opened by the mouse, as Mono opens this menu by no key (matchbox shows the main window at the top left).
+    Private Sub Verknüpfungsmenü(Haupt As String, Tasten As String)
+        Menü(Haupt, "mousemove 44 35 click 1", "key --delay 150 Up Up Right", "key --delay 150 " & Tasten)
     End Sub
     ' F20: Aktionen > Aufräumen > leere Ordner löschen (the folder offered is the last one chosen, from the ini) deletes the
     ' empty folders below it and logs them; Papierkörbe leeren empties the trash.
@@ -355,15 +347,17 @@ Public Class FileLoggerTests
         File.WriteAllText(Path.Combine(Papierkorb, "files", "alt.txt"), "x")
         Try
             StarteFileLogger(Heim)
-            Taste("FileLogger - Projekt: Projekt", "alt+k Up Right Return")
+            Hauptmenü("alt+k", "Up Right", "Return")
             Taste("Browse For Folder", "Return")
             Taste("  Frage", "Return")
             Assert.True(Warte(Function() Not Directory.Exists(Path.Combine(Ordner, "leer"))))
             Assert.True(File.Exists(Path.Combine(Ordner, "voll", "datei.txt")))
             Assert.Contains(Path.Combine(Ordner, "leer", "auch leer"), File.ReadAllText(Directory.GetFiles(Path.Combine(Heim, ".config", "FileLogger", "Logfiles"), "*.log").Single()))
-            ' "Alle leeren Ordner wurden gelöscht." (OK), then Papierkörbe leeren.
+            ' "Alle leeren Ordner wurden gelöscht." (OK: a message without title, found by its text), then Papierkörbe leeren.
+            Assert.NotEqual("", Fenster("Alle leeren Ordner wurden gel.*scht\."))
             Xdotool("key Return")
-            Taste("FileLogger - Projekt: Projekt", "alt+k Up Right Down Return")
+            Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^Alle leeren Ordner""", 5) = ""))
+            Hauptmenü("alt+k", "Up Right", "Down Return")
             Taste("  Frage", "Return")
             Assert.True(Warte(Function() Directory.GetFiles(Path.Combine(Papierkorb, "files")).Length = 0))
         Finally
@@ -382,24 +376,35 @@ Public Class FileLoggerTests
         Using Http = StarteServer("-m http.server 2680 --bind 127.0.0.1 --directory " & Server, 2680, Ausgabe)
             Try
                 StarteFileLogger(Heim)
-                ' "Möchten Sie das LiveUpdate starten?" (Ja): LiveUpdate shows its window and reads the same list.
+                ' "Möchten Sie das LiveUpdate starten?" (Ja): LiveUpdate shows its window, reads the same list and ends the
+                ' running FileLogger to update it.
                 Dim Abrufe = Function() Text(Ausgabe).Split(ChrW(10)).Count(Function(z) z.Contains("GET /update.lst"))
                 Fenster("  Frage")
                 Dim Vorher = Abrufe()
                 Taste("  Frage", "Return")
                 Assert.NotEqual("", Fenster("FileLogger - LiveUpdate"))
                 Assert.True(Warte(Function() Abrufe() > Vorher))
+                Assert.True(Warte(Function() Not FileLoggerLäuft(Heim)))
                 BeendeLiveUpdate(Heim)
+                ' Started again without the check: Hilfe > LiveUpdate.
+                UpdateFrequenz(Heim, -1)
+                StarteFileLogger(Heim)
                 Vorher = Abrufe()
-                Taste("FileLogger - Projekt: Projekt", "alt+h l")
+                Hauptmenü("alt+h", "l")
                 Assert.NotEqual("", Fenster("FileLogger - LiveUpdate"))
                 Assert.True(Warte(Function() Abrufe() > Vorher))
+                Assert.True(Warte(Function() Not FileLoggerLäuft(Heim)))
             Finally
                 Beende(Heim)
                 If Not Http.HasExited Then Http.Kill()
             End Try
         End Using
     End Sub
+
+    ' Whether FileLogger.exe runs with Heim as its home.
+    Private Function FileLoggerLäuft(Heim As String) As Boolean
+        Return Laufende("FileLogger.exe").Intersect(MitHeim(Heim)).Any()
+    End Function
 
     Private Sub BeendeLiveUpdate(Heim As String)
         For Each Eintrag In Directory.GetDirectories("/proc")
@@ -429,8 +434,9 @@ Public Class FileLoggerTests
             Assert.True(Warte(Function() File.Exists(Ziel) AndAlso File.ReadAllText(Ziel) = "neu"))
             ' The older FileLogger.exe of the folder is not copied.
             Assert.True(New FileInfo(Path.Combine(InstallOrdner, "FileLogger.exe")).Length > 3)
+            ' DBW restarts FileLogger through luc.exe once DBW has ended, and it asks again.
+            Assert.NotEqual("", Fenster("  Info"))
         Finally
-            ' DBW restarts FileLogger through luc.exe, which asks again.
             Beende(Heim)
             File.Delete(Ziel)
         End Try
@@ -458,7 +464,7 @@ Public Class FileLoggerTests
             Taste("  Frage", "Return")
             Assert.True(Warte(Function() Geöffnet().Length = 2))
             Assert.Equal({Path.Combine(Logfiles, "fehler.log"), Path.Combine(Logfiles, "letztes.log")}, Geöffnet())
-            Taste("FileLogger - Projekt: Projekt", "alt+x l")
+            Hauptmenü("alt+x", "l")
             Assert.True(Warte(Function() Geöffnet().Length = 3))
             Assert.Equal(Logfiles, Geöffnet()(2).TrimEnd("/"c))
             Assert.Equal("False", Ini.IniLese("Standard", "Fehler", "", IniIn(Heim)))

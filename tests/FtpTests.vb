@@ -177,19 +177,19 @@ Public Class FtpTests
                 Try
                     ' The first start's update question, then Bearbeiten > Eigenschaften, OK and Ja to the test.
                     Tippe("LiveUpdate", "")
-                    Dim Fenster = Xdotool("search --sync --onlyvisible --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
-                    Threading.Thread.Sleep(1000)
-                    Xdotool("windowactivate --sync " & Fenster & " key alt+b sleep 1 key e")
+                    Dim Fenster = SucheFenster("FileLogger - Projekt")
+                    WarteAufTrayProgramm()
+                    Menü(Fenster, "key alt+b", "key e")
                     Tippe("^Profileinstellungen$", "")
                     Tippe("^  Frage$", "")
-                    Assert.NotEqual("", Xdotool("search --sync --name ""^Login nicht m""", 20))
+                    Assert.NotEqual("", SucheFenster("^Login nicht m"))
                     Tippe("^  Fehler$", "")
                     ' The right password typed over the wrong one (the field right of its label).
                     Dim Passwort = Xdotool("search --onlyvisible --name ""^Passwort:$""").Split(ChrW(10))(0).Trim()
                     Xdotool("mousemove --window " & Passwort & " 184 12 click 1 key Home shift+End type pw")
                     Tippe("^Profileinstellungen$", "")
                     Tippe("^  Frage$", "")
-                    Assert.NotEqual("", Xdotool("search --sync --name ""^Das Entpacken war erfolgreich$""", 20))
+                    Assert.NotEqual("", SucheFenster("^Das Entpacken war erfolgreich$"))
                 Finally
                     If Not P.HasExited Then P.Kill()
                 End Try
@@ -223,7 +223,7 @@ Public Class FtpTests
         Assert.Equal("r neu", File.ReadAllText(Path.Combine(Lokal, "r.txt")))
     End Sub
 
-    ' F17: an SFTP download profile fetches the server's tree and deletes locally what the server no longer has.
+    ' F17: an FTP download profile (plain FTP: sftp off) fetches the server's tree and deletes locally what the server no longer has.
     <Fact>
     Public Sub FtpDownloadProfil()
         Dim Server = NeuerOrdner("ftpdown")
@@ -232,8 +232,8 @@ Public Class FtpTests
         File.WriteAllText(Path.Combine(Server, "data", "sub", "c.txt"), "c")
         Dim Lokal = NeuerOrdner("lokal")
         Dim Home = NeuerOrdner("home")
-        Dim Db = Projekt(5, Lokal, "data/", True, Port, Benutzer, Passwort)
-        Using New Sshd(Server)
+        Dim Db = Projekt(5, Lokal, "data/", False, 2121, "fl", "pw")
+        Using New Ftpd(Server)
             Assert.Equal({"lade herunter"}, Abgleich(Db, Home, 2).Distinct())
             Assert.Equal("c", File.ReadAllText(Path.Combine(Lokal, "sub", "c.txt")))
             File.Delete(Path.Combine(Server, "data", "a.txt"))
@@ -291,12 +291,11 @@ Public Class FtpTests
         Return False
     End Function
 
-    ' Waits for the window, types Text into its focused field and presses Enter.
+    ' Waits for the window, types Text into its focused field and presses Enter (until the window is no longer the active one).
     Private Shared Sub Tippe(Fenster As String, Text As String)
-        Dim Id = Xdotool("search --sync --name """ & Fenster & """", 90).Split(ChrW(10))(0).Trim()
-        Threading.Thread.Sleep(1000)
+        Dim Id = SucheFenster(Fenster, 90)
         If Text <> "" Then Xdotool("windowactivate --sync " & Id & " type --delay 50 """ & Text & """")
-        Xdotool("windowactivate --sync " & Id & " key Return")
+        TasteBis(Fenster, "Return", Function() Xdotool("getactivewindow").Trim() <> Id)
     End Sub
 
     ' Waits until a server listens on the port.

@@ -7,6 +7,7 @@ Imports Xunit
 ' The helper programs DBW, DBK, LiveUpdate, LUC and ShutDown, each started from the install folder as its caller starts it.
 <Collection("Datenbank")>
 Public Class HelperProgramsTests
+    Implements IDisposable
 
     Private ReadOnly Ordner As String = NeuerOrdner("helfer")
     Private ReadOnly Db As String = Path.Combine(Ordner, "FileLogger.mdb")
@@ -16,6 +17,11 @@ Public Class HelperProgramsTests
     Public Sub New()
         File.Copy(Path.Combine(InstallOrdner, "ressource.mdb"), Db)
         Ausfuehren(Db, "INSERT INTO Profile ( profil_id, parent_id, profil, gruppe ) VALUES ( 7, 0, 'Urlaubsfotos', 0 )")
+    End Sub
+
+    ' What a test's programs left running (a restarted program, a LUC waiting for DBW) would hold up the next one.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BeendeTrayProgramme("")
     End Sub
 
     Private Shared Sub Ausfuehren(Datei As String, Sql As String)
@@ -84,7 +90,8 @@ Public Class HelperProgramsTests
         Directory.CreateDirectory(Path.Combine(Ordner, "LiveUpdate Fehler"))
         File.WriteAllText(Path.Combine(Ordner, "LiveUpdate Fehler", "neustart.txt"), "")
         StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|projektini:" & Path.Combine(Ordner, "x.ini") & "|db:" & Db & "|aktion:1""")
-        Thread.Sleep(2000)
+        ' DBW has ended: no LUC runs or ran.
+        Assert.Empty(Laufende("luc"))
         Assert.False(File.Exists(Path.Combine(Ordner, "neustart.txt")))
     End Sub
 
@@ -134,6 +141,7 @@ Public Class HelperProgramsTests
         Assert.Equal("Urlaub", Wert(Alt, "SELECT Titel FROM ordner WHERE Pfad IS NULL"))
         Assert.Equal(1L, CLng(Wert(Alt, "SELECT count(*) FROM ordner")))
         Assert.Equal("a.jpg", Wert(Alt, "SELECT datei FROM thumbnails"))
+        Assert.False(File.Exists(Path.Combine(Ordner, "Temp", "Thumbnails.cft")))
     End Sub
 
     <Fact>
@@ -164,16 +172,16 @@ Public Class HelperProgramsTests
         Dim Name = "lu_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
         File.WriteAllText(Path.Combine(Server, Name), "neu")
         File.WriteAllText(Path.Combine(Server, "aktuell.txt"), "alt")
-        ' dbw.exe carries version 0.0.0: the first component is current, the second (no file yet) is new.
+        ' FileLogger.exe (compared under that name) carries 3.0.0.0: the first component (2.0.0) is older, the second (no
+        ' file yet) is new.
         File.WriteAllText(Path.Combine(Server, "update.lst"),
             "' Testliste" & vbLf &
-            "/komponente:Aktuell /kategorie:alle /version:0.0.0 /vergleich:dbw.exe /url:http://127.0.0.1:8095/aktuell.txt /ziel:" & vbLf &
+            "/komponente:Aktuell /kategorie:alle /version:2.0.0 /vergleich:FileLogger.exe /url:http://127.0.0.1:8095/aktuell.txt /ziel:" & vbLf &
             "/komponente:Probe /kategorie:alle /version:1.0.0 /vergleich:" & Name & " /url:http://127.0.0.1:8095/" & Name & " /ziel:" & vbLf)
         Dim Projekt = "Test" & Guid.NewGuid().ToString("N").Substring(0, 6)
         SaveSetting("DallemexLiveUpdate", Projekt, "Frequenz", "7")
-        Dim Http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8095 --bind 127.0.0.1") With {.WorkingDirectory = Server, .UseShellExecute = False})
+        Dim Http = StarteServer("-m http.server 8095 --bind 127.0.0.1 --directory " & Server, 8095, New Text.StringBuilder)
         Try
-            Thread.Sleep(1000)
             ' Return presses the Download button, the dialog's AcceptButton.
             StarteIn(InstallOrdner, "liveupdate.exe", "/projekt:" & Projekt & " /kategorie:alle /programm:luc.exe /url:http://127.0.0.1:8095/update.lst", Projekt & " - LiveUpdate")
             Assert.Equal("neu", File.ReadAllText(Path.Combine(InstallOrdner, Name)))
@@ -183,6 +191,7 @@ Public Class HelperProgramsTests
         Finally
             Http.Kill()
             File.Delete(Path.Combine(InstallOrdner, Name))
+            File.Delete(Path.Combine(InstallOrdner, "aktuell.txt"))
             DeleteSetting("DallemexLiveUpdate", Projekt)
         End Try
     End Sub
@@ -197,9 +206,8 @@ Public Class HelperProgramsTests
             "/komponente:Setup /kategorie:setup /version:9.0.0 /vergleich:dbw.exe /url:http://127.0.0.1:8096/setup.exe /ziel:" & Ziel & vbLf)
         Directory.CreateDirectory(Path.Combine(InstallOrdner, "LiveUpdate Fehler"))
         File.WriteAllText(Path.Combine(InstallOrdner, "LiveUpdate Fehler", Ziel & ".txt"), "")
-        Dim Http = Process.Start(New ProcessStartInfo("python3", "-m http.server 8096 --bind 127.0.0.1") With {.WorkingDirectory = Server, .UseShellExecute = False})
+        Dim Http = StarteServer("-m http.server 8096 --bind 127.0.0.1 --directory " & Server, 8096, New Text.StringBuilder)
         Try
-            Thread.Sleep(1000)
             ' Return confirms the "Achtung" message, then presses Download.
             StarteIn(InstallOrdner, "liveupdate.exe", "/projekt:SetupTest /kategorie:alle /programm:FileLogger.exe /url:http://127.0.0.1:8096/update.lst", "Achtung|SetupTest - LiveUpdate")
             Assert.True(File.Exists(Path.Combine(InstallOrdner, Ziel, "setup.exe")))
@@ -250,9 +258,9 @@ Public Class HelperProgramsTests
     Public Sub F23_S1_Info_ZeigtLizenzUndKomponenten()
         Using P = StarteProgramm("FLI.exe", "")
             Try
-                Assert.NotEqual("", Xdotool("search --sync --name ""^FileLogger - Version 3\.0\.0\.0"""))
-                Assert.NotEqual("", Xdotool("search --name ""FLS - Version """))
-                Assert.NotEqual("", Xdotool("search --name ""^nicht registrierte Demoversion$"""))
+                Assert.True(Warte(Function() Xdotool("search --name ""^FileLogger - Version 3\.0\.0\.0""") <> "", 60))
+                Assert.True(Warte(Function() Xdotool("search --name ""FLS - Version """) <> ""))
+                Assert.True(Warte(Function() Xdotool("search --name ""^nicht registrierte Demoversion$""") <> ""))
                 Xdotool("key Return")
                 Assert.True(P.WaitForExit(15000))
             Finally
@@ -298,12 +306,13 @@ Public Class HelperProgramsTests
         Dim Heim = NeuerOrdner("heim")
         Dim Protokoll = Path.Combine(Heim, ".local", "share", "FileLogger", "shutdown-standin.log")
         Directory.CreateDirectory(Path.Combine(Heim, ".config", "ShutDown"))
-        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=mono-sgen" & vbLf)
+        File.WriteAllText(Path.Combine(Heim, ".config", "ShutDown", "ShutDown.ini"), "[ShutDown]" & vbLf & "Prozesse=sleep" & vbLf)
         Dim Info As New ProcessStartInfo("mono", Path.Combine(InstallOrdner, "Shutdown.exe") & " schlafen:2") With {.WorkingDirectory = InstallOrdner, .UseShellExecute = False}
         Info.EnvironmentVariables("HOME") = Heim
-        Using P = Process.Start(Info)
+        Using Blocker = Process.Start("sleep", "30"), P = Process.Start(Info)
             Dim Geendet = P.WaitForExit(6000)
             If Not Geendet Then P.Kill()
+            Blocker.Kill()
             Assert.False(Geendet)
         End Using
         Assert.False(File.Exists(Protokoll))

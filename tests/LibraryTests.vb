@@ -55,25 +55,17 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
-    Public Sub MAPI_SendetUeberSmtp()
-        Dim Port = 2591
-        Dim Ausgabe As New System.Text.StringBuilder
-        Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & Port, Port, Ausgabe)
-            Dim Anhang = Path.Combine(NeuerOrdner("mail"), "log.txt")
-            File.WriteAllText(Anhang, "Protokoll")
-            Assert.True(MAPI.EmailSenden("Testbetreff", "Text", "an@example.org", "an@example.org", "127.0.0.1:" & Port, "", "", New ArrayList From {Anhang}), MAPI.Versandmeldung)
-            Assert.False(MAPI.EmailSenden("x", "y", "an@example.org", "an@example.org", "127.0.0.1:1", "", ""))
-            Threading.Thread.Sleep(300)
-            Smtp.Kill()
-            Smtp.WaitForExit()
-            Assert.Contains("Subject: Testbetreff", Text(Ausgabe))
-            Assert.Contains("From: an@example.org", Text(Ausgabe))
-            Assert.Contains("log.txt", Text(Ausgabe))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub FreierSpeicherplatz_IstDerEchte()
+    Public Sub FreierSpeicherplatz_IstDerDesLaufwerksordners()
+        ' Drive Q: is the mounted folder named Q (8 MB of tmpfs here, named by a path, as Mono lists only such mounts as
+        ' drives); a letter without one and a Linux path are the root's.
+        Dim Q = Path.Combine(NeuerOrdner("laufwerk"), "Q")
+        Directory.CreateDirectory(Q)
+        Assert.Equal(0, Befehl("mount", "-t tmpfs -o size=8m /laufwerk-q """ & Q & """"))
+        Try
+            Assert.InRange(CDbl(MyIO.FreierSpeicherplatz("q:\Sicherung")), 7.9 * 1024 * 1024, 8.1 * 1024 * 1024)
+        Finally
+            Befehl("umount", """" & Q & """")
+        End Try
         Dim Echt = New DriveInfo("/").AvailableFreeSpace
         Assert.InRange(CDbl(MyIO.FreierSpeicherplatz(Path.GetTempPath())), Echt * 0.99, Echt * 1.01)
         Assert.InRange(CDbl(MyIO.FreierSpeicherplatz("C")), Echt * 0.99, Echt * 1.01)

@@ -33,9 +33,8 @@ Public Class ShortcutTests
     <Fact>
     Public Sub L1_NeueVerknuepfungFuerProfil()
         Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Dokumente", Home)
-            Taste("Verkn.*pfung erstellen", "Return")
-            Taste("Verkn.*pfung speichern", "Return")
-            Assert.True(P.WaitForExit(20000))
+            Taste("Verkn.*pfung erstellen", "Return", AddressOf Speichern)
+            Taste("Verkn.*pfung speichern", "Return", Function() P.HasExited)
         End Using
         Beende()
         Assert.Equal("/db:" & Db & " /profil:3", File.ReadAllText(Links & "Dokumente.filelogger").TrimEnd())
@@ -48,8 +47,7 @@ Public Class ShortcutTests
         Dim Link = Links & "Backup.filelogger"
         File.WriteAllText(Link, "/profil:3 /timer:07_30 /db:" & Db & " /autostart /drives:e:_f: /emailto1:a@example.org /smtpserver:127.0.0.1:25 /user:u /passwort:" & MyStrings.Verschlüsseln(Schlüssel, "Geheim") & vbCrLf)
         Using P = StarteProgramm("FLL.exe", """FileLoggerLink:" & Link & """", Home)
-            Taste("Verkn.*pfung erstellen", "Return")
-            Assert.True(P.WaitForExit(20000))
+            Taste("Verkn.*pfung erstellen", "Return", Function() P.HasExited)
         End Using
         Beende()
         Dim Neu = File.ReadAllText(Link).TrimEnd()
@@ -66,7 +64,7 @@ Public Class ShortcutTests
             Element(F, "SmtpServer").Text = "127.0.0.1:2596"
             CType(Element(F, "smptmail"), CheckBox).Checked = True
             Aufruf(F, "LinkLabel2_LinkClicked", Nothing, Nothing)
-            Threading.Thread.Sleep(300)
+            Assert.True(Warte(Function() Text(Ausgabe).Contains("END MESSAGE")))
             Smtp.Kill()
             Smtp.WaitForExit()
             Assert.Contains("erfolgreich eine Test-E-Mail an an@example.org", Meldungen.Single())
@@ -85,9 +83,8 @@ Public Class ShortcutTests
     Public Sub L4_ProfilAusDerDatenbankWaehlen()
         ' The profile list comes from the database (Büro, Dokumente, Fotos by path); the next one after Dokumente is Fotos.
         Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Auswahl", Home)
-            Taste("Verkn.*pfung erstellen", "Tab Down Return")
-            Taste("Verkn.*pfung speichern", "Return")
-            Assert.True(P.WaitForExit(20000))
+            Taste("Verkn.*pfung erstellen", "Tab Down Return", AddressOf Speichern)
+            Taste("Verkn.*pfung speichern", "Return", Function() P.HasExited)
         End Using
         Beende()
         Assert.Equal("/db:" & Db & " /profil:4", File.ReadAllText(Links & "Auswahl.filelogger").TrimEnd())
@@ -96,8 +93,8 @@ Public Class ShortcutTests
     <Fact>
     Public Sub S1_S2_TraymenueMitVerknuepfungen()
         File.WriteAllText(Links & "Backup.filelogger", "/db:" & Db & " /profil:3 /timer:07_30" & vbCrLf)
-        Directory.CreateDirectory(AppData & "Profile")
-        File.WriteAllText(AppData & "Profile/Firma.mdb", "")
+        Directory.CreateDirectory(AppData & "profile")
+        File.WriteAllText(AppData & "profile/Firma.mdb", "")
         Using F = Tray()
             F.ItemShow()
             Dim Menü = CType(Eigenschaft(F, "CMenü"), ContextMenuStrip)
@@ -154,7 +151,8 @@ Public Class ShortcutTests
         Directory.CreateDirectory(Path.Combine(Mount, "stick"))
         File.WriteAllText(Links & "Stick.filelogger", "/db:" & Db & " /profil:4 /autoopen:E:" & vbCrLf)
         Using P = StarteProgramm("FLS.exe", "", Home)
-            Threading.Thread.Sleep(5000)
+            ' Its window hides itself once its Load has noted the drives.
+            WarteAufTrayProgramm()
             Assert.Empty(FileLogger())
             Assert.Equal(0, Befehl("mount", "--bind """ & Path.Combine(Mount, "stick") & """ """ & Path.Combine(Mount, "E") & """"))
             Try
@@ -170,11 +168,16 @@ Public Class ShortcutTests
         End Using
     End Sub
 
+    ' S5: the tray program runs once (a second one ends at its start) and ends on the file flsdown.
     <Fact>
-    Public Sub S5_EndetMitFlsdown()
+    Public Sub S5_EinmalUndEndetMitFlsdown()
         BeendeTrayProgramme()
         Using P = StarteProgramm("FLS.exe", "", Home)
-            Threading.Thread.Sleep(4000)
+            WarteAufTrayProgramm()
+            ' A second tray program ends at its start while one runs.
+            Using Zweites = StarteProgramm("FLS.exe", "", Home)
+                Assert.True(Zweites.WaitForExit(15000))
+            End Using
             Assert.False(P.HasExited)
             File.WriteAllText(Path.Combine(InstallOrdner, "flsdown"), "")
             Assert.True(P.WaitForExit(15000))
@@ -216,38 +219,23 @@ Public Class ShortcutTests
         Return Formular.Controls.Find(Name, True)(0)
     End Function
 
-    ' Waits for the window (its title as a pattern: xdotool matches bytes), then sends it the keys.
-    Private Sub Taste(Fenster As String, Tasten As String)
-        Assert.Equal(0, Befehl("timeout", "20 xdotool search --sync --name ""^" & Fenster & "$"" windowactivate --sync key --delay 100 " & Tasten))
-        Threading.Thread.Sleep(500)
+    ' Sends the keys to the window (its title as a pattern: xdotool matches bytes) until they have their effect.
+    Private Sub Taste(Fenster As String, Tasten As String, Wirkung As Func(Of Boolean))
+        TasteBis("^" & Fenster & "$", Tasten, Wirkung)
     End Sub
+
+    ' FLL's save dialog is shown.
+    Private Function Speichern() As Boolean
+        Return Xdotool("search --onlyvisible --name ""^Verkn.*pfung speichern$""", 5) <> ""
+    End Function
 
     ' Command lines of the FileLogger processes this test's programs started.
     Private Function FileLogger() As String()
-        Return Prozesse().Select(Function(Id) File.ReadAllText("/proc/" & Id & "/cmdline").Replace(ChrW(0), " ")).Where(Function(z) z.Contains("FileLogger.exe")).ToArray
+        Return MitHeim(Home).Select(Function(Id) File.ReadAllText("/proc/" & Id & "/cmdline").Replace(ChrW(0), " ")).Where(Function(z) z.Contains("FileLogger.exe")).ToArray
     End Function
 
     ' Ends what this test's programs left running (FLL starts fls.exe; FLS starts FileLogger.exe).
     Private Sub Beende()
-        For Each Id In Prozesse()
-            Try
-                Process.GetProcessById(Id).Kill()
-            Catch ex As Exception
-            End Try
-        Next
+        Umgebung.Beende(Home)
     End Sub
-
-    Private Function Prozesse() As Integer()
-        Dim Liste As New List(Of Integer)
-        For Each Ordner In Directory.GetDirectories("/proc")
-            Dim Id As Integer
-            If Integer.TryParse(Path.GetFileName(Ordner), Id) AndAlso Id <> Process.GetCurrentProcess.Id Then
-                Try
-                    If File.ReadAllText(Ordner & "/environ").Contains("HOME=" & Home & ChrW(0)) Then Liste.Add(Id)
-                Catch ex As Exception
-                End Try
-            End If
-        Next
-        Return Liste.ToArray
-    End Function
 End Class

@@ -34,7 +34,7 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
-    ' Every FileLogger start also started a tray program.
+    ' A FileLogger start also starts the tray program where none runs.
     Public Sub Dispose() Implements IDisposable.Dispose
         BeendeTrayProgramme()
     End Sub
@@ -99,15 +99,10 @@ Public Class SyncTests
         File.WriteAllText(Path.Combine(Home, ".config", "FileLogger", "FileLogger.ini"), "[Standard]" & vbLf & "UpdateUrl=http://127.0.0.1:2597/update.lst" & vbLf)
         Using P = Programm(" /profil:2")
             Try
-                ' A first start asks once how often to look for updates (R1); then the main window shows once its Load has compared.
-                Xdotool("search --sync --onlyvisible --name ""^LiveUpdate$"" windowactivate --sync key Return")
-                Dim Fenster = Xdotool("search --sync --onlyvisible --name ""FileLogger - Projekt""").Split(ChrW(10))(0).Trim()
-                Threading.Thread.Sleep(3000)
-                For Each Taste In {"alt+k", "a", "q"}
-                    Xdotool("windowactivate --sync " & Fenster & " key " & Taste)
-                    Threading.Thread.Sleep(1000)
-                Next
-                Threading.Thread.Sleep(1000)
+                ' The main window shows once its Load has compared.
+                Dim Fenster = SucheFenster("FileLogger - Projekt")
+                WarteAufTrayProgramm()
+                Menü(Fenster, "key alt+k", "key a", "key q")
                 Xdotool("windowactivate --sync " & Fenster & " key F10")
                 ' The messages that follow ("Alle Dateien sind auf aktuellem Stand", the update check's first question)
                 ' are answered with Return until the program ends.
@@ -205,7 +200,7 @@ Public Class SyncTests
         Using Http = StarteServer("-m http.server 2597 --bind 127.0.0.1", 2597, Web), Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, SmtpPort, Post)
             Try
                 Assert.Equal(0, Lauf(2, " /urlvorher:" & Vorher & " /urlvorherwait:1 /url:http://127.0.0.1:2597/nachher /urlwait:1" &
-                                        " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:1"))
+                                        " /emailto1:admin@example.org /emailto2:zweit@example.org /emailto2error /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:1"))
                 Dim Ende = Now.AddSeconds(10)
                 While Not (Text(Post).Contains("END MESSAGE") AndAlso Text(Web).Contains("GET /nachher")) AndAlso Now < Ende
                     Threading.Thread.Sleep(100)
@@ -221,6 +216,8 @@ Public Class SyncTests
         Assert.Contains("GET /nachher", Text(Web))
         Assert.Contains("Subject: FileLogger: P2", Text(Post))
         Assert.Contains("filename=logfile.zip", Text(Post))
+        ' The second recipient, for errors only, gets nothing after a run without errors.
+        Assert.DoesNotContain("Subject: Fehler bei", Text(Post))
     End Sub
 
     ' Drive X: on Linux is a mounted folder named X (as FLS lists drives): a folder bind-mounted on Laufwerke/X.

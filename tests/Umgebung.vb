@@ -113,15 +113,112 @@ Public Module Umgebung
         End SyncLock
     End Function
 
-    ' Each FileLogger start also starts the tray program (under Mono it can't see one already running by name):
-    ' ends the tray programs of the install folder, so that a test of FLS meets only its own. With Programm = "",
-    ' every program of the install folder that an earlier test left open ends (its windows would take the keys).
+    ' Ends the tray programs of the install folder (with Programm = "", every program of the install folder that an
+    ' earlier test left open) and waits for their end: a FileLogger or FLS still running makes the next one end at its
+    ' start, and its windows would take the keys.
     Public Sub BeendeTrayProgramme(Optional Programm As String = "fls.exe")
-        For Each Id In Directory.GetDirectories("/proc").Select(Function(d) Path.GetFileName(d)).Where(Function(n) n.All(AddressOf Char.IsDigit))
+        Beende(Laufende(Programm))
+    End Sub
+
+    ' The processes that run Programm (the start of a file name) of the install folder.
+    Public Function Laufende(Programm As String) As Integer()
+        Return Prozesse(Function(Id) File.ReadAllText("/proc/" & Id & "/cmdline").ToLower.Contains(Path.Combine(InstallOrdner, Programm).ToLower))
+    End Function
+
+    ' Ends every program that runs with Heim as its home (the program a test started, and what it started) and waits for their end.
+    Public Sub Beende(Heim As String)
+        Beende(MitHeim(Heim))
+    End Sub
+
+    ' The processes with Heim as their home.
+    Public Function MitHeim(Heim As String) As Integer()
+        Return Prozesse(Function(Id) File.ReadAllText("/proc/" & Id & "/environ").Contains("HOME=" & Heim & ChrW(0)))
+    End Function
+
+    ' The processes (this one left out) for which Gesucht holds.
+    Private Function Prozesse(Gesucht As Func(Of Integer, Boolean)) As Integer()
+        Dim Liste As New List(Of Integer)
+        For Each Ordner In Directory.GetDirectories("/proc")
+            Dim Id As Integer
+            If Integer.TryParse(Path.GetFileName(Ordner), Id) AndAlso Id <> Process.GetCurrentProcess.Id Then
+                Try
+                    If Gesucht(Id) Then Liste.Add(Id)
+                Catch ex As Exception
+                End Try
+            End If
+        Next
+        Return Liste.ToArray
+    End Function
+
+    ' Kills the processes and waits until each has ended.
+    Private Sub Beende(Ids As Integer())
+        For Each Id In Ids
             Try
-                If File.ReadAllText("/proc/" & Id & "/cmdline").ToLower.Contains(Path.Combine(InstallOrdner, Programm).ToLower) Then Process.GetProcessById(CInt(Id)).Kill()
+                Process.GetProcessById(Id).Kill()
             Catch ex As Exception
             End Try
         Next
+        Assert.True(Warte(Function() Not Ids.Any(AddressOf Läuft)))
+    End Sub
+
+    ' FileLogger starts the tray program FLS, whose window shows itself at its start and takes the focus until it hides
+    ' itself (when activated): waits until it is hidden, as keys sent meanwhile would be lost.
+    Public Sub WarteAufTrayProgramm()
+        Assert.True(Warte(Function() Xdotool("search --name ""^FileLogger Systray$""") <> "" AndAlso Xdotool("search --onlyvisible --name ""^FileLogger Systray$""") = "", 60), "FLS")
+    End Sub
+
+    ' The first visible window (or control: Mono names each by its text) whose name matches Muster (a pattern), waited
+    ' for up to Sekunden; "" when none shows. Polled, as xdotool's own wait ends with an error when a window it looks at
+    ' is destroyed meanwhile.
+    Public Function SucheFenster(Muster As String, Optional Sekunden As Integer = 60) As String
+        Dim Id = ""
+        Warte(Function()
+                  Id = Xdotool("search --onlyvisible --name """ & Muster & """", 5).Split(ChrW(10))(0).Trim()
+                  Return Id <> ""
+              End Function, Sekunden)
+        Return Id
+    End Function
+
+    ' Sends the keys to the visible window whose title matches Titel (a pattern) until Wirkung holds: Mono loses keys that
+    ' reach a dialog in the moment it is shown, so keys without their effect within five seconds are sent again.
+    Public Sub TasteBis(Titel As String, Tasten As String, Wirkung As Func(Of Boolean))
+        For Versuch = 1 To 5
+            Dim Id = SucheFenster(Titel, If(Versuch = 1, 60, 5))
+            If Id <> "" Then Xdotool("windowactivate --sync " & Id & " key --delay 150 " & Tasten)
+            If Warte(Wirkung, 5) Then Return
+        Next
+        Assert.True(Wirkung(), Titel)
+    End Sub
+
+    ' Whether the process runs (a zombie has an empty command line).
+    Private Function Läuft(Id As Integer) As Boolean
+        Try
+            Return File.ReadAllText("/proc/" & Id & "/cmdline") <> ""
+        Catch ex As IOException
+            Return False
+        End Try
+    End Function
+
+    ' How many drop-down menus are shown: Mono shows each as a window of its own at the top level, without a name.
+    Public Function Menüs() As Integer
+        Return Xdotool("search --onlyvisible --maxdepth 1 --name ""^$""").Split(ChrW(10)).Count(Function(z) z.Trim() <> "")
+    End Function
+
+    ' Drives a menu of the window Id through xdotool commands: each but the last opens one more drop-down, which is waited
+    ' for until Mono shows it (sent again when it does not show: Mono loses the first keys a window gets at times); the
+    ' last one chooses. The pointer first leaves the way (a tooltip under it is a window like a drop-down).
+    Public Sub Menü(Id As String, ParamArray Schritte() As String)
+        Xdotool("windowactivate --sync " & Id & " mousemove 1270 1010")
+        Dim Offen = Menüs()
+        For i = 0 To Schritte.Length - 2
+            Dim Vorher = Offen
+            For Versuch = 1 To 3
+                Xdotool(Schritte(i))
+                If Warte(Function() Menüs() > Vorher, 5) Then Exit For
+            Next
+            Assert.True(Menüs() > Vorher, Schritte(i) & ": " & Xdotool("search --onlyvisible --name . getwindowname %@").Replace(vbLf, " | "))
+            Offen += 1
+        Next
+        Xdotool(Schritte.Last())
     End Sub
 End Module
