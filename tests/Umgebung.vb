@@ -199,25 +199,24 @@ Public Module Umgebung
         End Try
     End Function
 
-    ' How many drop-down menus are shown: Mono shows each as a window of its own at the top level, without a name.
-    Public Function Menüs() As Integer
-        Return Xdotool("search --onlyvisible --maxdepth 1 --name ""^$""").Split(ChrW(10)).Count(Function(z) z.Trim() <> "")
+    ' The drop-down menus shown: Mono shows each as a window of its own at the top level, without a name.
+    Public Function Menüs() As String()
+        Return Xdotool("search --onlyvisible --maxdepth 1 --name ""^$""").Split(ChrW(10)).Select(Function(z) z.Trim()).Where(Function(z) z <> "").ToArray
     End Function
 
     ' Drives a menu of the window Id through xdotool commands: each but the last opens one more drop-down, which is waited
-    ' for until Mono shows it (sent again when it does not show: Mono loses the first keys a window gets at times); the
+    ' for until Mono shows a new one (sent again when none shows: Mono loses the first keys a window gets at times); the
     ' last one chooses. The pointer first leaves the way (a tooltip under it is a window like a drop-down).
     Public Sub Menü(Id As String, ParamArray Schritte() As String)
         Xdotool("windowactivate --sync " & Id & " mousemove 1270 1010")
-        Dim Offen = Menüs()
         For i = 0 To Schritte.Length - 2
-            Dim Vorher = Offen
+            Dim Vorher = Menüs()
+            Dim Geöffnet = Function() Menüs().Except(Vorher).Any()
             For Versuch = 1 To 3
                 Xdotool(Schritte(i))
-                If Warte(Function() Menüs() > Vorher, 5) Then Exit For
+                If Warte(Geöffnet, 5) Then Exit For
             Next
-            Assert.True(Menüs() > Vorher, Schritte(i) & ": " & Xdotool("search --onlyvisible --name . getwindowname %@").Replace(vbLf, " | "))
-            Offen += 1
+            Assert.True(Geöffnet(), Schritte(i) & ": " & Xdotool("search --onlyvisible --name . getwindowname %@").Replace(vbLf, " | "))
         Next
         Xdotool(Schritte.Last())
     End Sub
