@@ -78,6 +78,12 @@ Public Class FensterTests
         Assert.True(Warte(Function() Not Gibt("^" & Text & "$", True)), Text)
     End Sub
 
+    ' Answers the question ("  Frage") with a click on its button Ja: keys sent to it are lost at times under Mono.
+    Private Sub Bejahe()
+        Xdotool("mousemove --window " & Fenster("^&?Ja$") & " 10 10 click 1")
+        Assert.True(Warte(Function() Not Gibt("Frage$", True)), "Frage")
+    End Sub
+
     Private Sub Tasten(Id As String, ParamArray Folge() As String)
         Xdotool("windowactivate --sync " & Id & " key --delay 150 " & String.Join(" ", Folge))
     End Sub
@@ -171,7 +177,7 @@ Public Class FensterTests
         Assert.True(Warte(Function() Gibt("^Alle \(2\)$")))
         ' The menu "Bearbeiten" is opened with the mouse: its items' states are set on that click.
         Menü(Haupt, "mousemove --window " & Fenster("^MenuStrip1$") & " 120 15 click 1", "key a")
-        TasteBis("Frage$", "Return", Function() Not Gibt("Frage$", True))
+        Bejahe()
         Assert.True(Warte(Function() Anzahl("Quelldateien") = 0))
         Assert.Equal(2L, Anzahl("Dateien"))
         Tasten(Haupt, "F5")
@@ -215,7 +221,7 @@ Public Class FensterTests
         Dim Haupt = Hauptfenster("/db:" & Db & " /profil:3", "^Alle Dateien sind auf aktuellem Stand.$")
         ' The menu's last items from its first: Aufräumen, FastSynch, Generation wiederherstellen; its second entry (Gen 1).
         Menü(Haupt, "key alt+k", "key --delay 150 Up Up Up Right", "key --delay 150 Down Return")
-        TasteBis("Frage$", "Return", Function() Not Gibt("Frage$", True))
+        Bejahe()
         Assert.True(Warte(Function() Gibt("^Alle \(1\)$")))
         Assert.Equal(Rechts & "Gen 1", Wert("SELECT zielordner FROM profile WHERE profil_id = 3"))
         Menü(Haupt, "key alt+k", "key a", "key q")
