@@ -150,6 +150,7 @@ Public Class ShortcutTests
         Directory.CreateDirectory(Path.Combine(Mount, "E"))
         Directory.CreateDirectory(Path.Combine(Mount, "stick"))
         File.WriteAllText(Links & "Stick.filelogger", "/db:" & Db & " /profil:4 /autoopen:E:" & vbCrLf)
+        BeendeTrayProgramme()
         Using P = StarteProgramm("FLS.exe", "", Home)
             ' Its window hides itself once its Load has noted the drives.
             WarteAufTrayProgramm()

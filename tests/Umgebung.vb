@@ -48,13 +48,14 @@ Public Module Umgebung
         Return Process.Start(Info)
     End Function
 
-    ' Waits until Bedingung holds (or P, where given, has ended).
+    ' Waits until Bedingung holds (or P, where given, has ended); whether it held.
     Public Function Warte(Bedingung As Func(Of Boolean), Optional Sekunden As Integer = 15, Optional P As Process = Nothing) As Boolean
         Dim Ende = Now.AddSeconds(Sekunden)
-        Do Until Bedingung() OrElse Now > Ende OrElse (P IsNot Nothing AndAlso P.HasExited)
+        Do
+            If Bedingung() Then Return True
+            If Now > Ende OrElse (P IsNot Nothing AndAlso P.HasExited) Then Return Bedingung()
             Threading.Thread.Sleep(100)
         Loop
-        Return Bedingung()
     End Function
 
     ' Runs a command and waits for it (30 s at most); its exit code.
@@ -67,7 +68,12 @@ Public Module Umgebung
 
     ' xdotool (Sekunden at most); its output.
     Public Function Xdotool(Argumente As String, Optional Sekunden As Integer = 30) As String
-        Dim Info As New ProcessStartInfo("timeout", Sekunden & " xdotool " & Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return Werkzeug("xdotool " & Argumente, Sekunden)
+    End Function
+
+    ' A command line (Sekunden at most); its output.
+    Private Function Werkzeug(Befehl As String, Sekunden As Integer) As String
+        Dim Info As New ProcessStartInfo("timeout", Sekunden & " " & Befehl) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)
             Dim Ausgabe = P.StandardOutput.ReadToEnd()
             P.WaitForExit()
@@ -162,9 +168,19 @@ Public Module Umgebung
     End Sub
 
     ' FileLogger starts the tray program FLS, whose window shows itself at its start and takes the focus until it hides
-    ' itself (when activated): waits until it is hidden, as keys sent meanwhile would be lost.
+    ' itself (when activated): waits until it is hidden, as keys sent meanwhile would be lost. Hidden is the state the
+    ' window manager gives it (WM_STATE) once shown: before, the window has none. Windows starts it with the focus; Mono
+    ' shows it without at times, when another window takes the focus first: after five seconds it is activated, as a
+    ' user's click would.
     Public Sub WarteAufTrayProgramm()
-        Assert.True(Warte(Function() Xdotool("search --name ""^FileLogger Systray$""") <> "" AndAlso Xdotool("search --onlyvisible --name ""^FileLogger Systray$""") = "", 60), "FLS")
+        Dim Aktivieren = Now.AddSeconds(5)
+        Assert.True(Warte(Function()
+                              Dim Id = Xdotool("search --name ""^FileLogger Systray$""").Split(ChrW(10))(0).Trim()
+                              If Id = "" Then Return False
+                              Dim Zustand = Werkzeug("xprop -id " & Id & " WM_STATE", 30)
+                              If Zustand.Contains("Normal") AndAlso Now > Aktivieren Then Xdotool("windowactivate " & Id)
+                              Return Zustand.Contains("Withdrawn")
+                          End Function, 60), "FLS: " & Laufende("fls.exe").Length & " " & Xdotool("search --onlyvisible --name . getwindowname %@").Replace(vbLf, " | "))
     End Sub
 
     ' The first visible window (or control: Mono names each by its text) whose name matches Muster (a pattern), waited
