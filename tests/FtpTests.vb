@@ -311,15 +311,6 @@ Public Class FtpTests
         Next
     End Sub
 
-    Private Shared Function Befehl(Programm As String, Argumente As String) As String
-        Dim Info As New ProcessStartInfo(Programm, Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using P = Process.Start(Info)
-            Dim Ausgabe = P.StandardOutput.ReadToEnd()
-            P.WaitForExit(30000)
-            Return Ausgabe
-        End Using
-    End Function
-
     ' pyftpdlib on 127.0.0.1:2121 serving Ordner for the user fl.
     Private Class Ftpd
         Implements IDisposable
@@ -344,7 +335,7 @@ Public Class FtpTests
         Private ReadOnly Prozess As Process
 
         Sub New(Ordner As String)
-            If Befehl("id", "-u " & Benutzer) = "" Then
+            If Werkzeug("id -u " & Benutzer) = "" Then
                 Befehl("useradd", "-M -d /nonexistent -s /bin/sh " & Benutzer)
             End If
             Befehl("sh", "-c ""echo " & Benutzer & ":" & Passwort & " | chpasswd""")

@@ -72,7 +72,7 @@ Public Module Umgebung
     End Function
 
     ' A command line (Sekunden at most); its output.
-    Private Function Werkzeug(Befehl As String, Sekunden As Integer) As String
+    Public Function Werkzeug(Befehl As String, Optional Sekunden As Integer = 30) As String
         Dim Info As New ProcessStartInfo("timeout", Sekunden & " " & Befehl) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)
             Dim Ausgabe = P.StandardOutput.ReadToEnd()
@@ -177,7 +177,7 @@ Public Module Umgebung
         Assert.True(Warte(Function()
                               Dim Id = Xdotool("search --name ""^FileLogger Systray$""").Split(ChrW(10))(0).Trim()
                               If Id = "" Then Return False
-                              Dim Zustand = Werkzeug("xprop -id " & Id & " WM_STATE", 30)
+                              Dim Zustand = Werkzeug("xprop -id " & Id & " WM_STATE")
                               If Zustand.Contains("Normal") AndAlso Now > Aktivieren Then Xdotool("windowactivate " & Id)
                               Return Zustand.Contains("Withdrawn")
                           End Function, 60), "FLS: " & Laufende("fls.exe").Length & " " & Xdotool("search --onlyvisible --name . getwindowname %@").Replace(vbLf, " | "))
