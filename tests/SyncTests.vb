@@ -220,6 +220,30 @@ Public Class SyncTests
         Assert.DoesNotContain("Subject: Fehler bei", Text(Post))
     End Sub
 
+    ' F18: a log under /logfilesize goes with the mail as it is, and stays writable, whether the mail went or not: the
+    ' lines after the mail are in it.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitAngehängtemLog()
+        Schreibe(Path.Combine(Links, "a.txt"), "a")
+        Dim Post As New System.Text.StringBuilder, Mail = " /emailto1:admin@example.org /smtpserver:127.0.0.1:" & SmtpPort & " /sendlogfile /logfilesize:500"
+        Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, SmtpPort, Post)
+            Try
+                Assert.Equal(0, Lauf(3, Mail))
+                Warte(Function() Text(Post).Contains("END MESSAGE"))
+            Finally
+                Smtp.Kill()
+                Smtp.WaitForExit()
+            End Try
+        End Using
+        Dim Logs = Path.Combine(Home, ".config", "FileLogger", "Logfiles")
+        Dim Log = Directory.GetFiles(Logs, "2*.log").Single()
+        Assert.Contains("filename=" & Path.GetFileName(Log), Text(Post))
+        Assert.Contains("E-Mail-Versand Logfile: E-Mail", File.ReadAllText(Log))
+        Schreibe(Path.Combine(Links, "b.txt"), "b")
+        Assert.Equal(0, Lauf(3, Mail))
+        Assert.Contains("nicht versandt", File.ReadAllText(Directory.GetFiles(Logs, "2*.log").Max()))
+    End Sub
+
     ' Drive X: on Linux is a mounted folder named X (as FLS lists drives): a folder bind-mounted on Laufwerke/X.
     Private ReadOnly Eingehängt As New List(Of String)
 
@@ -270,6 +294,26 @@ Public Class SyncTests
             Assert.Equal("v2", File.ReadAllText(Path.Combine(M, "Sicherung", "a.txt")))
             Assert.Equal("v3", File.ReadAllText(Path.Combine(N, "Sicherung", "a.txt")))
             Assert.EndsWith("gesichert wird: N:", File.ReadLines(Path.Combine(Home, ".config", "FileLogger", "Logfiles", "DriveAround.log")).Last())
+        Finally
+            Aushängen()
+        End Try
+    End Sub
+
+    ' F8 /directcopy onto a full drive (a 1 MB mount named Q): the run ends as a full disk by the free space of the
+    ' target's drive and deletes nothing on the incomplete target.
+    <Fact>
+    Public Sub DirectCopyAufVollesLaufwerk()
+        Dim Q = Path.Combine(Ordner, "Laufwerke", "Q")
+        Directory.CreateDirectory(Q)
+        Assert.Equal(0, Befehl("mount", "-t tmpfs -o size=1m /laufwerk-q """ & Q & """"))
+        Eingehängt.Add(Q)
+        Try
+            Directory.CreateDirectory(Path.Combine(Q, "Sicherung"))
+            Schreibe(Path.Combine(Q, "Sicherung", "nur im Ziel.txt"), "bleibt")
+            File.WriteAllBytes(Path.Combine(Links, "groß.bin"), New Byte(2 * 1024 * 1024) {})
+            Spiegelziel(Path.Combine(Q, "Sicherung"))
+            Assert.Equal(0, Lauf(3, " /directcopy"))
+            Assert.True(File.Exists(Path.Combine(Q, "Sicherung", "nur im Ziel.txt")))
         Finally
             Aushängen()
         End Try

@@ -765,7 +765,7 @@ FehlerAnmelden:
                             ' below the file size.
                             If InStr(ex.Message, "Speicherplatz") Then
                                 'Festplatte voll.
-                                Abbruch = FreierSpeicherplatz(Ds.Item("zieldatei_ordner")) < FileLen(Ds.Item("quelldatei_ordner") & Ds.Item("quelldatei_name"))
+                                Abbruch = FreierSpeicherplatz(Laufwerksname(Ds.Item("zieldatei_ordner"))) < FileLen(Ds.Item("quelldatei_ordner") & Ds.Item("quelldatei_name"))
                             End If
                         End Try
                     End If
@@ -850,7 +850,7 @@ FehlerAnmelden:
 
                             If InStr(ex.Message, "Speicherplatz") Then
                                 'Festplatte voll.
-                                Abbruch = FreierSpeicherplatz(Ds.Item("quelldatei_ordner")) < FileLen(Ds.Item("zieldatei_ordner") & Ds.Item("zieldatei_name"))
+                                Abbruch = FreierSpeicherplatz(Laufwerksname(Ds.Item("quelldatei_ordner"))) < FileLen(Ds.Item("zieldatei_ordner") & Ds.Item("zieldatei_name"))
                             End If
                         End Try
                     End If

@@ -141,7 +141,7 @@ Partial Public Class StatusLesen
                                                     ' zero free space at the target. Both are evaluated
                                                     ' because Or does not short-circuit.
                                                     If InStr(ex1.Message, "Speicherplatz") Or
-                                                           FreierSpeicherplatz(Zieldatei) = 0 Then
+                                                           FreierSpeicherplatz(Laufwerksname(Zieldatei)) = 0 Then
                                                         SpeicherplatzVoll = True
                                                     End If
                                                     Abbruch = True
@@ -226,7 +226,7 @@ Partial Public Class StatusLesen
                             Ini.IniSchreibe("Standard", "Fehler", True, ProgrammIni)
                             log &= "   - Fehler beim Kopieren der Datei: " & Quelldatei & ex.Message & vbCrLf
                             Try
-                                If FreierSpeicherplatz(Zieldatei) < FileLen(FehlerDatei) Then
+                                If FreierSpeicherplatz(Laufwerksname(Zieldatei)) < FileLen(FehlerDatei) Then
                                     SpeicherplatzVoll = True
                                     Abbruch = True
                                     Exit For

@@ -12,7 +12,8 @@ Public Class MAPI
     ''' <param name="Anhänge">File names to attach, or Nothing</param>
     Public Shared Function EmailSenden(ByVal Betreff As String, ByVal Text As String, ByVal An As String, ByVal Von As String, ByVal SmtpServer As String, ByVal User As String, ByVal Passwort As String, Optional ByVal Anhänge As ArrayList = Nothing) As Boolean
         Try
-            Using Mail As New MailMessage(Von, An, Betreff, Text)
+            ' Mono's MailMessage leaves its attachments' files open: Dateianhänge closes them, sent or not.
+            Using Mail As New MailMessage(Von, An, Betreff, Text), Dateianhänge = Mail.Attachments
                 If Anhänge IsNot Nothing Then
                     For Each Anhang As String In Anhänge
                         Mail.Attachments.Add(New Attachment(Anhang))
