@@ -97,6 +97,12 @@ Module DBW
                 ElseIf LCase(IO.Path.GetFileName(DataSource)) = LCase(Projektname & "neu.mdb") Then
                     Try
                         FileCopy(IO.Path.GetDirectoryName(DataSource) & "\" & Projektname & "Neu.mdb", IO.Path.GetDirectoryName(DataSource) & "\" & Projektname & ".mdb")
+                    Catch ex As Exception
+                        Meldung.Fehlermeldung("Die Datenbank konnte nicht aktualisiert werden." & "####" & ex.Message)
+                        If Restart = False Then End
+                        Exit Select
+                    End Try
+                    Try
                         Kill(IO.Path.GetDirectoryName(DataSource) & "\" & Projektname & "Neu.mdb")
                     Catch ex As Exception
 
@@ -151,10 +157,10 @@ Module DBW
                     Fehler = False
                     ZielOrdner = MyStrings.Backslash(Replace(MyStrings.Backslash(IO.Path.GetDirectoryName(Datei)), MyStrings.Backslash(CommandOrdner), ""))
                     BinDatei = ZielOrdner & IO.Path.GetFileName(Datei)
-                    If IO.File.Exists(BinDatei) Then
+                    If IO.File.Exists(MyStrings.Backslash(Application.StartupPath) & BinDatei) Then
                         ' Copies only if the update file is at least one second newer than the
                         ' installed one.
-                        If DateDiff(DateInterval.Second, FileDateTime(BinDatei), FileDateTime(Datei)) > 0 Then
+                        If DateDiff(DateInterval.Second, FileDateTime(MyStrings.Backslash(Application.StartupPath) & BinDatei), FileDateTime(Datei)) > 0 Then
                             Fehler = True
                         End If
                     Else
@@ -166,7 +172,7 @@ Module DBW
                     End If
                     If Fehler Then
                         Try
-                            If ZielOrdner <> "" Then IO.Directory.CreateDirectory(ZielOrdner)
+                            If ZielOrdner <> "" Then IO.Directory.CreateDirectory(MyStrings.Backslash(Application.StartupPath) & ZielOrdner)
                             FileCopy(Datei, MyStrings.Backslash(Application.StartupPath) & BinDatei)
                         Catch EX As Exception
                             ' On failure the file goes to "LiveUpdate Fehler" below the program
@@ -301,7 +307,8 @@ Module DBW
                         FileCopy(lTEMP, DataSource)
                         MyIO.FileKill(lTEMP)
                     Catch ex As Exception
-
+                        Meldung.Fehlermeldung("Die Datenbank " & DataSource & " konnte nicht aus " & lTEMP & " erstellt werden." & "####" & ex.Message)
+                        End
                     End Try
                     DBO(DataSource)
                     ' Keeps at least one Ordner row, with Titel Null.
