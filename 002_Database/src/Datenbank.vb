@@ -253,7 +253,7 @@ Public Class Datenbank
                 Next
 
                 'Wherebedingungen für Update
-                Sql("where " & WhereKlausel)
+                If WhereKlausel <> "" Then Sql("where " & WhereKlausel)
 
             End If
 
@@ -286,7 +286,14 @@ Public Class Datenbank
                 If DebugMode Then MsgBox(FeldSplit(FeldDefinition.FeldName) & " = " & CheckNullString(FeldSplit(FeldDefinition.FeldWert), "null"))
 
                 'Add Paramterer
-                SqlCom.Parameters.Add("@" & FeldSplit(FeldDefinition.FeldName), SqlDbTyp).Value = CheckNullString(FeldSplit(FeldDefinition.FeldWert), "null")
+                Dim ParamWert As String = Trim(FeldSplit(FeldDefinition.FeldWert))
+                If ParamWert = "" Then
+                    SqlCom.Parameters.Add("@" & FeldSplit(FeldDefinition.FeldName), SqlDbTyp).Value = DBNull.Value
+                ElseIf IsNumeric(ParamWert) Then
+                    SqlCom.Parameters.Add("@" & FeldSplit(FeldDefinition.FeldName), SqlDbTyp).Value = CheckNullString(ParamWert)
+                Else
+                    SqlCom.Parameters.Add("@" & FeldSplit(FeldDefinition.FeldName), SqlDbTyp).Value = ParamWert
+                End If
 
             Next
 
@@ -294,19 +301,23 @@ Public Class Datenbank
             Sql()
 
             'Daten Speichern
-            SqlConnect.Open()
-            SqlCom.ExecuteNonQuery()
-            SqlConnect.Close()
+            Try
+                SqlConnect.Open()
+                SqlCom.ExecuteNonQuery()
+            Finally
+                SqlConnect.Close()
+                SqlConnect.Dispose()
+            End Try
 
             'FeldListe Leeren
-            Felder = New ArrayList
+            FeldListe = New ArrayList
             Return True
 
         Catch ex As Exception
             Meldung.Fehlermeldung("Daten konnten nicht gespeichert werden!##" & ex.Message)
 
             'Fehler aufgetreten - FeldListe Leeren
-            Felder = New ArrayList
+            FeldListe = New ArrayList
             Return False
 
         End Try
@@ -437,6 +448,8 @@ Public Class Datenbank
 
         Ds.Close() : Ds = Nothing
 
+        If Not IsNothing(Db) AndAlso Db.State = ConnectionState.Closed Then Db.Dispose() : Db = Nothing
+
     End Function
 
     ''' <summary>
@@ -524,6 +537,7 @@ Public Class Datenbank
             Return V1
 
         Catch ex As Exception
+            If Gestartet Then DBC()
             Return 0
 
         End Try
@@ -547,6 +561,7 @@ Public Class Datenbank
             If Gestartet Then DBO()
 
             'Sql erstellen
+            Sql()
             Sql("select sum(" & Feld & ") as Summe from " & Tabelle)
             If WhereKlausel <> "" Then Sql("where " & WhereKlausel)
 
@@ -561,6 +576,7 @@ Public Class Datenbank
             Return V1
 
         Catch ex As Exception
+            If Gestartet Then DBC()
             Return 0
         End Try
 
@@ -636,7 +652,7 @@ Public Class Datenbank
             If FehlermeldungAnzeigen Then Meldung.Fehlermeldung(ex.Message)
 
             'Temp löschen
-            If System.IO.File.Exists(DbTmp) Then Kill(DbTmp)
+            If System.IO.File.Exists(DbTmp) AndAlso System.IO.File.Exists(DbOld) Then Kill(DbTmp)
 
             If StatusAnzeigen Then Status.Close()
 
@@ -756,7 +772,7 @@ Public Class Datenbank
                     Update = True
                 Else
                     'Werte geholt, prüfen
-                    If MyDatenbank.ProgMinor > Ds("Minor") Then Update = True
+                    If MyDatenbank.ProgMajor > Ds("Major") OrElse (MyDatenbank.ProgMajor = Ds("Major") AndAlso MyDatenbank.ProgMinor > Ds("Minor")) Then Update = True
                 End If
                 DBC()
 

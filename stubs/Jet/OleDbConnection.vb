@@ -29,6 +29,12 @@ Namespace OleDb
             Angehaengt.Clear()
         End Sub
 
+        Public ReadOnly Property State As ConnectionState
+            Get
+                Return If(Sqlite Is Nothing, ConnectionState.Closed, ConnectionState.Open)
+            End Get
+        End Property
+
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
         End Sub
