@@ -19,7 +19,7 @@ Public Class Datenbank
             Return True
         Catch ex As Exception
             Dallemex.Meldung.Msg(ex.Message, Dallemex.Meldung.Stil.Fehler, Dallemex.Meldung.Buttons.OK, Dallemex.Meldung.ButtonDefault.Button1, "", "", False, "", False)
-            If System.IO.File.Exists(DbTmp) Then Kill(DbTmp)
+            If System.IO.File.Exists(DbTmp) AndAlso System.IO.File.Exists(DbOld) Then Kill(DbTmp)
             Return False
         End Try
     End Function
