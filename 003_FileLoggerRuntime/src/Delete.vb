@@ -144,7 +144,10 @@ Public Class Lösche
                 DeleteFileInfo.pFrom = Datei
                 DeleteFileInfo.fFlags = Flags
                 ' hWnd stays 0 and FOF_NOCONFIRMATION is set, so no confirmation prompt appears.
-                Call SHFileOperation(DeleteFileInfo)
+                Dim Ergebnis As Integer = SHFileOperation(DeleteFileInfo)
+                If Ergebnis <> 0 Then
+                    Throw New Exception("SHFileOperation Fehlercode " & Ergebnis.ToString())
+                End If
             End If
             Return True
         Catch ex As Exception
