@@ -16,7 +16,7 @@ Public Class Logfile
         'Bei Fehlern sollte zusätzlich in die Logdatei fehler.log geschrieben werden
         If FehlerLog Then
             ' The error log receives the text without any prefix.
-            FileOpen(LFDatei, Path.GetDirectoryName(Logfile) & "\fehler.log", OpenMode.Append)
+            FileOpen(LFDatei, Path.Combine(LogOrdner, "fehler.log"), OpenMode.Append)
             PrintLine(LFDatei, Text)
             FileClose(LFDatei)
         End If
