@@ -109,6 +109,7 @@ Public Class FtpGet
     Function StartDownload() As Boolean
 
         Dim Quelle, i As Long
+        Dim retries As Integer
         Dim Zeile As String
         Dim FtpDateien() As String
         Dim Felder() As String
@@ -159,12 +160,20 @@ retry:
 
                 If FtpDelete Then SecureFTPConnection.DeleteFile(Felder(0))
 
+                retries = 0
+
                 BytesÜbertragen = BytesÜbertragen + Felder(1)
 
                 If Abbruch = True Then
                     Return False
                 End If
             Catch Ex As Exception
+
+                retries = retries + 1
+                If retries > 3 Then
+                    SchreibeLog("Fehler beim FTP-Transfer: " & Ex.Message, , True)
+                    Return False
+                End If
 
                 If Abbruch = True Then
                     Return False
@@ -372,7 +381,6 @@ retry:
 
                             If InStr(LCase(Remotepath), LCase(wort), CompareMethod.Binary) <> 0 Then
                                 If exclude = False Then
-                                    BytesGesamt = BytesGesamt + Zeile.Size
                                     include = True
                                 Else
                                     Remotepath = ""
@@ -381,6 +389,7 @@ retry:
                             End If
                         Next
                         If include = False Then Remotepath = ""
+                        If Remotepath <> "" Then BytesGesamt = BytesGesamt + Zeile.Size
                     End If
 
 
