@@ -179,7 +179,7 @@ Module Standard
                         Case "remotepath"
                             FtpRemotePath = Trim(ParaTeil(1))
 
-                            If FtpRemotePath = "" Then Exit For
+                            If FtpRemotePath = "" Then Continue For
                             Do Until InStr(FtpRemotePath, "\") = 0
                                 FtpRemotePath = Replace(FtpRemotePath, "\", "/")
                             Loop
@@ -262,8 +262,13 @@ Module Standard
             If result Then
                 If System.IO.File.Exists(LocalPath & "\" & HapakVersion & "\hapak.zip") Then
                     If System.IO.File.Exists(DownloadPath & "\" & HapakZip) Then System.IO.File.Delete(DownloadPath & "\" & HapakZip)
+                    Err.Clear()
                     System.IO.File.Copy(LocalPath & "\" & HapakVersion & "\hapak.zip", DownloadPath & "\" & HapakZip)
-                    System.IO.Directory.Delete(LocalPath, True)
+                    If Err.Number = 0 Then
+                        System.IO.Directory.Delete(LocalPath, True)
+                    Else
+                        result = False
+                    End If
                 End If
             Else
                 result = False
