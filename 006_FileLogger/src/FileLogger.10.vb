@@ -38,10 +38,11 @@ Partial Public Class FileLogger
                     If Ordner.Length > 0 Then
                         If Msg(Replace(Meldung, "~", "INI-Dateien"), 5, 4, 0, "alte INI-Dateien gefunden", "", False, "", False) = 6 Then
                             For Each iniFile In Ordner
-                                ' The target is a bare file name, so files land in the current
-                                ' directory. Files from different subfolders that share a name map
-                                ' to the same target.
-                                FileCopy(iniFile, Path.GetFileName(iniFile))
+                                ' The target keeps the path relative to the old folder, below the
+                                ' program folder, so files from different subfolders stay apart.
+                                Dim iniZiel As String = Path.Combine(StartupPath, iniFile.Substring(Wurzelordner.Length).TrimStart("\"c, "/"c))
+                                Directory.CreateDirectory(Path.GetDirectoryName(iniZiel))
+                                FileCopy(iniFile, iniZiel)
                                 Try
                                     ' The source is removed only after its copy succeeded. A
                                     ' failed delete leaves the old file behind without a message.
@@ -143,11 +144,12 @@ Partial Public Class FileLogger
                 End If
             End If
         Catch ex As Exception
-
+            Msg("Die Übernahme der alten Projektdaten ist fehlgeschlagen.##" & ex.Message, 3, 0, 0, "", "", False, "", False)
+            Exit Sub
         End Try
 
-        ' This runs after the catch-all above, so even a migration that failed partway is not
-        ' offered again once the startup path is stored.
+        ' This runs only when no error occurred above, so a migration that failed partway is
+        ' offered again at the next start.
         SaveSetting(ProjektName, "Default", "Projektverzeichnis", StartupPath)
     End Sub
 
