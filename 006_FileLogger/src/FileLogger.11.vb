@@ -92,6 +92,7 @@ Partial Public Class FileLogger
 
         'Quelle und Zielordner
 
+        If TreeViewProfile.SelectedNode Is Nothing Then Exit Sub
         Datenbank.DBO("")
         ' A profile node must be selected. Its Tag holds the profil_id.
         Datenbank.Sql("select * from profile where profil_id=" & CLng(TreeViewProfile.SelectedNode.Tag))
@@ -99,6 +100,8 @@ Partial Public Class FileLogger
         Datenbank.Ds.Read()
         Quellpfad = Datenbank.Ds("quellordner")
         Zielpfad = Datenbank.Ds("zielordner")
+        Datenbank.Ds.Close()
+        Datenbank.DBC()
 
         ' The extra checkbox is the "shut down afterwards" option. It is unchecked by default.
         Ergebnis = Meldung.Msg("Ordner: " & Zielpfad & "##wiederherstellen nach: " & Quellpfad & "####" _
@@ -155,7 +158,7 @@ Partial Public Class FileLogger
                 Status.Show(Status.StatusAktion.Ende, 100, "", "Status", False, "", "", False, 0, Nothing, False, 0, True)
 
                 If erfolgreich Then
-                    If System.IO.File.Exists(Arbeitsverzeichnis & "Shutdown.exe energiesparen:15") Then
+                    If System.IO.File.Exists(Arbeitsverzeichnis & "Shutdown.exe") Then
                         ' End quits the program at once so the helper can shut down.
                         Shell(Arbeitsverzeichnis & "Shutdown.exe energiesparen:15")
                         End
