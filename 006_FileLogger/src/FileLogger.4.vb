@@ -52,21 +52,21 @@ Partial Public Class FileLogger
         If IsUserAdmin() And File.Exists(Arbeitsverzeichnis & "FileLogger.ini") Then
             If Not Directory.Exists(AppData & "Verknüpfungen") Then
                 Directory.CreateDirectory(AppData & "Verknüpfungen")
-                For Each Datei In Directory.GetFiles(AppData & "Verknüpfungen")
+                For Each Datei In Directory.GetFiles(Arbeitsverzeichnis & "Verknüpfungen")
                     Rename(Datei, AppData & "Verknüpfungen\" & Path.GetFileName(Datei))
                 Next
             End If
 
             If Not Directory.Exists(AppData & "profile") Then
                 Directory.CreateDirectory(AppData & "profile")
-                For Each Datei In Directory.GetFiles(AppData & "profile")
+                For Each Datei In Directory.GetFiles(Arbeitsverzeichnis & "profile")
                     Rename(Datei, AppData & "profile\" & Path.GetFileName(Datei))
                 Next
             End If
 
             If Not Directory.Exists(AppData & "Logfiles") Then
                 Directory.CreateDirectory(AppData & "Logfiles")
-                For Each Datei In Directory.GetFiles(AppData & "Logfiles")
+                For Each Datei In Directory.GetFiles(Arbeitsverzeichnis & "Logfiles")
                     Rename(Datei, AppData & "Logfiles\" & Path.GetFileName(Datei))
                 Next
             End If
