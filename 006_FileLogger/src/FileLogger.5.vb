@@ -181,6 +181,7 @@ Partial Public Class FileLogger
         tv = TreeViewProfile
         ' The node tagged 1 can never be deleted, matching the disabled delete items in
         ' AnsichtMenüProfile.
+        If IsNothing(tv.SelectedNode) Then Exit Sub
         If tv.SelectedNode.Tag = 1 Then Exit Sub
         If Dallemex.Meldung.Msg("Soll das Profil """ & tv.SelectedNode.Text & """ unwiderruflich gelöscht werden?", Dallemex.Meldung.Stil.Frage, Dallemex.Meldung.Buttons.Standard, Dallemex.Meldung.ButtonDefault.Btn1, "", "", False, "", False) = DialogResult.Yes Then
             ' Database entries are removed before the tree node, and only after the user answers
@@ -471,6 +472,7 @@ Partial Public Class FileLogger
         Dim tnNeuerOrdner As TreeNode
 
         TV = TreeViewProfile
+        If IsNothing(TV.SelectedNode) Then Exit Sub
 
         Database.Datenbank.DBO("")
         Database.Datenbank.Sql("select * from profile where profil_id=" & TV.SelectedNode.Tag)
@@ -517,6 +519,7 @@ Partial Public Class FileLogger
         Dim tn As TreeNode
 
         tv = TreeViewProfile
+        If IsNothing(tv.SelectedNode) Then Exit Sub
         iprofil_id = tv.SelectedNode.Tag
         ' A profile may only be created under a group. If the selection is a plain profile, its
         ' parent is tried instead, and only then the user is told.
