@@ -299,8 +299,10 @@ Partial Public Class FileLogger
             End If
 
         Catch ex As Exception
+            ProgressBar.Visible = False
+            Meldung.Fehlermeldung(ex.Message)
         End Try
-        ' This runs after a normal end and after a swallowed error, but not after the early Exit
+        ' This runs after a normal end and after a reported error, but not after the early Exit
         ' Sub above.
         Datenbank.DBC()
     End Sub
