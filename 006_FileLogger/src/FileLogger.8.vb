@@ -176,6 +176,7 @@ Partial Public Class FileLogger
             'Markiert alle Dateien, die geändert wurden
             If ListView.SelectedItems.Count = 0 Then
                 ' With no selection, only the flags are cleared and no status changes.
+                [DBC]()
                 Exit Sub
             End If
 
