@@ -82,7 +82,7 @@ Public Class FtpLesen
         QuellordnerRoot = Datenbank.Ds1.Item("quellordner")
         Zielordner = Datenbank.Ds1.Item("zielordner")
         If LCase(myFtpUser) = "anonymous" And Zielordner = "./" Then Zielordner = "incoming/"
-        ZielordnerRoot = Datenbank.Ds1.Item("zielordner")
+        ZielordnerRoot = Zielordner
         rekursiv = Datenbank.Ds1.Item("rekursiv")
         ' A second read with different column casing. Any failure here keeps the value read
         ' earlier.
@@ -271,11 +271,11 @@ Public Class FtpLesen
                 FtpLogout()
                 Return True
             Catch ex As Exception
-                ' A missing folder shows a message but still returns True, so the dialog closes
-                ' with OK and the collected entries are not written.
+                ' A missing folder shows a message and returns False, so the dialog closes
+                ' with Cancel and the collected entries are not written.
                 If InStr(LCase(ex.Message), "no such file or directory") <> 0 Then
                     Dallemex.Meldung.Fehlermeldung(ex.Message)
-                    Return True
+                    Return False
                 Else
                     ' FtpLoop counts reconnects for the current folder, so a folder gets six
                     ' reconnects before giving up. Items(0) is still queued, so the outer Do lists
@@ -283,7 +283,9 @@ Public Class FtpLesen
                     If FtpLoop <= 5 Then
                         FtpLoop += 1
                         FtpLogout()
-                        FtpLogin()
+                        If Abbruch = True OrElse FtpLogin() = False Then
+                            Return False
+                        End If
                     Else
                         Logfile.Schreibe(MeinLogfile, "Fehler beim Lesen des Ordners: " & Zielordner & " - " & ex.Message, False, True, False, True)
                         Ini.IniSchreibe("Standard", "Fehler", True, ProgrammIni)
