@@ -127,6 +127,7 @@ Public Class ProfilForm
                     End If
                 Next
 
+                Try
                 SecureFTPConnection.UploadFile(DateiName, MyStrings.Backslash(Me.Zielordner.Text, True, False, False) & System.IO.Path.GetFileName(DateiName))
                 SecureFTPConnection.UploadFile(AppData & "Temp\" & "entpacken.php", MyStrings.Backslash(Me.Zielordner.Text, True, False, False) & TestDatei)
                 WebTest = New HttpBrowser
@@ -170,9 +171,14 @@ Public Class ProfilForm
                     Meldung.Msg("Das Entpacken war erfolgreich", Meldung.Stil.Information, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
                 End If
 
+                Catch ex As Exception
+                    Meldung.Msg(ex.Message, Meldung.Stil.Fehler, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
+                    TestTransfer = False
+                Finally
                 WebTest.Dispose()
 
                 FtpLogout()
+                End Try
             Else
                 TestTransfer = False
             End If
@@ -838,6 +844,7 @@ Public Class ProfilForm
                          "Alle Einträge werden zurückgesetzt.", Meldung.Stil.Warnung, Meldung.Buttons.Zurück_Abbrechen, Meldung.ButtonDefault.Button1, "", "", False, "", False) = Meldung.Ergebnis.Abbrechen Then
                     ' Leaving here returns the default False. The caller treats that as "not
                     ' saved".
+                    FtpPasswort.Text = MyStrings.Entschlüsseln(myGUID, FtpPasswort.Text)
                     Exit Function
                 Else
                     ResetConfig = True
