@@ -530,9 +530,10 @@ Partial Public Class FileLogger
                                       & Replace(Laufwerkswurzel(Item(1)), "'", "''") & "' & Mid([zielordner_original]," & Len(Laufwerkswurzel(Item(1))) + 1 & ") & '" & Replace(Item(2), "'", "''") & "'")
         End If
 
-        ' The update hits every profile whose profil_path starts with the selected profile's path,
-        ' not only the one row. Single quotes are doubled for the Access string literal.
-        Database.Datenbank.Sql("WHERE (((Profile.zielordner) Is Not Null) AND ((Profile.profil_path) Like '" & Replace(Datenbank, "'", "''") & "%'));")
+        ' The update hits the profiles a generation run backs up: the selected profile and those whose
+        ' profil_path starts with its path followed by ".", leaving out locked and group entries.
+        ' Single quotes are doubled for the Access string literal.
+        Database.Datenbank.Sql("WHERE (((Profile.zielordner) Is Not Null) AND (profil_path='" & Replace(Datenbank, "'", "''") & "' OR profil_path Like '" & Replace(Datenbank, "'", "''") & ".%') AND gesperrt = 0 AND gruppe = 0);")
         Database.Datenbank.DBE("", True, True)
         Database.Datenbank.DBC()
 

@@ -76,6 +76,7 @@ Partial Public Class StatusLesen
         'Liste für aktuell verwendete Ziellaufwerke anlegen
         LList = New TextBox
         LList.Name = "Spiegelungen"
+        LList.Text = "Spiegelungen"
 
         ' When the INI flag is set, the difference becomes 3600 seconds.
         If Ini.IniLese("Standard", "DifferenzStunden", True, ProgrammIni) Then
@@ -358,6 +359,7 @@ Weiter:
             ' starts from the configured paths. Then sources on the old drive and all pool targets
             ' get the new letter; Mid keeps everything after the drive part ("X:", on Linux its folder).
             Datenbank.Sql("UPDATE Profile SET zielordner = zielordner_original ")
+            Datenbank.Sql("WHERE (((Profile.zielordner_original) Is Not Null));")
             Datenbank.DBE("", True, True)
 
             Datenbank.Sql("UPDATE Profile INNER JOIN PofilePool ON Profile.profil_id = PofilePool.profil_id SET Profile.quellordner = '" & Laufwerkswurzel(cmdDriveNeu) & "' & Mid([quellordner]," & Len(LaufwerkVon(Zielordner)) + 1 & ")")
@@ -711,7 +713,7 @@ Weiter:
 
             End If
 
-            Datenbank.Sql("WHERE (((Profile.zielordner) Is Not Null) AND ((Profile.profil_path) Like '" & Replace(ProfilString, "'", "''") & "%'));")
+            Datenbank.Sql("WHERE (((Profile.zielordner) Is Not Null) AND ((Profile.profil_id) In (SELECT profil_id FROM PofilePool)));")
 
             Datenbank.DBE("", True, True)
 
