@@ -339,7 +339,7 @@ Partial Public Class StatusLesen
         status(False)
         ' -1 is not greater than 0, so rows missing on both sides are left out of the count below.
         Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.synchronstatus_original =" & (-1) & ", Quelldateien.synchronstatus_aktuell = " & (-1))
-        Datenbank.Sql("WHERE quelle_gelöscht=-1 AND ziel_gelöscht=-1and synchronstatus_original=0;")
+        Datenbank.Sql("WHERE quelle_gelöscht=-1 AND ziel_gelöscht=-1;")
         FileAppend("sql.log", Datenbank.SqlString)
         Datenbank.DBE()
         status(False)
