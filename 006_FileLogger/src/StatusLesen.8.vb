@@ -18,7 +18,7 @@ Partial Public Class StatusLesen
         Datenbank.Ds1.Read()
         Quellordner = MyStrings.Backslash(Datenbank.Ds1!quellordner)
         Zielordner = MyStrings.Backslash(Datenbank.Ds1!zielordner)
-        If Datenbank.Ds1!LockDatei Then
+        If CBool(Datenbank.Ds1!LockDatei) AndAlso Directory.Exists(Quellordner) Then
             ' Output mode creates or empties the lock file. FileClose without arguments closes
             ' every file opened with FileOpen.
             FileOpen(99, Quellordner & Datenbank.Ds1!LockDateiName, OpenMode.Output)
@@ -47,6 +47,7 @@ Partial Public Class StatusLesen
             ' Append mode means rows from several calls collect in the same file. File number 1
             ' must be open here because the read functions print to it.
             FileOpen(1, AppData & "Temp\QuellDateien.csv", OpenMode.Append)
+            Try
             Dim Protokoll As New System.Text.StringBuilder
             Protokoll = LeseQuelldateien(Quellordner, Quellordner, Zielordner, Ordnerliste, MyOrdnerstruktur, Profil_ID, MySchreibweise, MyRekursiv, Protokoll)
             If Not IsNothing(Protokoll) Then
@@ -58,7 +59,9 @@ Partial Public Class StatusLesen
                     PrintLine(1, Protokoll.ToString)
                 End If
             End If
+            Finally
             FileClose()
+            End Try
             If Abbruch = True Then GoTo Ausstieg
         End If
 
