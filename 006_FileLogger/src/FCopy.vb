@@ -1064,7 +1064,7 @@ FehlerAnmelden:
             ' outcome.
             SetAttr(quelle, FileAttribute.Normal)
 
-            original = File.Open(quelle, IO.FileMode.Open)
+            original = File.Open(quelle, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
             kopie = File.Create(ziel)
 
             Do
@@ -1085,6 +1085,8 @@ FehlerAnmelden:
 
             ok = True
         Catch ex As Exception
+            If Not IsNothing(original) Then original.Close()
+            If Not IsNothing(kopie) Then kopie.Close()
             Try
                 ' If streaming fails at any point, one plain copy of the whole file is tried
                 ' before the copy counts as failed.

@@ -16,6 +16,7 @@ Partial Public Class StatusLesen
         Dim ProfilID As Long
         Dim log As String = ""
         Dim SpeicherplatzVoll As Boolean
+        Dim QuelleFehlt As Boolean
         Dim Differenz As Long = 0
         Dim Quellordner As String
         Dim ZielOrdnerKontrolle As String
@@ -96,6 +97,7 @@ Partial Public Class StatusLesen
                                     Label2.Text = "prüfe:"
                                     LabelStatusQuelle.Text = IO.Path.GetFileName(datei)
                                     Doevent(0)
+                                    Try
                                     If Not ignoriere(datei, False) Then
 
                                         Quelldatei = datei
@@ -157,7 +159,9 @@ Partial Public Class StatusLesen
                                                 If System.IO.File.Exists(Zieldatei) Then
                                                     SetAttr(Zieldatei, vbNormal)
                                                 End If
-                                                Kopieren(Quelldatei, Zieldatei)
+                                                If Not Kopieren(Quelldatei, Zieldatei) Then
+                                                    log &= "   - Fehler beim Kopieren der Datei: " & Quelldatei & vbCrLf
+                                                End If
                                             Else
                                                 If System.IO.File.Exists(Zieldatei) Then
                                                     SetAttr(Zieldatei, vbNormal)
@@ -192,7 +196,9 @@ Partial Public Class StatusLesen
                                                     If System.IO.File.Exists(Zieldatei) Then
                                                         SetAttr(Zieldatei, vbNormal)
                                                     End If
-                                                    Kopieren(Quelldatei, Zieldatei)
+                                                    If Not Kopieren(Quelldatei, Zieldatei) Then
+                                                        log &= "   - Fehler beim Kopieren der Datei: " & Quelldatei & vbCrLf
+                                                    End If
                                                 Else
                                                     If System.IO.File.Exists(Zieldatei) Then
                                                         SetAttr(Zieldatei, vbNormal)
@@ -208,6 +214,20 @@ Partial Public Class StatusLesen
 
                                         If Abbruch = True Then Exit For
                                     End If
+                                    Catch ex2 As Exception
+                                        Logfile.Schreibe(MeinLogfile, "Fehler beim Kopieren der Datei: " & Quelldatei & " - " & ex2.Message, False, False, True, True)
+                                        Ini.IniSchreibe("Standard", "Fehler", True, ProgrammIni)
+                                        log &= "   - Fehler beim Kopieren der Datei: " & Quelldatei & " - " & ex2.Message & vbCrLf
+                                        Try
+                                            If FreierSpeicherplatz(Laufwerksname(Zieldatei)) < FileLen(Quelldatei) Then
+                                                SpeicherplatzVoll = True
+                                                Abbruch = True
+                                            End If
+                                        Catch ex3 As Exception
+
+                                        End Try
+                                        If Abbruch = True Then Exit For
+                                    End Try
                                     ' Cleared so a later failure in this folder does not report
                                     ' the previous file.
                                     Quelldatei = ""
@@ -225,6 +245,7 @@ Partial Public Class StatusLesen
                             Logfile.Schreibe(MeinLogfile, "Fehler beim Kopieren der Datei: " & Quelldatei & ex.Message, False, False, True, True)
                             Ini.IniSchreibe("Standard", "Fehler", True, ProgrammIni)
                             log &= "   - Fehler beim Kopieren der Datei: " & Quelldatei & ex.Message & vbCrLf
+                            QuelleFehlt = True
                             Try
                                 If FreierSpeicherplatz(Laufwerksname(Zieldatei)) < FileLen(FehlerDatei) Then
                                     SpeicherplatzVoll = True
@@ -247,9 +268,9 @@ Partial Public Class StatusLesen
             Ini.IniSchreibe(My.Forms.FileLogger.Text, "FileSize", (VolleSize / 1024 / 1024).ToString, Laufwerkswurzel(cmdDriveNeu) & "\" & Trim(cmdGenerationlogName) & ".ini")
         End If
         LabelStatusQuelle.Text = ""
-        ' A full disk skips the delete pass, so nothing is removed from a target that is
-        ' incomplete.
-        If SpeicherplatzVoll Then
+        ' A full disk or an unreadable source folder skips the delete pass, so nothing is removed
+        ' from a target that is incomplete.
+        If SpeicherplatzVoll Or QuelleFehlt Then
             GoTo Ende
         End If
 
@@ -417,8 +438,13 @@ Ende:
         ProgressBar.Value = 0
         ProgressBar.Maximum = 100
         ' Both opens are outside the Try, so a failure here goes to the caller's handler.
-        iDatei = System.IO.File.Open(quelle, System.IO.FileMode.Open)
-        oDatei = System.IO.File.Create(ziel)
+        iDatei = System.IO.File.Open(quelle, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
+        Try
+            oDatei = System.IO.File.Create(ziel)
+        Catch
+            iDatei.Close()
+            Throw
+        End Try
 
         weiterKopieren = True
 
