@@ -1,6 +1,7 @@
 Public Class Wait
     Private Sub ButtonAbbrechen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAbbrechen.Click
         WaitTimer.Enabled = False
+        Timer.Enabled = False
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
         Me.Close()
     End Sub
