@@ -58,10 +58,11 @@ Partial Public Class myVerknüpfung
         DSO()
         Ds.Read()
         ' With no row read or no usable synchrontyp, the exception is swallowed and profiltyp
-        ' keeps its previous text.
+        ' is set to 0, the root type, which no type switch matches.
         Try
             profiltyp.Text = Ds("synchrontyp")
         Catch ex As Exception
+            profiltyp.Text = CStr(0)
         End Try
     End Sub
 
@@ -89,7 +90,7 @@ Partial Public Class myVerknüpfung
     ''' </summary>
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         With OpenFileDialog
-            .InitialDirectory = IniLese(Text, "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
+            .InitialDirectory = IniLese("Standard", "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
             .Title = "Verknüpfung oder Programm auswählen"
             .Filter = "FileLogger-Verknüpfungen|*.FileLogger|Programme|*.exe"
             ' The wildcard name starts the dialog showing only .FileLogger files.
@@ -106,7 +107,7 @@ Partial Public Class myVerknüpfung
 
     Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         With OpenFileDialog
-            .InitialDirectory = IniLese(Text, "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
+            .InitialDirectory = IniLese("Standard", "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
             .Title = "Verknüpfung oder Programm auswählen"
             .Filter = "FileLogger-Verknüpfungen|*.FileLogger|Programme|*.exe"
             .FileName = "*.FileLogger"
@@ -120,7 +121,7 @@ Partial Public Class myVerknüpfung
 
     Private Sub PictureBox3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox3.Click
         With OpenFileDialog
-            .InitialDirectory = IniLese(Text, "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
+            .InitialDirectory = IniLese("Standard", "VerknüpfungOpenFileInitialDirectory", AppData & "Profile", ProgrammIni)
             .Title = "Verknüpfung oder Programm auswählen"
             .Filter = "FileLogger-Verknüpfungen|*.FileLogger|Programme|*.exe"
             .FileName = "*.FileLogger"
