@@ -1303,7 +1303,7 @@ Partial Class myVerknüpfung
         '
         Me.AutoOpen.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.AutoOpen.FormattingEnabled = True
-        Me.AutoOpen.Items.AddRange(New Object() {"D:", "E:", "F:", "G:", "H", "I:", "J:", "K:", "L:", "M:", "N:", "O:", "P:", "Q:", "R:", "S:", "T:", "U:", "V:", "W:", "X:", "Y:", "Z:"})
+        Me.AutoOpen.Items.AddRange(New Object() {"D:", "E:", "F:", "G:", "H:", "I:", "J:", "K:", "L:", "M:", "N:", "O:", "P:", "Q:", "R:", "S:", "T:", "U:", "V:", "W:", "X:", "Y:", "Z:"})
         Me.AutoOpen.Location = New System.Drawing.Point(83, 7)
         Me.AutoOpen.Margin = New System.Windows.Forms.Padding(4)
         Me.AutoOpen.Name = "AutoOpen"
