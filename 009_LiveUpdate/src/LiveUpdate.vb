@@ -190,7 +190,7 @@ Public Class LiveUpdate
                         If InStr(LCase(KomponenteWert), "komponente:") Then Komponente(KomponenteTyp.Name, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                         If InStr(LCase(KomponenteWert), "version:") Then Komponente(KomponenteTyp.Version, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
                         If InStr(LCase(KomponenteWert), "vergleich:") Then Komponente(KomponenteTyp.Vergleich, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
-                        If InStr(LCase(KomponenteWert), "url:") Then Komponente(KomponenteTyp.Url, KomponenteAnzahl) = LCase(KomponenteWert.Substring(InStr(KomponenteWert, ":")))
+                        If InStr(LCase(KomponenteWert), "url:") Then Komponente(KomponenteTyp.Url, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                         If InStr(LCase(KomponenteWert), "ziel:") Then Komponente(KomponenteTyp.Ziel, KomponenteAnzahl) = KomponenteWert.Substring(InStr(KomponenteWert, ":"))
                     Next
 
@@ -429,6 +429,14 @@ Public Class LiveUpdate
 
             Statustext.Text += fehlerMsg + vbCrLf + vbCrLf
             Fehlermeldung = fehlerMsg
+
+            Try
+                If BR IsNot Nothing Then BR.Close()
+                If response IsNot Nothing Then response.Close()
+                If BW IsNot Nothing Then BW.Close()
+                If FS IsNot Nothing Then FS.Close()
+            Catch E1 As Exception
+            End Try
 
             Return False
 
