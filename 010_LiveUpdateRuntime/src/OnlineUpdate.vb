@@ -135,7 +135,7 @@ Public Class OnlineUpdate
                             ' The category passed in must contain the entry's category text. An
                             ' entry with no category part reuses the category of the previous
                             ' entry, because Kategorien keeps its value across lines.
-                            If InStr(Kategorie, Kategorien) > 0 Then
+                            If InStr(Kategorie, LCase(Kategorien)) > 0 Then
                                 If File.Exists(Teil.Substring(InStr(Teil, ":"))) Then
                                     Try
                                         AktuelleDateiVersion = Dateiversion(Teil.Substring(InStr(Teil, ":")))
@@ -214,7 +214,7 @@ Public Class OnlineUpdate
                 Shell("liveupdate.exe /projekt:" & Projektname & " /kategorie:" & Kategorie & _
                       " /programm:" & ProjektStartExe & " /url:" & UrlUpdateliste, AppWinStyle.NormalFocus, 0)
             Catch ex As Exception
-
+                Meldung.Msg(ex.Message, Meldung.Stil.Fehler, Meldung.Buttons.OK, Meldung.ButtonDefault.Button1, "Fehler", "")
             End Try
         Else
             Meldung.Msg("Die Datei ""liveupdate.exe"" wurde nicht gefunden.", Meldung.Stil.Fehler, Meldung.Buttons.OK, Meldung.ButtonDefault.Button1)
