@@ -31,12 +31,22 @@ Module Modul
             cmd = Replace(cmd, "kill|", "")
             cmd = Replace(cmd, "KILL|", "")
             cmd = Replace(cmd, "Kill|", "")
+            Dim killFehler As Long = 0
             Do While File.Exists(cmd)
                 Try
                     ProcessKill(Path.GetFileNameWithoutExtension(cmd))
                     File.Delete(cmd)
                     Application.DoEvents()
                 Catch ex As Exception
+                    killFehler = killFehler + 1
+                    If killFehler > 10 Then
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, "Fehler")
+                        ' cmd names the file to delete, not a program to start.
+                        cmd = ""
+                        Exit Do
+                    End If
+                    ' A killed program may hold its file for a moment.
+                    Threading.Thread.Sleep(200)
                 End Try
             Loop
         End If
