@@ -32,27 +32,35 @@ Public Class DateiInfo
                          ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, _
                          ByVal uFlags As Integer) As Integer
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
+
+    Private Shared Function IconKopie(ByVal hIcon As IntPtr) As Icon
+        Dim ico As Icon = CType(System.Drawing.Icon.FromHandle(hIcon).Clone(), Icon)
+        DestroyIcon(hIcon)
+        Return ico
+    End Function
+
     Public Shared Function Typ(ByVal Datei As String) As String
         Dim shfi As SHFILEINFO = New SHFILEINFO()
         ' Without SHGFI_USEFILEATTRIBUTES the attribute argument 0 is ignored and the shell reads
         ' the real file, so Datei should exist.
         SHGetFileInfo(Datei, 0, shfi, Marshal.SizeOf(shfi), _
                       SHGFI_TYPENAME)
-        Return New String(shfi.szTypeName)
+        Return New String(shfi.szTypeName).Split(Chr(0))(0)
     End Function
 
     Public Shared Function SmallIcon(ByVal Datei As String) As Icon
         Dim shfi As SHFILEINFO = New SHFILEINFO()
         SHGetFileInfo(Datei, 0, shfi, Marshal.SizeOf(shfi), _
                       SHGFI_SMALLICON Or SHGFI_ICON)
-        Return System.Drawing.Icon.FromHandle(shfi.hIcon)
+        Return IconKopie(shfi.hIcon)
     End Function
 
     Public Shared Function LargeIcon(ByVal Datei As String) As Icon
         Dim shfi As SHFILEINFO = New SHFILEINFO()
         SHGetFileInfo(Datei, 0, shfi, Marshal.SizeOf(shfi), _
                       SHGFI_LARGEICON Or SHGFI_ICON)
-        Return System.Drawing.Icon.FromHandle(shfi.hIcon)
+        Return IconKopie(shfi.hIcon)
 
     End Function
 
