@@ -53,8 +53,8 @@ Public Class Download
         Dim MeldungText As String = ""
 
         Dim Dauer As String = ""
-        ' Fixed midnight reference. Adding the remaining seconds and formatting "mm" or "ss"
-        ' yields that part, e.g. 90 s gives 00:01:30, shown as "weniger als 2 Min.".
+        ' Fixed midnight reference. Adding the remaining seconds and formatting "ss"
+        ' yields the seconds part, e.g. 45 s gives 00:00:45, shown as "noch etwa 45 Sek.".
         Dim Datum As Date = "1.1.2007 00:00:00"
 
         Sekunden = 0
@@ -96,6 +96,7 @@ Public Class Download
                 '--- Datei konnte nicht gefunden werden.
                 Meldung.Msg(Chr(34) & myQuelle & Chr(34) & " konnte nicht gefunden werden.", Meldung.Stil.Fehler, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
 
+                response.Close()
                 Return False
             End If
 
@@ -176,7 +177,7 @@ Public Class Download
                             '--- Verbleibende Sekunden ermitteln
                             If (.Maximum - .Value) * Sekunden / .Value >= 60 Then
                                 '--- Mehr als eine Minute verbleibend
-                                Dauer = "weniger als " & 1 + CInt(Format(DateAdd(DateInterval.Second, (.Maximum - .Value) * Sekunden / .Value, Datum), "mm")) & " Min."
+                                Dauer = "weniger als " & 1 + CLng(Fix((.Maximum - .Value) * Sekunden / .Value / 60)) & " Min."
 
                             ElseIf (.Maximum - .Value) * Sekunden / .Value >= 3 Then
                                 '--- Mehr als drei Sekunden verbleibend
@@ -245,6 +246,7 @@ Public Class Download
             ' Releases the file after an exception so that the Kill below can delete the partial
             ' file.
             If wFileStream IsNot Nothing Then wFileStream.Close()
+            If wBinaryReader IsNot Nothing Then wBinaryReader.Close()
         End Try
 
         ProgressBar1.Visible = False
