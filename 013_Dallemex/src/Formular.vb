@@ -59,17 +59,17 @@ Public Class Formular
     End Sub
 
     Private Declare Function LockWindowUpdate Lib "USER32" _
-    (ByVal hwndLock As Long) As Long
+    (ByVal hwndLock As IntPtr) As Integer
 
     Public Shared Sub BeginUpdate(ByVal Form As Form)
         Try
-            LockWindowUpdate(Form.Handle.ToInt64)
+            LockWindowUpdate(Form.Handle)
         Catch ex As Exception
         End Try
     End Sub
     Public Shared Sub EndUpdate()
         Try
-            LockWindowUpdate(0&)
+            LockWindowUpdate(IntPtr.Zero)
         Catch ex As Exception
         End Try
     End Sub
