@@ -34,8 +34,7 @@ Public Class Ini
                 Directory.CreateDirectory(Path.GetDirectoryName(IniDatei))
             End If
             'Schreibt den Eintrag in die INI-Datei
-            IniWriteString(MySection, MyKey, MyValue, IniDatei)
-            Return True
+            Return IniWriteString(MySection, MyKey, MyValue, IniDatei) <> 0
         End If
     End Function
 
@@ -63,31 +62,38 @@ Public Class Ini
             Return Nothing
         Else
             Dim FileNr As Integer
+            Dim FileNr2 As Integer = 0
             Dim Zeile As String = ""
             Dim Inhalt As Boolean = False
 
             FileNr = FreeFile()
             If File.Exists(IniDatei) Then
                 FileOpen(FileNr, IniDatei, OpenMode.Input)
-                FileOpen(FileNr + 1, IniDatei & ".tmp", OpenMode.Output)
-                Do Until EOF(FileNr)
-                    Zeile = Trim(LineInput(FileNr))
-                    If Zeile <> "" Then
-                        If Inhalt Then
-                            If Zeile.StartsWith("[") Then
-                                Zeile = vbCrLf & Zeile
+                Try
+                    FileNr2 = FreeFile()
+                    FileOpen(FileNr2, IniDatei & ".tmp", OpenMode.Output)
+                    Do Until EOF(FileNr)
+                        Zeile = Trim(LineInput(FileNr))
+                        If Zeile <> "" Then
+                            If Inhalt Then
+                                If Zeile.StartsWith("[") Then
+                                    Zeile = vbCrLf & Zeile
+                                End If
                             End If
+                            If Zeile.EndsWith("]") Then
+                                Zeile &= vbCrLf
+                            End If
+                            PrintLine(FileNr2, Zeile)
+                            Inhalt = True
                         End If
-                        If Zeile.EndsWith("]") Then
-                            Zeile &= vbCrLf
-                        End If
-                        PrintLine(FileNr + 1, Zeile)
-                        Inhalt = True
-                    End If
-                Loop
-                FileClose()
+                    Loop
+                Finally
+                    FileClose(FileNr)
+                    If FileNr2 <> 0 Then FileClose(FileNr2)
+                End Try
                 Kill(IniDatei)
                 Rename(IniDatei & ".tmp", IniDatei)
+                Return True
             End If
         End If
     End Function
