@@ -78,7 +78,7 @@ Public Class FensterTests
         Assert.True(Warte(Function() Not Gibt("^" & Text & "$", True)), Text)
     End Sub
 
-    ' Answers the question ("  Frage") with a click on its button Ja: keys sent to it are lost at times under Mono.
+    ' Answers the question ("FileLogger  Frage") with a click on its button Ja: keys sent to it are lost at times under Mono.
     Private Sub Bejahe()
         Xdotool("mousemove --window " & Fenster("^&?Ja$") & " 10 10 click 1")
         Assert.True(Warte(Function() Not Gibt("Frage$", True)), "Frage")

@@ -287,12 +287,12 @@ Public Class FileLoggerTests
             Xdotool("windowactivate --sync " & Hauptfenster() & " key Up")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT letztesProfil FROM _projekt")) = 2))
             Hauptmenü("alt+b", "z")
-            Taste("  Warnung", "Return")
+            Taste("FileLogger  Warnung", "Return")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id IN (3, 4)")) = 0))
             Assert.Equal(3L, CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")))
             ' Bearbeiten > Löschen (Ja) deletes the group with its profiles.
             Hauptmenü("alt+b", "l")
-            Taste("  Frage", "Return")
+            Taste("FileLogger  Frage", "Return")
             Assert.True(Warte(Function() CLng(WertIn(Db, "SELECT Count(*) FROM Profile WHERE profil_id IN (2, 3, 4)")) = 0))
             Assert.Equal(1L, CLng(WertIn(Db, "SELECT Count(*) FROM Dateien WHERE profil_id=5")))
             Assert.Equal("Musik", WertIn(Db, "SELECT profil FROM Profile WHERE profil_id=5"))
@@ -317,7 +317,7 @@ Public Class FileLoggerTests
             Assert.True(Warte(Function() File.Exists(Link)))
             Assert.Equal("/db:" & Db & " /profil:3", File.ReadAllText(Link).TrimEnd())
             Verknüpfungsmenü(Haupt, "Return")
-            Taste("  Info", "Return")
+            Taste("FileLogger  Info", "Return")
             Assert.True(Warte(Function() Directory.GetFiles(Logfiles, "*.log").Any(Function(d) File.ReadAllText(d).Contains("Dokumente (ID: 3)"))))
             Verknüpfungsmenü(Haupt, "Up Return")
             Assert.NotEqual("", Fenster("Verkn.*pfung ausw.*hlen"))
@@ -349,7 +349,7 @@ Public Class FileLoggerTests
             StarteFileLogger(Heim)
             Hauptmenü("alt+k", "Up Right", "Return")
             Taste("Browse For Folder", "Return")
-            Taste("  Frage", "Return")
+            Taste("FileLogger  Frage", "Return")
             Assert.True(Warte(Function() Not Directory.Exists(Path.Combine(Ordner, "leer"))))
             Assert.True(File.Exists(Path.Combine(Ordner, "voll", "datei.txt")))
             Assert.Contains(Path.Combine(Ordner, "leer", "auch leer"), File.ReadAllText(Directory.GetFiles(Path.Combine(Heim, ".config", "FileLogger", "Logfiles"), "*.log").Single()))
@@ -358,7 +358,7 @@ Public Class FileLoggerTests
             Xdotool("key Return")
             Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^Alle leeren Ordner""", 5) = ""))
             Hauptmenü("alt+k", "Up Right", "Down Return")
-            Taste("  Frage", "Return")
+            Taste("FileLogger  Frage", "Return")
             Assert.True(Warte(Function() Directory.GetFiles(Path.Combine(Papierkorb, "files")).Length = 0))
         Finally
             Beende(Heim)
@@ -379,9 +379,9 @@ Public Class FileLoggerTests
                 ' "Möchten Sie das LiveUpdate starten?" (Ja): LiveUpdate shows its window, reads the same list and ends the
                 ' running FileLogger to update it.
                 Dim Abrufe = Function() Text(Ausgabe).Split(ChrW(10)).Count(Function(z) z.Contains("GET /update.lst"))
-                Fenster("  Frage")
+                Fenster("FileLogger  Frage")
                 Dim Vorher = Abrufe()
-                Taste("  Frage", "Return")
+                Taste("FileLogger  Frage", "Return")
                 Assert.NotEqual("", Fenster("FileLogger - LiveUpdate"))
                 Assert.True(Warte(Function() Abrufe() > Vorher))
                 Assert.True(Warte(Function() Not FileLoggerLäuft(Heim)))
@@ -430,12 +430,12 @@ Public Class FileLoggerTests
         Try
             StarteFileLogger(Heim)
             ' "Es wurden aktualisierte Programmkomponenten gefunden." (OK)
-            Taste("  Info", "Return")
+            Taste("FileLogger  Info", "Return")
             Assert.True(Warte(Function() File.Exists(Ziel) AndAlso File.ReadAllText(Ziel) = "neu"))
             ' The older FileLogger.exe of the folder is not copied.
             Assert.True(New FileInfo(Path.Combine(InstallOrdner, "FileLogger.exe")).Length > 3)
             ' DBW restarts FileLogger through luc.exe once DBW has ended, and it asks again.
-            Assert.NotEqual("", Fenster("  Info"))
+            Assert.NotEqual("", Fenster("FileLogger  Info"))
         Finally
             Beende(Heim)
             File.Delete(Ziel)
@@ -458,10 +458,10 @@ Public Class FileLoggerTests
             StarteFileLogger(Heim)
             ' "Bei der letzten Synchronisation sind Fehler aufgetreten." (OK), "Fehler-Logdatei löschen?" (Ja),
             ' "Soll die Log-Datei der letzten automatischen Synchronisation angezeigt werden?" (Ja).
-            Taste("  Info", "Return")
-            Taste("  Frage", "Return")
+            Taste("FileLogger  Info", "Return")
+            Taste("FileLogger  Frage", "Return")
             Assert.True(Warte(Function() Not File.Exists(Path.Combine(Logfiles, "fehler.log"))))
-            Taste("  Frage", "Return")
+            Taste("FileLogger  Frage", "Return")
             Assert.True(Warte(Function() Geöffnet().Length = 2))
             Assert.Equal({Path.Combine(Logfiles, "fehler.log"), Path.Combine(Logfiles, "letztes.log")}, Geöffnet())
             Hauptmenü("alt+x", "l")

@@ -181,14 +181,14 @@ Public Class FtpTests
                     WarteAufTrayProgramm()
                     Menü(Fenster, "key alt+b", "key e")
                     Tippe("^Profileinstellungen$", "")
-                    Tippe("^  Frage$", "")
+                    Tippe("^FileLogger  Frage$", "")
                     Assert.NotEqual("", SucheFenster("^Login nicht m"))
-                    Tippe("^  Fehler$", "")
+                    Tippe("^FileLogger  Fehler$", "")
                     ' The right password typed over the wrong one (the field right of its label).
                     Dim Passwort = Xdotool("search --onlyvisible --name ""^Passwort:$""").Split(ChrW(10))(0).Trim()
                     Xdotool("mousemove --window " & Passwort & " 184 12 click 1 key Home shift+End type pw")
                     Tippe("^Profileinstellungen$", "")
-                    Tippe("^  Frage$", "")
+                    Tippe("^FileLogger  Frage$", "")
                     Assert.NotEqual("", SucheFenster("^Das Entpacken war erfolgreich$"))
                 Finally
                     If Not P.HasExited Then P.Kill()

@@ -98,7 +98,7 @@ Public Class HelperProgramsTests
     <Fact>
     Public Sub W3_Reparieren_TraegtDatenbankInIniEin()
         Dim Ini = Path.Combine(Ordner, "FileLogger.ini")
-        Assert.Equal(0, StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|projektini:" & Ini & "|db:" & Db & "|aktion:2""", "^  Info$"))
+        Assert.Equal(0, StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|projektini:" & Ini & "|db:" & Db & "|aktion:2""", "^dbw  Info$"))
         Assert.Equal(Db, Dallemex.Ini.IniLese("FileLogger", "Projektdatenbank", "", Ini))
         Assert.Equal("Urlaubsfotos", Wert(Db, "SELECT profil FROM Profile WHERE profil_id=7"))
     End Sub
@@ -149,7 +149,7 @@ Public Class HelperProgramsTests
         Dim Sicherung = Path.Combine(Ordner, "Sicherung.mdb")
         File.Copy(Db, Sicherung)
         Ausfuehren(Db, "DELETE * FROM Profile WHERE profil_id=7")
-        StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|db:" & Db & "|aktion:5|sicherung:" & Sicherung & """", "^  Info$")
+        StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|db:" & Db & "|aktion:5|sicherung:" & Sicherung & """", "^dbw  Info$")
         Assert.Equal("Urlaubsfotos", Wert(Db, "SELECT profil FROM Profile WHERE profil_id=7"))
     End Sub
 

@@ -226,6 +226,7 @@ Public Class Meldung
                     .Hinweis.ForeColor = Drawing.Color.DarkBlue
             End Select
             If Titel = "" Then Titel = IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
+            .Text = Titel & .Text
             Select Case Button
                 Case Meldung.Buttons.JaNein
                     .PanelJa.Visible = True
@@ -359,6 +360,7 @@ Public Class Meldung
             .Text = IIf(Titel <> "", Titel, IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath))
             .TextBox.Text = StandardRückgabe
             ImputBoxDialogResult = .ShowDialog
+            .Dispose()
             Return InputBoxReturn
         End With
     End Function
