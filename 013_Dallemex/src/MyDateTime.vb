@@ -1,6 +1,6 @@
 Public Class MyDateTime
 
-    Public Shared Function Timestamp(Optional ByVal FormatString As String = "yyyyMMddhhmmss") As String
+    Public Shared Function Timestamp(Optional ByVal FormatString As String = "yyyyMMddHHmmss") As String
         Timestamp = Format(Now, FormatString)
     End Function
     ''' <summary>
@@ -105,6 +105,7 @@ Public Class MyDateTime
     Public Shared Function ErsterTagDerWoche(Datum As Date) As Date
         Dim MyDatum As Date = DateSerial(Datum.Year, 1, 1)
         Dim MyKalenderWoche As Integer = KalenderWoche(Datum)
+        If Datum.Month = 1 And MyKalenderWoche > 50 Then MyDatum = DateSerial(Datum.Year - 1, 1, 1)
         If MyDatum.DayOfWeek > DayOfWeek.Thursday Then
             MyDatum = MyDatum.AddDays(7 - MyDatum.DayOfWeek)
         Else
@@ -154,6 +155,7 @@ Public Class MyDateTime
             Else
                 ' From one day upward, 90061 seconds split into 1 d, 1 h, 1 min, 1 s. This gives
                 ' "1 d 1:01:01 h", or "25:01:01 h" with TagAlsStunden.
+                Sekunden = Math.Round(Sekunden, MidpointRounding.AwayFromZero)
                 Tage = Sekunden \ 86400
                 Sekunden = Sekunden Mod 86400
                 Stunden = Sekunden \ 3600
@@ -192,9 +194,10 @@ Public Class MyDateTime
     Public Shared Function FormatStunde(ByVal Sekunden As Single, Optional ByVal OhneSekunden As Boolean = False, Optional ByVal OhneStunden As Boolean = False) As String
         Dim strResult As String = ""
         Dim intHour As Integer : Dim intMinute As Integer
-        intHour = CInt(Sekunden \ 3600)
+        Sekunden = Math.Round(Sekunden, MidpointRounding.AwayFromZero)
+        intHour = CInt(Fix(Sekunden / 3600))
         Sekunden -= intHour * 3600
-        intMinute = CInt(Sekunden \ 60)
+        intMinute = CInt(Fix(Sekunden / 60))
         Sekunden -= intMinute * 60
         If OhneSekunden Then
             If OhneStunden = False Then
@@ -246,7 +249,7 @@ Public Class MyDateTime
 
         ' Berechnung des Ostersonntags:
         a = ((255 - 11 * (Jahr Mod 19) - 21) Mod 30) + 21
-        OsterSonntag = IIf(a > 48, a + 1, a) + 6 - ((Jahr + (Int(Jahr / 4)) + IIf(a > 48, a + 1, a) + 1) Mod 7)
+        OsterSonntag = IIf(a > 48, a - 1, a) + 6 - ((Jahr + (Int(Jahr / 4)) + IIf(a > 48, a - 1, a) + 1) Mod 7)
         c = DateAdd("d", OsterSonntag, DateSerial(Jahr, 3, 1))
 
         ' Check feste Feiertage
