@@ -81,22 +81,26 @@ Public Class MyIO
         Dim regDefaultIcon As RegistryKey = regKey.CreateSubKey("DefaultIcon")
         ' The icon reference uses the form "path,index", e.g. "C:\P\a.exe,0".
         regDefaultIcon.SetValue(Nothing, ProgrammPath & "," & ProgrammIcon)
+        regDefaultIcon.Close()
 
         'Einstellungen der Übergabe festlegen
         Dim regÖffnenBefehl As RegistryKey = regKey.CreateSubKey("shell\open\command")
 
         If ÜbergabeAlsBefehlszeile Then
             ' "%1" passes the opened file to the program on its command line.
-            regÖffnenBefehl.SetValue(Nothing, ProgrammPath & " %1")
+            regÖffnenBefehl.SetValue(Nothing, Chr(34) & ProgrammPath & Chr(34) & " " & Chr(34) & "%1" & Chr(34))
         Else
-            regÖffnenBefehl.SetValue(Nothing, ProgrammPath)
+            regÖffnenBefehl.SetValue(Nothing, Chr(34) & ProgrammPath & Chr(34))
         End If
+        regÖffnenBefehl.Close()
+        regKey.Close()
 
         'Dateierweiterung zuordnen
         regKey = Registry.ClassesRoot.CreateSubKey(Dateierweiterung)
         ' The extension key is set last and points to the program key created above, e.g. ".abc"
         ' to "MyTool".
         regKey.SetValue(Nothing, ProgrammKey)
+        regKey.Close()
     End Sub
 
     ''' <summary>
@@ -325,6 +329,7 @@ Public Class MyIO
         Dim Erfolg As Boolean
         Dim QuellordnerGröße As Long = 0
         Dim QuellordnerDateien() As String
+        Dim DateiFehler As Boolean = False
 
         Dim IstAktiv As Boolean
         Dim StatusIstAktiv As Boolean = Status.StatusIstAktiv
@@ -399,13 +404,13 @@ Kopieren:
                         ' starting with Quellordner exactly as formatted just above.
                         ZielFile = Zielordner & File.Substring(Quellordner.Length)
                         If Kopieren = True Then
-                            FileKopy(File, ZielFile)
+                            If Not FileKopy(File, ZielFile) Then DateiFehler = True
                         Else
-                            FileMove(File, ZielFile)
+                            If Not FileMove(File, ZielFile) Then DateiFehler = True
                         End If
                     Next
 
-                    If Not Kopieren Then
+                    If Not Kopieren And Not DateiFehler Then
                         ' The files were already moved one by one, so this removes the remaining
                         ' source tree including its subfolders.
                         Directory.Delete(Quellordner, True)
@@ -435,7 +440,7 @@ Kopieren:
 
             End If
 
-            Erfolg = True
+            Erfolg = Not DateiFehler
         Catch ex As Exception
             If Kopieren = True Then
                 Meldung.Fehlermeldung("Fehler beim Kopieren des Ordners.####" & ex.Message)
@@ -1277,12 +1282,15 @@ Kopieren:
     Private Declare Function ShellExecuteEx Lib "shell32.dll" ( _
         ByRef s As SHELLEXECUTEINFO) As Integer
 
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Integer
+
 
     Public Shared Function DateiSmallIcon(ByVal Datei As String) As Icon
         Dim shfi As New SHFILEINFO
         Dim Icon As Icon
         SHGetFileInfo(Datei, 0, shfi, System.Runtime.InteropServices.Marshal.SizeOf(shfi), SHGFI_ICON Or SHGFI_SMALLICON)
-        Icon = System.Drawing.Icon.FromHandle(shfi.hIcon)
+        Icon = DirectCast(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
+        DestroyIcon(shfi.hIcon)
         Return (Icon)
     End Function
 
@@ -1291,7 +1299,8 @@ Kopieren:
         Dim Icon As Icon
         ' Without SHGFI_SMALLICON the large icon is returned (SHGFI_LARGEICON is 0).
         SHGetFileInfo(Datei, 0, shfi, System.Runtime.InteropServices.Marshal.SizeOf(shfi), SHGFI_ICON)
-        Icon = System.Drawing.Icon.FromHandle(shfi.hIcon)
+        Icon = DirectCast(System.Drawing.Icon.FromHandle(shfi.hIcon).Clone(), System.Drawing.Icon)
+        DestroyIcon(shfi.hIcon)
         Return (Icon)
     End Function
 
