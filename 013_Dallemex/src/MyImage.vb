@@ -22,9 +22,9 @@ Public Class MyImage
             Return My.Resources.KeinFoto
         Else
             Try
-                Dim fs As New FileStream(Dateiname, FileMode.Open)
+                ' The image reads from this stream for its whole lifetime, so it stays open.
+                Dim fs As New MemoryStream(File.ReadAllBytes(Dateiname))
                 Dim Bild As Image = Image.FromStream(fs, True)
-                fs.Close()
                 Return Bild
             Catch ex As Exception
                 Meldung.Fehlermeldung(ex.Message)
@@ -77,6 +77,9 @@ Public Class MyImage
                                  Optional ByVal Qualität As Integer = 100,
                                  Optional ByVal BildIstRund As Boolean = False,
                                  Optional ByVal Erzwingen As Boolean = False) As Boolean
+        Dim Bild As Image = Nothing
+        Dim Screen As Graphics = Nothing
+        Dim Zeichenfläche = Nothing
         Try
             Dim encoderParameters As EncoderParameters
             Dim imageCodecInfo As ImageCodecInfo
@@ -87,10 +90,8 @@ Public Class MyImage
             imageCodecInfo = GetEncoderInfo(mimeType)
             encoderParameters = New EncoderParameters(1)
             encoderParameters.Param(0) = New EncoderParameter(Encoder.Quality, Qualität)
-            Dim Bild As Image = HoleBild(Quelldatei)
+            Bild = HoleBild(Quelldatei)
             Dim NeueGröße As Size = ProportionalResize(Bild.Width, Bild.Height, Kantenlänge, Erzwingen)
-            Dim Screen As Graphics = Nothing
-            Dim Zeichenfläche = Nothing
             ' Re-encoding happens only if the image is too large, a lower quality is requested or
             ' resizing is forced. Otherwise the file is copied byte for byte, so quality 100 on a
             ' small image leaves it unchanged.
@@ -127,6 +128,9 @@ Public Class MyImage
         Catch ex As Exception
             ' Any failure ends here with False, including a missing encoder or an unwritable
             ' target.
+            Try : Bild.Dispose() : Bild = Nothing : Catch : End Try
+            Try : Screen.Dispose() : Screen = Nothing : Catch : End Try
+            Try : Zeichenfläche.Dispose() : Zeichenfläche = Nothing : Catch : End Try
             Meldung.Msg("Problem beim Konvertieren der Datei ##" & Quelldatei & "##Möglicherweise ist die Datei defekt oder hat ein ungültiges Bildformat.", Meldung.Stil.Info)
             Return False
         End Try
@@ -184,15 +188,19 @@ Public Class MyImage
         ' yields ".icon". A ".jpg" source is therefore converted into a new ".jpeg" file rather
         ' than left as it is.
         If LCase(Path.GetExtension(QuellDatei)) = LCase("." & ZielFormat.ToString.ToLower) Then Return True
+        If Not Array.Exists(ImageCodecInfo.GetImageEncoders(), Function(c) c.FormatID = ZielFormat.Guid) Then
+            Meldung.Fehlermeldung("Für das Format " & Format.ToString & " ist kein Encoder vorhanden.")
+            Return False
+        End If
         ZielDatei = MyStrings.Backslash(Path.GetDirectoryName(QuellDatei)) & Path.GetFileNameWithoutExtension(QuellDatei) & "." & ZielFormat.ToString.ToLower
         If File.Exists(ZielDatei) Then
             ' Any answer other than Ja leaves both files untouched and returns False.
             If Not Meldung.Msg("Datei ersetzen?", Meldung.Stil.Frage, , , "Die Datei " & Path.GetFileName(ZielDatei) & " existiert schon.") = Meldung.Ergebnis.Ja Then Return False
         End If
         Try
-            Dim BMP As New Bitmap(QuellDatei)
-            BMP.Save(ZielDatei, ZielFormat)
-            BMP.Dispose()
+            Using BMP As New Bitmap(QuellDatei)
+                BMP.Save(ZielDatei, ZielFormat)
+            End Using
             ' The source is deleted only after the new file has been saved and the bitmap
             ' released.
             If QuellDateiLöschen Then MyIO.FileKill(QuellDatei)
