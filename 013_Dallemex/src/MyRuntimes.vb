@@ -203,9 +203,8 @@ Public Class MyRuntimes
             ' as well.
             Dim FoundText As String = (From Element In ListBox.Items.Cast(Of Object)() Where Element.ToString().Contains(Suche) Select Element).FirstOrDefault.ToString()
             If Not FoundText Is Nothing Then
-                ' FindString matches by prefix and ignores case, so it returns the first item that
-                ' starts with that text.
-                Dim FoundIndex As Integer = ListBox.FindString(FoundText)
+                ' The index is that of the first item whose text equals the found text exactly.
+                Dim FoundIndex As Integer = ListBox.Items.Cast(Of Object)().ToList().FindIndex(Function(Element) Element.ToString() = FoundText)
                 Return CInt(FoundIndex)
             Else
                 Return -1
