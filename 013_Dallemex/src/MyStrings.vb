@@ -10,7 +10,7 @@ Public Class MyStrings
     ''' <summary>
     ''' Verfügbare Sonderzeichen
     ''' </summary>
-    Public Const Sonderzeichen As String = "ˆ;¡;¦;¨;¯;´;¸;¿;˜;‚;„;′;″;‹;›;‾;⊕;−;⊗;⁄;∗;±;«;»;×;÷;∀;∂;∃;∅;∇;∈;∉;∋;∏;∑;√;∝;∠;∧;∨;∩;∪;∫;∴;∼;≅;≈;≠;≡;≤;≥;⊂;⊃;⊄;⊆;⊇;⊥;⋅;⌈;⌉;⌊;⌋;〈;〉;◊;↑;⇑;→;⇐;⇒;↓;⇓;←;↵;↔;⇔;¢;£;¤;¥;§;©;¬;®;°;µ;¶;•;†;‡;•;…;‰;♠;♣;♥;♦;€;¼;½;¾;¹;²;³;∞;ª;Á;á;À;à;Â;â;Ä;ä;Ã;ã;Å;å;Æ;æ;Ç;ç;Ð;ð;É;é;È;è;Ê;ê;Ë;ë;ƒ;ℑ;Í;í;Ì;ì;Î;î;Ï;ï;Ñ;ñ;º;Ó;ó;Ò;ò;Ô;ô;Ö;ö;Õ;õ;Ø;ø;Œ;œ;℘;ℜ;Š;š;ß;Þ;þ;™;Ú;ú;Ù;ù;Û;û;Ü;ü;Ý;ý;ÿ;Ÿ;Α;α;Β;β;Γ;γ;Δ;δ;Ε;ε;Ζ;ζ;Η;η;Θ;θ;ϑ;Ι;ι;Κ;κ;Λ;λ;Μ;μ;Ν;ν;Ξ;ξ;Ο;ο;Π;π;ϖ;Ρ;ρ;Σ;ς;σ;Τ;τ;Υ;υ;ϒ;Φ;φ;Χ;χ;Ψ;ψ;Ω;ω;ℵ"
+    Public Const Sonderzeichen As String = "ˆ;¡;¦;¨;¯;´;¸;¿;˜;‚;„;′;″;‹;›;‾;⊕;−;⊗;⁄;∗;±;«;»;×;÷;∀;∂;∃;∅;∇;∈;∉;∋;∏;∑;√;∝;∠;∧;∨;∩;∪;∫;∴;∼;≅;≈;≠;≡;≤;≥;⊂;⊃;⊄;⊆;⊇;⊥;⋅;⌈;⌉;⌊;⌋;〈;〉;◊;↑;⇑;→;⇐;⇒;↓;⇓;←;↵;↔;⇔;¢;£;¤;¥;§;©;¬;®;°;µ;¶;·;†;‡;•;…;‰;♠;♣;♥;♦;€;¼;½;¾;¹;²;³;∞;ª;Á;á;À;à;Â;â;Ä;ä;Ã;ã;Å;å;Æ;æ;Ç;ç;Ð;ð;É;é;È;è;Ê;ê;Ë;ë;ƒ;ℑ;Í;í;Ì;ì;Î;î;Ï;ï;Ñ;ñ;º;Ó;ó;Ò;ò;Ô;ô;Ö;ö;Õ;õ;Ø;ø;Œ;œ;℘;ℜ;Š;š;ß;Þ;þ;™;Ú;ú;Ù;ù;Û;û;Ü;ü;Ý;ý;ÿ;Ÿ;Α;α;Β;β;Γ;γ;Δ;δ;Ε;ε;Ζ;ζ;Η;η;Θ;θ;ϑ;Ι;ι;Κ;κ;Λ;λ;Μ;μ;Ν;ν;Ξ;ξ;Ο;ο;Π;π;ϖ;Ρ;ρ;Σ;ς;σ;Τ;τ;Υ;υ;ϒ;Φ;φ;Χ;χ;Ψ;ψ;Ω;ω;ℵ"
 
     ''' <summary>
     ''' Html-Codierung der o. vorhandenen Sonderzeichen
@@ -103,6 +103,7 @@ Public Class MyStrings
         ' Ersetzten bis nichts mehr zu ersetzen ist.
         Do While InStr(Zeichenfolge, Suche) > 0
             Zeichenfolge = Replace(Zeichenfolge, Suche, Ersetze)
+            If InStr(Ersetze, Suche) > 0 Then Exit Do
         Loop
 
         ' Wenn alle Schreibweisen durchsucht und durch ersetzt werden sollen
@@ -110,10 +111,12 @@ Public Class MyStrings
             ' Kleinbuchstaben ersetzen
             Do While InStr(Zeichenfolge, LCase(Suche)) > 0
                 Zeichenfolge = Replace(Zeichenfolge, LCase(Suche), Ersetze)
+                If InStr(Ersetze, LCase(Suche)) > 0 Then Exit Do
             Loop
             ' Großbuchstaben ersetzen
             Do While InStr(Zeichenfolge, UCase(Suche)) > 0
                 Zeichenfolge = Replace(Zeichenfolge, UCase(Suche), Ersetze)
+                If InStr(Ersetze, UCase(Suche)) > 0 Then Exit Do
             Loop
         End If
 
@@ -129,13 +132,17 @@ Public Class MyStrings
     Public Shared Function ReplaceHtmlTags(ByVal HtmlCode As String, Optional ByVal HtmlTag As String = "") As String
 
         ' Lösche eventuell vorhandene Zeilentrennzeichen
-        HtmlCode = ReplaceAll(HtmlCode, vbNewLine, "zeilenwechsel")
+        Dim Platzhalter As String = "zeilenwechsel"
+        Do While InStr(HtmlCode, Platzhalter) > 0
+            Platzhalter &= "_"
+        Loop
+        HtmlCode = ReplaceAll(HtmlCode, vbNewLine, Platzhalter)
 
         ' Wenn gezielt nach Tags gesucht wird
         If HtmlTag <> "" Then
 
             ' Lösche alle oeffnenden Tags, wie zum Beispiel "<br>" oder "<A HREF...>" in beliebiger Groß- oder Kleinschreibung
-            HtmlCode = Regex.Replace(HtmlCode, "<" & HtmlTag & " ?[a-z][a-z0-9]*[^<>]*>", "", RegexOptions.IgnoreCase)
+            HtmlCode = Regex.Replace(HtmlCode, "<" & HtmlTag & "\b[^<>]*>", "", RegexOptions.IgnoreCase)
 
             ' Lösche alle schließenden Tags, wie zum Beispiel "</div>" oder "</a>" in beliebiger Groß- oder Kleinschreibung
             HtmlCode = Regex.Replace(HtmlCode, "</" & HtmlTag & ">", "", RegexOptions.IgnoreCase)
@@ -151,7 +158,7 @@ Public Class MyStrings
         End If
 
         ' Ersetze die Zeilentrennzeichen wieder
-        HtmlCode = ReplaceAll(HtmlCode, "zeilenwechsel", vbNewLine)
+        HtmlCode = ReplaceAll(HtmlCode, Platzhalter, vbNewLine)
 
         Return HtmlCode
     End Function
@@ -301,7 +308,7 @@ Public Class MyStrings
         Dim HexZeichen As String = ""
 
         ' Zeichkette in Bytes konvertieren
-        bytSource = System.Text.Encoding.ASCII.GetBytes(Zeichenfolge)
+        bytSource = System.Text.Encoding.UTF8.GetBytes(Zeichenfolge)
         ' Prüfsumme berechnen
         bytHash = md5Obj.ComputeHash(bytSource)
         ' Bytes in Hex-Strings konvertieren
@@ -424,16 +431,20 @@ Public Class MyStrings
     Public Shared Function DeleteHtmlTag(ByVal HtmlCode As String, ByVal Tag As String) As String
 
         ' Lösche eventuell vorhandene Zeilentrennzeichen
-        HtmlCode = ReplaceAll(HtmlCode, vbNewLine, "zeilenwechsel")
+        Dim Platzhalter As String = "zeilenwechsel"
+        Do While InStr(HtmlCode, Platzhalter) > 0
+            Platzhalter &= "_"
+        Loop
+        HtmlCode = ReplaceAll(HtmlCode, vbNewLine, Platzhalter)
 
         ' Lösche alle oeffnenden Tags, wie zum Beispiel "<br> oder "<a href="..." class='c'>"
-        HtmlCode = Regex.Replace(HtmlCode, "<" & Tag & " ?[a-z][a-z0-9]*[^<>]*>", "", RegexOptions.IgnoreCase)
+        HtmlCode = Regex.Replace(HtmlCode, "<" & Tag & "\b[^<>]*>", "", RegexOptions.IgnoreCase)
 
         ' Lösche alle schließenden Tags, wie zum Beispiel "</a>"
         HtmlCode = Regex.Replace(HtmlCode, "</" & Tag & ">", "", RegexOptions.IgnoreCase)
 
         ' Ersetze die Zeilentrennzeichen wieder
-        HtmlCode = ReplaceAll(HtmlCode, "zeilenwechsel", vbNewLine)
+        HtmlCode = ReplaceAll(HtmlCode, Platzhalter, vbNewLine)
 
         Return HtmlCode
 
@@ -460,7 +471,7 @@ Public Class MyStrings
         Select Case True
             Case ReturnWährung
                 StellenAnzahl = StellenAnzahl & ".00"
-            Case Zahl > 0 And DezimalStellen > 0
+            Case Zahl <> 0 And DezimalStellen > 0
                 StellenAnzahl = StellenAnzahl & "."
                 For i = 1 To DezimalStellen
                     StellenAnzahl = StellenAnzahl & "0"
