@@ -88,20 +88,25 @@ Public Class Online
                     If ZeigeFehlermeldung Then
                         Meldung.Fehlermeldung(Chr(34) & Quelle & Chr(34) & " konnte nicht gefunden " & "werden.")
                     End If
+                    HttpAntwort.Close()
                     Return False
                 End If
                 ' FileMode.Create overwrites an existing file at Ziel.
                 Dim Datei As New FileStream(Ziel, FileMode.Create)
-                BinRead = New BinaryReader(HttpAntwort.GetResponseStream)
-                BinWrite = New BinaryWriter(Datei)
-                Do
-                    ' The loop ends when Read returns 0 at the end of the stream.
-                    Bytes = BinRead.Read(Puffer, 0, 1024)
-                    BinWrite.Write(Puffer, 0, Bytes)
-                Loop Until Bytes = 0
-                BinWrite.Close()
-                BinRead.Close()
-                Datei.Close()
+                Try
+                    BinRead = New BinaryReader(HttpAntwort.GetResponseStream)
+                    BinWrite = New BinaryWriter(Datei)
+                    Do
+                        ' The loop ends when Read returns 0 at the end of the stream.
+                        Bytes = BinRead.Read(Puffer, 0, 1024)
+                        BinWrite.Write(Puffer, 0, Bytes)
+                    Loop Until Bytes = 0
+                    BinWrite.Close()
+                    BinRead.Close()
+                Finally
+                    Datei.Close()
+                    HttpAntwort.Close()
+                End Try
             Catch ex As Exception
                 ' The exception text is reworded for the user. For a 404, the status code is
                 ' replaced by the file name between blank lines.
