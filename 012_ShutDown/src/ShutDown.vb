@@ -189,9 +189,9 @@ Public Class ShutDown
                 Sleeper.Show()
         End Select
 
-        If ShutDownTimer >= 3599 Then
+        If ShutDownTimer >= 60 * 60 Then
             Meldung.Text = Replace(Meldung1, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "H:mm:ss") & " Stunden")
-        ElseIf ShutDownTimer >= 59 Then
+        ElseIf ShutDownTimer >= 60 Then
             Meldung.Text = Replace(Meldung1, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "m:ss") & " Minuten")
         ElseIf ShutDownTimer >= 2 Then
             ' A lone custom specifier needs "%", or "s" would be read as a standard format. 45 s

@@ -35,10 +35,10 @@ Public Class ShutdownForm
         End Select
 
         'Datum errechnen
-        If Restzeit >= (59 * 60) + 59 Then
+        If Restzeit >= 60 * 60 Then
             ' Only the time of day is formatted, so counts of 86400 or more wrap.
             Label1.Text = Replace(Name, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, RefreshTime), "H:mm:ss") & " Stunden")
-        ElseIf Restzeit >= 59 Then
+        ElseIf Restzeit >= 60 Then
             ' Example: 125 seconds shows "in 2:05 Minuten".
             Label1.Text = Replace(Name, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, RefreshTime), "m:ss") & " Minuten")
         ElseIf Restzeit >= 2 Then
