@@ -181,7 +181,7 @@ Public Class Status
 
                         Status.Statusformular.Show()
                     Else
-                        If Not Status.Statusformular.Visible Then Status.Statusformular.Show()
+                        If Not Status.VerzögerungStart And Not Status.Statusformular.Visible Then Status.Statusformular.Show()
                     End If
                 Catch ex As Exception
                     'nothing to do here
@@ -236,19 +236,19 @@ Public Class Status
                 Case Is >= 31536000
                     Zeit &= "mehr als ein Jahr"
                 Case Is >= 5184000
-                    Zeit &= "mehr als " & Math.Round(RestSekunde / (2592000), 0) & " Monate"
+                    Zeit &= "mehr als " & Math.Floor(RestSekunde / (2592000)) & " Monate"
                 Case Is >= 2592000
                     Zeit &= "mehr als ein Monat"
                 Case Is >= 1209600
-                    Zeit &= "mehr als " & Math.Round(RestSekunde / (604800), 0) & " Wochen"
+                    Zeit &= "mehr als " & Math.Floor(RestSekunde / (604800)) & " Wochen"
                 Case Is >= 604800
                     Zeit &= "mehr als eine Woche"
                 Case Is >= 172800
-                    Zeit &= "mehr als " & Math.Round(RestSekunde / (86400), 0) & " Tage"
+                    Zeit &= "mehr als " & Math.Floor(RestSekunde / (86400)) & " Tage"
                 Case Is >= 86400
                     Zeit &= "mehr als ein Tag"
                 Case Is >= 7200
-                    Zeit &= "mehr als " & Math.Round(RestSekunde / (3600), 0) & " Stunden"
+                    Zeit &= "mehr als " & Math.Floor(RestSekunde / (3600)) & " Stunden"
                 Case Is >= 3600
                     Zeit &= "mehr als eine Stunde"
                 Case Is >= 90 And RestSekunde < 3600
