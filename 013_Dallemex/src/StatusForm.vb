@@ -9,8 +9,10 @@ Public Class StatusForm
     End Sub
 
     Private Sub StatusForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Every close request is cancelled, so Escape and Abbrechen never close this dialog.
-        e.Cancel = True
+        ' User close requests are cancelled, so Escape and Abbrechen never close this dialog.
+        If e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
+            e.Cancel = True
+        End If
     End Sub
 
 #Region "Des Buttons"
