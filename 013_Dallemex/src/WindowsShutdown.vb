@@ -34,6 +34,8 @@ Public Class WindowsShutdown
                 .Variante.Text = CStr(CInt(Variante))
             End If
             .ShowDialog()
+            ' The countdown leaves -1 in Zähler once it ran out; Abbrechen stops it at 0 or above.
+            OK = (CInt(.Zähler.Text) < 0)
             .Dispose()
         End With
         F = Nothing
