@@ -38,6 +38,13 @@ Public Class FtpTests
         Assert.True(File.Exists(Path.Combine(Server, "data", "sub", "d.txt")))
         Assert.Contains("Download data/sub/c.txt", File.ReadAllText(Path.Combine(Heute, "ftploader.log")))
         Assert.False(Directory.Exists(Alt))
+        ' A file that never downloads (no read right for the user) ends the download as failed after a few tries.
+        File.WriteAllText(Path.Combine(Server, "data", "x.txt"), "x")
+        Using New Sshd(Server)
+            Befehl("chmod", "000 " & Path.Combine(Server, "data", "x.txt"))
+            Starte("FtpLoader.exe", Aufruf("download", Lokal) & ";remotepath:/data/;pattern:x.txt")
+        End Using
+        Assert.Equal("False", Ergebnis())
     End Sub
 
     ' P2: the local tree lands under remotepath.

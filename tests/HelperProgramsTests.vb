@@ -169,7 +169,7 @@ Public Class HelperProgramsTests
     <Fact>
     Public Sub U1_U2_U4_LiveUpdate_LaedtNurNeuereKomponentenUndMerktFrequenz()
         Dim Server = NeuerOrdner("updateserver")
-        Dim Name = "lu_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
+        Dim Name = "LU_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
         File.WriteAllText(Path.Combine(Server, Name), "neu")
         File.WriteAllText(Path.Combine(Server, "aktuell.txt"), "alt")
         ' FileLogger.exe (compared under that name) carries 3.0.0.0: the first component (2.0.0) is older, the second (no
@@ -234,6 +234,18 @@ Public Class HelperProgramsTests
         File.WriteAllText(Path.Combine(Ordner, "flsdown"), "")
         StarteIn(Ordner, "luc.exe", """kill|flsdown""")
         Assert.False(File.Exists(Path.Combine(Ordner, "flsdown")))
+        ' A file that can't be deleted (on a read-only mount): LUC says so ("Fehler", OK), ends and starts nothing.
+        Dim Gesperrt = Path.Combine(Ordner, "gesperrt")
+        Directory.CreateDirectory(Gesperrt)
+        File.WriteAllText(Path.Combine(Gesperrt, "flsdown"), "")
+        Assert.Equal(0, Befehl("mount", "--bind """ & Gesperrt & """ """ & Gesperrt & """"))
+        Try
+            Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Gesperrt & """"))
+            StarteIn(Ordner, "luc.exe", """kill|gesperrt/flsdown""", "^Fehler$")
+            Assert.True(File.Exists(Path.Combine(Gesperrt, "flsdown")))
+        Finally
+            Befehl("umount", """" & Gesperrt & """")
+        End Try
     End Sub
 
     <Fact>

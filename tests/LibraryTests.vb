@@ -82,6 +82,9 @@ Public Class LibraryTests
             Assert.False(File.Exists(A) OrElse File.Exists(B))
             Assert.Equal("b", File.ReadAllText(Path.Combine(Ordner, "Trash", "files", "b.txt")))
             Assert.Contains("Path=" & A, File.ReadAllText(Path.Combine(Ordner, "Trash", "info", "a.txt.trashinfo")))
+            ' A file that is gone can't be moved: the call fails and says why.
+            Assert.False(FileLoggerRuntime.Lösche.Dateien(A, True, False))
+            Assert.NotEqual("", FileLoggerRuntime.Lösche.Fehlermeldung)
             FileLoggerRuntime.Lösche.Papierkorb(False)
             Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(Ordner, "Trash", "files")))
         Finally

@@ -130,16 +130,38 @@ Public Class SyncTests
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
         Assert.Equal("links", File.ReadAllText(Path.Combine(Rechts, "geändert.txt")))
         Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
+        ' With a lock file asked for, a source that is missing now is skipped (no lock file made for it) and the run ends.
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBE("UPDATE profile SET LockDatei = -1, LockDateiName = 'lock.txt', quellordner = '" & Links & " fehlt' WHERE profil_id = 3", False, False))
+        Datenbank.DBC()
+        Assert.Equal(0, Lauf(3))
+        Assert.False(Directory.Exists(Links & " fehlt"))
     End Sub
 
     ' F8 /directcopy: the mirror copies straight from the source's listing and deletes what the target holds beyond it.
+    ' A file that can't be written (its older copy in the target on a read-only mount, the first one listed) is
+    ' skipped alone.
     <Fact>
     Public Sub SpiegelungDirectCopy()
         Schreibe(Path.Combine(Links, "Unter ordner", "neu.txt"), "neu")
         Schreibe(Path.Combine(Rechts, "nur im Ziel.txt"), "weg")
-        Assert.Equal(0, Lauf(3, " /directcopy"))
+        For Each Name In {"a.txt", "b.txt", "c.txt"}
+            Schreibe(Path.Combine(Links, Name), Name)
+            Schreibe(Path.Combine(Rechts, Name), "alt", -5)
+        Next
+        Dim Gesperrt = Path.Combine(Rechts, Path.GetFileName(Directory.GetFiles(Links).First()))
+        Assert.Equal(0, Befehl("mount", "--bind """ & Gesperrt & """ """ & Gesperrt & """"))
+        Try
+            Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Gesperrt & """"))
+            Assert.Equal(0, Lauf(3, " /directcopy"))
+        Finally
+            Befehl("umount", """" & Gesperrt & """")
+        End Try
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
         Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
+        For Each Name In {"a.txt", "b.txt", "c.txt"}
+            Assert.Equal(If(Path.Combine(Rechts, Name) = Gesperrt, "alt", Name), File.ReadAllText(Path.Combine(Rechts, Name)))
+        Next
     End Sub
 
     ' F18 /shutdown: after the run Shutdown.exe counts down and asks for standby, which the stand-in only records.
@@ -157,9 +179,15 @@ Public Class SyncTests
     End Sub
 
     ' F8, F13: a mirror with generations writes each run into the next generation folder beside the target
-    ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu.
+    ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu. A profile whose path
+    ' only begins with the same text (1.30 beside 1.3) keeps its target.
     <Fact>
     Public Sub SpiegelungMitGenerationen()
+        Dim Anderes = Path.Combine(Ordner, "Anderes Ziel")
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBE("INSERT INTO profile (profil_id, profil, profil_path, synchrontyp, parent_id, quellordner, zielordner, rekursiv) " &
+                                  "SELECT 4, 'P4', '1.30', 2, 1, '" & Links & "', '" & Anderes & "', -1", False, False))
+        Datenbank.DBC()
         For Each Fassung In {"v1", "v2"}
             Schreibe(Path.Combine(Links, "a.txt"), Fassung, If(Fassung = "v2", 2, 0))
             Assert.Equal(0, Lauf(3, " /generation:3 /generationsuffix:Gen"))
@@ -170,6 +198,9 @@ Public Class SyncTests
         Assert.True(Datenbank.DSO("SELECT zielordner_original FROM profile WHERE profil_id = 3", False))
         Assert.True(Datenbank.Ds.Read())
         Assert.Equal(Rechts, Datenbank.Ds(0))
+        Assert.True(Datenbank.DSO("SELECT zielordner FROM profile WHERE profil_id = 4", False))
+        Assert.True(Datenbank.Ds.Read())
+        Assert.Equal(Anderes, Datenbank.Ds(0))
         Datenbank.DBC()
     End Sub
 
@@ -290,6 +321,12 @@ Public Class SyncTests
             Spiegelziel(Path.Combine(Ordner, "Laufwerke", "K", "Sicherung"))
             Läufe(" /drives:M_N", "v1")
             Assert.Equal("v1", File.ReadAllText(Path.Combine(M, "Sicherung", "a.txt")))
+            ' The two-way profile outside the rotation (no zielordner_original) keeps its target.
+            Datenbank.DataSource = Db
+            Assert.True(Datenbank.DSO("SELECT zielordner FROM profile WHERE profil_id = 2", False))
+            Assert.True(Datenbank.Ds.Read())
+            Assert.Equal(Rechts, Datenbank.Ds(0))
+            Datenbank.DBC()
             Läufe(" /drives:M_N /drivearound", "v2", "v3")
             Assert.Equal("v2", File.ReadAllText(Path.Combine(M, "Sicherung", "a.txt")))
             Assert.Equal("v3", File.ReadAllText(Path.Combine(N, "Sicherung", "a.txt")))
