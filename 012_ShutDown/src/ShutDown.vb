@@ -323,19 +323,19 @@ Public Class ShutDown
     Private Sub NotifyIcon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NotifyIcon.Click
         ' The state of both timers is saved so they can be paused during the question and restored
         ' if the user does not cancel.
-        Dim Prozess As Boolean = HauptTimer.Enabled
-        Dim System As Boolean = ProzessTimer.Enabled
+        Dim HauptTimerAktiv As Boolean = HauptTimer.Enabled
+        Dim ProzessTimerAktiv As Boolean = ProzessTimer.Enabled
         HauptTimer.Enabled = False
         ProzessTimer.Enabled = False
 
-        If Dallemex.Meldung.Msg("Warten auf " & ShutDownAktionText & " abbrechen?", 1) = 6 Then
+        If Dallemex.Meldung.Msg("Warten auf " & ShutDownAktionText & " abbrechen?", Dallemex.Meldung.Stil.Frage) = Dallemex.Meldung.Ergebnis.Ja Then
             NotifyIcon.Visible = False
             End
 
         End If
 
-        HauptTimer.Enabled = Prozess
-        ProzessTimer.Enabled = System
+        HauptTimer.Enabled = HauptTimerAktiv
+        ProzessTimer.Enabled = ProzessTimerAktiv
     End Sub
 
     Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Meldung.Click
