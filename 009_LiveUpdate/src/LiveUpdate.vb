@@ -497,21 +497,20 @@ Public Class LiveUpdate
 
     Sub VerschiebeDateien(ByVal Index As Integer)
         Dim VerschiebeDatei As String
-        Dim Quelle As String = Backslash(Arbeitsverzeichnis + Komponente(KomponenteTyp.Ziel, Index))
-        Dim Ziel As String = Backslash(Arbeitsverzeichnis + "LiveUpdate Fehler\" + Komponente(KomponenteTyp.Ziel, Index))
+        Dim Zielordner As String = Backslash(Arbeitsverzeichnis + Komponente(KomponenteTyp.Ziel, Index))
+        Dim Fehlerordner As String = Backslash(Arbeitsverzeichnis + "LiveUpdate Fehler\" + Komponente(KomponenteTyp.Ziel, Index))
 
         For Each DateiName As String In Directory.GetFiles("Updates", "*.*", SearchOption.AllDirectories)
 
-            VerschiebeDatei = DateiName
-            VerschiebeDatei = DirectCast(VerschiebeDatei, String).Substring(7)
+            VerschiebeDatei = DateiName.Substring(7)
 
-            If Not Directory.Exists(Path.GetDirectoryName(Quelle + VerschiebeDatei)) Then Directory.CreateDirectory(Path.GetDirectoryName(Quelle + VerschiebeDatei))
+            If Not Directory.Exists(Path.GetDirectoryName(Zielordner + VerschiebeDatei)) Then Directory.CreateDirectory(Path.GetDirectoryName(Zielordner + VerschiebeDatei))
 
             Try
-                FileCopy(DateiName, Quelle + VerschiebeDatei)
+                FileCopy(DateiName, Zielordner + VerschiebeDatei)
             Catch ex As Exception
-                If Not Directory.Exists(Path.GetDirectoryName(Ziel + VerschiebeDatei)) Then Directory.CreateDirectory(Path.GetDirectoryName(Ziel + VerschiebeDatei))
-                FileCopy(DateiName, Ziel + VerschiebeDatei)
+                If Not Directory.Exists(Path.GetDirectoryName(Fehlerordner + VerschiebeDatei)) Then Directory.CreateDirectory(Path.GetDirectoryName(Fehlerordner + VerschiebeDatei))
+                FileCopy(DateiName, Fehlerordner + VerschiebeDatei)
             End Try
 
             SetAttr(DateiName, vbNormal)
