@@ -30,7 +30,7 @@ Partial Public Class StatusLesen
 
         Dim FehlerString As String = ""
 
-        Dim GeredetesString As String = ""
+        Dim Meldungstext As String = ""
 
         Dim LaufwerkMirror As String = ""
 
@@ -45,7 +45,7 @@ Partial Public Class StatusLesen
         Dim Laufwerke As String
         Dim LaufwerkZustand As String
 
-        Dim Lok As String
+        Dim Buchstabe As String
         Dim LocalIndex As String
 
         Dim ProfilString As String = ""
@@ -55,13 +55,13 @@ Partial Public Class StatusLesen
         Dim LB As ListBox
 
         Dim GenerationenOrdner As String()
-        Dim umGeneration As Integer = 0
+        Dim UmGeneration As Integer = 0
 
         Dim sr As String()
         Dim z As Long
-        Dim G As String
-        Dim Q As String
-        Dim April As String
+        Dim Restdatei As String
+        Dim Datei As String
+        Dim Unterordner As String
 
         Dim s As String
 
@@ -273,21 +273,21 @@ Wiederholung:
                             ' The first existing letter not yet used is chosen and added to the
                             ' list. Missing drives are added too, so they are passed over.
                             ' LaufwerkMirror only collects letters for the error text.
-                            For Each Lok In cmdDrives
+                            For Each Buchstabe In cmdDrives
 
-                                If Not CBool(cmdDriveAlt = (Lok & ":")) Then
-                                    LaufwerkMirror = LaufwerkMirror & Lok & ": "
+                                If Not CBool(cmdDriveAlt = (Buchstabe & ":")) Then
+                                    LaufwerkMirror = LaufwerkMirror & Buchstabe & ": "
                                 End If
 
-                                If Directory.Exists(Laufwerkswurzel(Lok)) Then
-                                    LaufwerkZustand = Lok & ":"
+                                If Directory.Exists(Laufwerkswurzel(Buchstabe)) Then
+                                    LaufwerkZustand = Buchstabe & ":"
                                 Else
-                                    Laufwerke = Laufwerke & Lok & ":"
+                                    Laufwerke = Laufwerke & Buchstabe & ":"
                                 End If
 
-                                If InStr(Laufwerke, Lok & ":") = 0 And Directory.Exists(Laufwerkswurzel(Lok)) Then
-                                    cmdDriveNeu = Lok & ":"
-                                    Laufwerke = Laufwerke & Lok & ":"
+                                If InStr(Laufwerke, Buchstabe & ":") = 0 And Directory.Exists(Laufwerkswurzel(Buchstabe)) Then
+                                    cmdDriveNeu = Buchstabe & ":"
+                                    Laufwerke = Laufwerke & Buchstabe & ":"
                                     StatusMaxValue += 2
                                     FehlerString = ""
 
@@ -557,7 +557,7 @@ Weiter:
                     Next
 
                     'Einen Eintrag über dem aktuellen Stand aufbauen
-                    UmgeNeration = LB.Items.Count + 1
+                    UmGeneration = LB.Items.Count + 1
 
                     'Variable für Ziellaufwerke auf 1 setzen
                     cmdAktuelleGeneration = 1
@@ -595,10 +595,10 @@ Weiter:
 
                             If Directory.Exists(LB.Items(i)) Then
 
-                                For Each G In Directory.GetFiles(LB.Items(i), "*.*", SearchOption.AllDirectories)
+                                For Each Restdatei In Directory.GetFiles(LB.Items(i), "*.*", SearchOption.AllDirectories)
                                     Try
-                                        SetAttr(G, vbNormal)
-                                        Kill(G)
+                                        SetAttr(Restdatei, vbNormal)
+                                        Kill(Restdatei)
                                     Catch ex As Exception
                                     End Try
                                 Next
@@ -654,16 +654,16 @@ Weiter:
                         Directory.CreateDirectory(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
                         GenerationenOrdner = Directory.GetDirectories(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
-                        For Each April In GenerationenOrdner
-                            LString = Replace(April, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
-                            Rename(April, LString)
+                        For Each Unterordner In GenerationenOrdner
+                            LString = Replace(Unterordner, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
+                            Rename(Unterordner, LString)
                         Next
 
                         GenerationenOrdner = Directory.GetFiles(Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration)
 
-                        For Each Q In GenerationenOrdner
-                            LString = Replace(Q, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
-                            Rename(Q, LString)
+                        For Each Datei In GenerationenOrdner
+                            LString = Replace(Datei, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & cmdAktuelleGeneration, Laufwerkswurzel(cmdDriveNeu) & "\" & cmdGenerationSuffix & " " & "1")
+                            Rename(Datei, LString)
                         Next
 
                         Try
@@ -749,8 +749,8 @@ Weiter:
 
             If Datenbank.Ds.Item("anzahl") > 0 Then
 
-                GeredetesString = "Sie können keine automatische Synchronisation starten, da bei einem Profil ein Windows-Systemverzeichnis als Quell- oder Zielordner angegeben ist."
-                Meldung.Msg(GeredetesString, Meldung.Stil.Information, Meldung.Buttons.OK, Meldung.ButtonDefault.Button1, "Achtung - Möglicher Datenverlust bei automatischen Synchronisationen!", "", False, "", False)
+                Meldungstext = "Sie können keine automatische Synchronisation starten, da bei einem Profil ein Windows-Systemverzeichnis als Quell- oder Zielordner angegeben ist."
+                Meldung.Msg(Meldungstext, Meldung.Stil.Information, Meldung.Buttons.OK, Meldung.ButtonDefault.Button1, "Achtung - Möglicher Datenverlust bei automatischen Synchronisationen!", "", False, "", False)
 
                 Abbruch = True
 
