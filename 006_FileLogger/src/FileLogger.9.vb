@@ -389,13 +389,13 @@ Weiter:
         ' The relative path is resolved against the current working directory.
         MenüLiveUpdate.Enabled = File.Exists("liveupdate.exe")
 
-        Dim Datensicherung As String
+        Dim Sperrdatei As String
 
         ' The .ldb file is the Access lock file. It exists while the database is open, and
         ' maintenance stays disabled then.
-        Datensicherung = Replace(LCase(DataSource), ".mdb", ".ldb")
+        Sperrdatei = Replace(LCase(DataSource), ".mdb", ".ldb")
 
-        If File.Exists(Datensicherung) Then
+        If File.Exists(Sperrdatei) Then
             MenüDatenbankwartung.Enabled = False
         Else
             MenüDatenbankwartung.Enabled = True

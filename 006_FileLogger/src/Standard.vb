@@ -1690,13 +1690,13 @@ Module Standard
     'stellt sicher, dass FileLogger im Systray läuft, wenn das Programm über die Einstellung automatisch in die Autostartgruppe aufgenommen wird
     Public Sub PrüfeSystray(Optional ByVal aktivieren As Boolean = False)
 
-        Dim registry As String = MyStrings.Backslash(Environment.GetFolderPath(Environment.SpecialFolder.Startup), False)
+        Dim Autostartordner As String = MyStrings.Backslash(Environment.GetFolderPath(Environment.SpecialFolder.Startup), False)
 
         Dim FLSPath As String = MyStrings.Backslash(Application.StartupPath, False) & "FLS.exe"
 
         Try
-            If File.Exists(registry & "FileLogger.lnk") Then
-                Kill(registry & "FileLogger.lnk")
+            If File.Exists(Autostartordner & "FileLogger.lnk") Then
+                Kill(Autostartordner & "FileLogger.lnk")
             End If
         Catch ex As Exception
         End Try
