@@ -149,28 +149,28 @@ Module DBW
                 Dim lFiles As String()
                 lFiles = IO.Directory.GetFiles(CommandOrdner, "*.*", IO.SearchOption.AllDirectories)
                 Status.Show(Status.StatusAktion.Max, lFiles.Length, "Updates werden installiert")
-                Dim Fehler As Boolean
+                Dim Kopieren As Boolean
                 Dim BinDatei As String
                 Dim ZielOrdner As String
                 For Each Datei As String In lFiles
                     Status.Show()
-                    Fehler = False
+                    Kopieren = False
                     ZielOrdner = MyStrings.Backslash(Replace(MyStrings.Backslash(IO.Path.GetDirectoryName(Datei)), MyStrings.Backslash(CommandOrdner), ""))
                     BinDatei = ZielOrdner & IO.Path.GetFileName(Datei)
                     If IO.File.Exists(MyStrings.Backslash(Application.StartupPath) & BinDatei) Then
                         ' Copies only if the update file is at least one second newer than the
                         ' installed one.
                         If DateDiff(DateInterval.Second, FileDateTime(MyStrings.Backslash(Application.StartupPath) & BinDatei), FileDateTime(Datei)) > 0 Then
-                            Fehler = True
+                            Kopieren = True
                         End If
                     Else
-                        Fehler = True
+                        Kopieren = True
                     End If
                     ' These files are never copied, even when missing or newer.
                     If LCase(IO.Path.GetFileName(Datei)) = "firststart.exe" Or LCase(IO.Path.GetFileName(Datei)) = "oscheck.exe" Or LCase(IO.Path.GetExtension(Datei)) = ".lnk" Then
-                        Fehler = False
+                        Kopieren = False
                     End If
-                    If Fehler Then
+                    If Kopieren Then
                         Try
                             If ZielOrdner <> "" Then IO.Directory.CreateDirectory(MyStrings.Backslash(Application.StartupPath) & ZielOrdner)
                             FileCopy(Datei, MyStrings.Backslash(Application.StartupPath) & BinDatei)
