@@ -5,21 +5,21 @@ Module Modul
         Application.DoEvents()
     End Sub
     Sub Main()
-        Dim i1 As Long
+        Dim Fehlversuche As Long
         Dim cmd As String = Command()
-60:
+Wiederholen:
         Do
-        Dim lu As Boolean = False
+        Dim UpdateLäuft As Boolean = False
         doevent()
         For Each i As Process In Process.GetProcesses
-            If LCase(Prozessname(i)) = LCase("liveupdate") Then lu = True
+            If LCase(Prozessname(i)) = LCase("liveupdate") Then UpdateLäuft = True
         Next
 
         For Each i As Process In Process.GetProcesses
-            If LCase(Prozessname(i)) = LCase("dbw") Then lu = True
+            If LCase(Prozessname(i)) = LCase("dbw") Then UpdateLäuft = True
         Next
         ' Busy-waits without a pause while either process runs.
-        If lu = True Then Continue Do
+        If UpdateLäuft = True Then Continue Do
         Dim Datei As String = ""
         Dim Ordner As String = ""
         If Directory.Exists("LiveUpdate Fehler") Then
@@ -63,15 +63,15 @@ Module Modul
                     SetAttr(dat, FileAttribute.Normal)
                     Kill(dat)
                 Catch ex As Exception
-                    i1 = i1 + 1
-                    If i1 <= 10 Then
+                    Fehlversuche = Fehlversuche + 1
+                    If Fehlversuche <= 10 Then
                         For i As Long = 1 To 20
                             doevent()
                         Next
-                        ' Restarts the whole loop, including the process wait. i1 counts failures
+                        ' Restarts the whole loop, including the process wait. Fehlversuche counts failures
                         ' across the whole run, so after 10 retries each further failure shows a
                         ' message and moves on.
-                        GoTo 60
+                        GoTo Wiederholen
                     Else
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "Fehler")
                     End If
