@@ -22,29 +22,29 @@ Public Class ShutdownForm
     ''' or CInt throws.
     ''' </summary>
     Private Sub Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer.Tick
-        Dim RefreshTime As Date = CDate("1.1.00")
+        Dim Mitternacht As Date = CDate("1.1.00")
         Dim Restzeit As Integer = CInt(Zähler.Text)
-        Dim Name As String = ""
+        Dim Vorlage As String = ""
 
         Select Case CInt(Me.VarianteWert.Text)
-            Case 0 : Name = "Benutzer wird" & vbNewLine & "#" & vbNewLine & "abgemeldet"
-            Case 1 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "heruntergefahren"
-            Case 2 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "neu gestartet"
-            Case 8 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "ausgeschalten"
-            Case 99 : Name = "System wird" & vbNewLine & "#" & vbNewLine & "in den Energiesparmodus versetzt"
+            Case WindowsShutdown.Variante.BenutzerAbmelden : Vorlage = "Benutzer wird" & vbNewLine & "#" & vbNewLine & "abgemeldet"
+            Case WindowsShutdown.Variante.Herunterfahren : Vorlage = "System wird" & vbNewLine & "#" & vbNewLine & "heruntergefahren"
+            Case WindowsShutdown.Variante.NeuStarten : Vorlage = "System wird" & vbNewLine & "#" & vbNewLine & "neu gestartet"
+            Case WindowsShutdown.Variante.RechnerAusschalten : Vorlage = "System wird" & vbNewLine & "#" & vbNewLine & "ausgeschalten"
+            Case WindowsShutdown.Variante.Energiesparen : Vorlage = "System wird" & vbNewLine & "#" & vbNewLine & "in den Energiesparmodus versetzt"
         End Select
 
         'Datum errechnen
         If Restzeit >= 60 * 60 Then
             ' Only the time of day is formatted, so counts of 86400 or more wrap.
-            Label1.Text = Replace(Name, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, RefreshTime), "H:mm:ss") & " Stunden")
+            Label1.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, Mitternacht), "H:mm:ss") & " Stunden")
         ElseIf Restzeit >= 60 Then
             ' Example: 125 seconds shows "in 2:05 Minuten".
-            Label1.Text = Replace(Name, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, RefreshTime), "m:ss") & " Minuten")
+            Label1.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, Mitternacht), "m:ss") & " Minuten")
         ElseIf Restzeit >= 2 Then
-            Label1.Text = Replace(Name, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, RefreshTime), "%s") & " Sekunden")
+            Label1.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, Restzeit, Mitternacht), "%s") & " Sekunden")
         Else
-            Label1.Text = Replace(Name, "#", "jetzt")
+            Label1.Text = Replace(Vorlage, "#", "jetzt")
         End If
 
         Label1.Text = Replace(Label1.Text, "_", vbNewLine)
