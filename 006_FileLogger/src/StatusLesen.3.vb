@@ -54,7 +54,7 @@ Partial Public Class StatusLesen
         Loop
 
         If ProfilZähler <> 1 Then
-            Msg("Um mehrere FTP-Profile gemeinem zu synchronisieren, müssen alle die selben Zugangsdaten haben. Host, Benutzer und Passwort (auch nicht gespeicherte) müssen übereinstimmen.", Stil.XXhnlich_Achtung, , , "Ausgewählte Gruppe enthält unterschiedliche FTP-Profile")
+            Msg("Um mehrere FTP-Profile gemeinem zu synchronisieren, müssen alle die selben Zugangsdaten haben. Host, Benutzer und Passwort (auch nicht gespeicherte) müssen übereinstimmen.", Stil.Ähnlich_Achtung, , , "Ausgewählte Gruppe enthält unterschiedliche FTP-Profile")
             Abbruch = True
         End If
 

@@ -36,23 +36,23 @@ Public Class Meldung
                 Case Is > 786432
                     SplitString = 100
             End Select
-            For Each signleZeile In Zeile
-                If signleZeile.Length > SplitString Then
-                    EinzelWort = signleZeile.Substring(0, SplitString)
-                    signleZeile = signleZeile.Substring(SplitString)
+            For Each EinzelZeile In Zeile
+                If EinzelZeile.Length > SplitString Then
+                    EinzelWort = EinzelZeile.Substring(0, SplitString)
+                    EinzelZeile = EinzelZeile.Substring(SplitString)
                     ' Without a space in the remainder the whole line is kept unbroken, however
                     ' long it is.
-                    If InStr(signleZeile, " ") = 0 Then
-                        EinzelWort += Trim(signleZeile)
-                        signleZeile = ""
+                    If InStr(EinzelZeile, " ") = 0 Then
+                        EinzelWort += Trim(EinzelZeile)
+                        EinzelZeile = ""
                     Else
                         ' This loop ends because InStr found a space in the remainder. The line is
                         ' broken at the first space after the limit, so a word is never cut.
-                        Do Until signleZeile.StartsWith(" ")
-                            EinzelWort += signleZeile.Substring(0, 1)
-                            signleZeile = signleZeile.Substring(1)
+                        Do Until EinzelZeile.StartsWith(" ")
+                            EinzelWort += EinzelZeile.Substring(0, 1)
+                            EinzelZeile = EinzelZeile.Substring(1)
                         Loop
-                        EinzelWort += vbNewLine & Trim(signleZeile)
+                        EinzelWort += vbNewLine & Trim(EinzelZeile)
                         MarkierungStatus = True
                     End If
                     Zeile(Z) = EinzelWort
@@ -60,8 +60,8 @@ Public Class Meldung
                 Z += 1
             Next
             Meldungstext = ""
-            For Each signleZeile In Zeile
-                Meldungstext += signleZeile & vbNewLine
+            For Each EinzelZeile In Zeile
+                Meldungstext += EinzelZeile & vbNewLine
             Next
             ' Runs of empty lines collapse to a single empty line, so three line breaks in a row
             ' become two.
@@ -122,7 +122,7 @@ Public Class Meldung
         Kritisch = Fehler
         Vollkreuz = Fehler
         Forbidden = Stopschild
-        XXhnlich_Achtung = Achtung
+        Ähnlich_Achtung = Achtung
         Ausrufezeichen = Achtung
         Exklamation = Achtung
         Stoplicht = Stopschild
@@ -169,7 +169,7 @@ Public Class Meldung
             Dim FormBreite As Integer = .PanelLinks.Width + 15
             Dim FormBreiteMinimal As Integer = 15
             Dim FormHöhe As Integer = .PictureBox.Top + .PictureBox.Height + .PanelUnten.Height + 35
-            Dim FormHöheMinnimal As Integer = 0
+            Dim FormHöheMinimal As Integer = 0
             Dim RückgabeDialogResult As Ergebnis
             If Button = Buttons.Standard Then
                 Select Case Stil
@@ -315,13 +315,13 @@ Public Class Meldung
             .MeldungsText.Text = .Message.Text
             .MeldungsText.BorderStyle = BorderStyle.None
 
-            FormHöheMinnimal += (.MeldungsText.Top + .MeldungsText.Height + .PanelUnten.Height + 25)
+            FormHöheMinimal += (.MeldungsText.Top + .MeldungsText.Height + .PanelUnten.Height + 25)
             ' The height is the larger of the icon-based height and the text-based height, plus
             ' 10.
-            If FormHöheMinnimal < FormHöhe Then
+            If FormHöheMinimal < FormHöhe Then
                 .Height = FormHöhe + 10
             Else
-                .Height = FormHöheMinnimal + 10
+                .Height = FormHöheMinimal + 10
             End If
 
             ' A short text is centred vertically beside the icon. For example, an icon 48 high and
@@ -347,10 +347,10 @@ Public Class Meldung
         Call Msg(FehlerMeldung, Meldung.Stil.Fehler, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "Fehler", "", False)
     End Sub
     Public Shared InputBoxReturn As String
-    Public Shared ImputBoxDialogResult As DialogResult
+    Public Shared InputBoxDialogResult As DialogResult
     ''' <summary>
     ''' Returns the shared InputBoxReturn, not the TextBox content. The dialog result is kept in the
-    ''' shared ImputBoxDialogResult.
+    ''' shared InputBoxDialogResult.
     ''' </summary>
     Public Shared Function MyInputBox(ByVal Prompt As String, Optional ByVal Titel As String = "", Optional ByVal StandardRückgabe As String = "", Optional ByVal IstPasswort As Boolean = False) As String
         Dim FI As New FormInputBox
@@ -359,7 +359,7 @@ Public Class Meldung
             .Prompt.Text = Prompt
             .Text = IIf(Titel <> "", Titel, IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath))
             .TextBox.Text = StandardRückgabe
-            ImputBoxDialogResult = .ShowDialog
+            InputBoxDialogResult = .ShowDialog
             .Dispose()
             Return InputBoxReturn
         End With
