@@ -675,13 +675,13 @@ Public Class Datenbank
         Try
             Status.Show(Status.StatusAktion.StatusImGange, 2, "Datenbank wird repariert", "Status")
 
-            Dim DbeOleDBEngine As New DAO.DBEngine
+            Dim DaoEngine As New DAO.DBEngine
 
             'Wenn das File temp vorhanden ist, dieses löschen.
             If System.IO.File.Exists(Datenbank & ".tmp") Then Kill(Datenbank & ".tmp")
 
             'Repair
-            DbeOleDBEngine.CompactDatabase(Datenbank, Datenbank & ".tmp")
+            DaoEngine.CompactDatabase(Datenbank, Datenbank & ".tmp")
 
             'Copy Daten
             FileCopy(Datenbank & ".tmp", Datenbank)

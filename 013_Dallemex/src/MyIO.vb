@@ -1306,7 +1306,7 @@ Kopieren:
 
     Public Enum OrdnerInfo
         DriveType
-        VolumeLable
+        VolumeLabel
         SerialNumber
         SerialNumberMD5
         SemikolonListe
@@ -1322,7 +1322,7 @@ Kopieren:
             Dim MyDrive As System.IO.DriveInfo = Nothing
             Dim SerialDriveSkript As Scripting.FileSystemObject = New Scripting.FileSystemObject
             Dim DriveType As String = "Lokal"
-            Dim VolumeLable As String = "Lokal"
+            Dim VolumeLabel As String = "Lokal"
             Dim SerialNumber As String = "Lokal"
             Dim SerialNumberMD5 As String = ""
 
@@ -1338,11 +1338,11 @@ Kopieren:
                 DriveType = System.IO.DriveType.Unknown.ToString
             End Try
 
-            'VolumeLable ermitteln.
+            'VolumeLabel ermitteln.
             Try
-                VolumeLable = MyDrive.VolumeLabel.ToString
+                VolumeLabel = MyDrive.VolumeLabel.ToString
             Catch ex As Exception
-                VolumeLable = System.IO.DriveType.Unknown.ToString
+                VolumeLabel = System.IO.DriveType.Unknown.ToString
             End Try
 
             'Drive-Seriennummer ermitteln.
@@ -1364,10 +1364,10 @@ Kopieren:
                     Return SerialNumber
                 Case Dallemex.MyIO.OrdnerInfo.SerialNumberMD5
                     Return SerialNumberMD5
-                Case Dallemex.MyIO.OrdnerInfo.VolumeLable
-                    Return VolumeLable
+                Case Dallemex.MyIO.OrdnerInfo.VolumeLabel
+                    Return VolumeLabel
                 Case Else
-                    Return DriveType & ";" & VolumeLable & ";" & SerialNumberMD5
+                    Return DriveType & ";" & VolumeLabel & ";" & SerialNumberMD5
             End Select
         Catch ex As Exception
             Return "Nothing"
