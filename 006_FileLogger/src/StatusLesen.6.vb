@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports DalleMex.Standard
 Imports DalleMex.Meldung
-Imports DAO = Database.Datenbank
 Imports System.IO.Path
 Imports System.IO.File
 Imports System.IO.Directory
@@ -22,53 +21,53 @@ Partial Public Class StatusLesen
         PrintLine(2, """profil_id"";""quelldatei_ordner"";""quelldatei_name"";""zieldatei_ordner"";""zieldatei_name"";""zieldatei_datum"";""zieldatei_länge""")
         ' FileClose without arguments closes both handles.
         FileClose()
-        DAO.DBO("")
-        DAO.Sql("Select * FROM PofilePool;")
-        DAO.DSO("", True)
-        While (DAO.Ds.Read())
+        Datenbank.DBO("")
+        Datenbank.Sql("Select * FROM PofilePool;")
+        Datenbank.DSO("", True)
+        While (Datenbank.Ds.Read())
             ' The first profile that fails stops the loop, and the remaining profiles are not
             ' read.
-            If LeseDateien(DAO.Ds("profil_id"), False) = False Then
+            If LeseDateien(Datenbank.Ds("profil_id"), False) = False Then
                 Deklarationen.Abbruch = True
                 Exit While
             End If
         End While
         If Deklarationen.Abbruch Then
-            DAO.DBC()
+            Datenbank.DBC()
             Return False
         End If
-        DAO.DBO("")
+        Datenbank.DBO("")
         Me.Text = "Datenabgleich"
         Schreibe(Deklarationen.MeinLogfile, "vergleiche gefundene Dateien", True, True, False, False)
         Schreibe(Deklarationen.MeinLogfile, "", False, True, False, False)
         Schreibe(Deklarationen.MeinLogfile, "Zuordnung Quell-/Zieldateien", False, False, True, False)
         Me.LabelOrdner.Text = "Schritt 1/6: Überprüfe Quelldateien"
         Doevent(0)
-        DAO.Sql("DELETE * FROM Quelldateien;")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("DELETE * FROM Quelldateien;")
+        Datenbank.DBE("", True, True)
         status(False)
         ' The text driver reads schema.ini to type the CSV columns, so the matching schema has to
         ' be written before each import.
         WriteRessource(My.Resources.SchemaQuelldateien, "schema.ini")
-        DAO.Sql("INSERT INTO Quelldateien  SELECT * FROM [Text;DATABASE=" & AppData & "Temp].[QuellDateien.csv]")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("INSERT INTO Quelldateien  SELECT * FROM [Text;DATABASE=" & AppData & "Temp].[QuellDateien.csv]")
+        Datenbank.DBE("", True, True)
         status(False)
         Me.LabelOrdner.Text = "Schritt 2/6: Überprüfe Zieldateien"
         Doevent(0)
         status(False)
-        DAO.Sql("DELETE * FROM ZielDateien;")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("DELETE * FROM ZielDateien;")
+        Datenbank.DBE("", True, True)
         status(False)
         WriteRessource(My.Resources.SchemaZieldateien, "schema.ini")
-        DAO.Sql("INSERT INTO Zieldateien  SELECT * FROM [Text;DATABASE=" & AppData & "Temp].[ZielDateien.csv]")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("INSERT INTO Zieldateien  SELECT * FROM [Text;DATABASE=" & AppData & "Temp].[ZielDateien.csv]")
+        Datenbank.DBE("", True, True)
         status(False)
         Me.LabelOrdner.Text = "Schritt 3/6: Überprüfe Synchronstatus"
         Doevent(0)
         ' Only targets matched here get aktualisiert = -1. Step 6 inserts the targets still at 0
         ' as deleted files. Sources without a match keep a null zieldatei_datum, which the
         ' new-file step relies on.
-        DAO.Sql("UPDATE Quelldateien " & _
+        Datenbank.Sql("UPDATE Quelldateien " & _
             "INNER JOIN ZielDateien ON (Quelldateien.profil_id = ZielDateien.profil_id) " & _
             "AND (Quelldateien.zieldatei_name = ZielDateien.zieldatei_name) AND " & _
             "(Quelldateien.zieldatei_ordner = ZielDateien.zieldatei_ordner) SET " & _
@@ -76,7 +75,7 @@ Partial Public Class StatusLesen
                 "Quelldateien.quelle_differenz = Abs(DateDiff('s',[zieldateien].[zieldatei_datum],[quelldatei_datum])), ZielDateien.aktualisiert = -1, Quelldateien.aktualisiert = 0, " & _
                 "Quelldateien.zieldatei_länge = [ZielDateien].[zieldatei_länge];")
 
-        DAO.DBE("", True, True)
+        Datenbank.DBE("", True, True)
         status(False)
         Me.LabelOrdner.Text = "Schritt 4/6: Überprüfe Zeitdifferenzen"
         Doevent(0)
@@ -84,10 +83,10 @@ Partial Public Class StatusLesen
         ' gap drops to 3600 and then to 0, and 3605 drops to 5.
         If DifferenzStunden Then
             Schreibe(Deklarationen.MeinLogfile, "prüfe Sommerzeit-Differenz", False, False, True, False)
-            DAO.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden * 2 & " WHERE (((Quelldateien.quelle_differenz)=" & DifferenzStunden * 2 & "));")
-            DAO.DBE("", True, True)
-            DAO.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden & " WHERE (((Quelldateien.quelle_differenz)>=" & DifferenzStunden & "));")
-            DAO.DBE("", True, True)
+            Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden * 2 & " WHERE (((Quelldateien.quelle_differenz)=" & DifferenzStunden * 2 & "));")
+            Datenbank.DBE("", True, True)
+            Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden & " WHERE (((Quelldateien.quelle_differenz)>=" & DifferenzStunden & "));")
+            Datenbank.DBE("", True, True)
         End If
         status(False)
         If DifferenzSekunden > 0 Then
@@ -95,57 +94,57 @@ Partial Public Class StatusLesen
             If DifferenzStunden Then
                 ' This catches gaps just under one hour. With 3600 and 2, a 3599-second gap drops
                 ' by 3598 to 1, and the next statement zeroes it.
-                DAO.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden - DifferenzSekunden & " WHERE Quelldateien.quelle_differenz>=" & DifferenzStunden - DifferenzSekunden & " AND Quelldateien.aktualisiert=0;")
-                DAO.DBE("", True, True)
+                Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = [quelle_differenz]-" & DifferenzStunden - DifferenzSekunden & " WHERE Quelldateien.quelle_differenz>=" & DifferenzStunden - DifferenzSekunden & " AND Quelldateien.aktualisiert=0;")
+                Datenbank.DBE("", True, True)
             End If
-            DAO.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = 0 WHERE (((Quelldateien.quelle_differenz)<=" & DifferenzSekunden & ") AND ((Quelldateien.aktualisiert)=0));")
-            DAO.DBE("", True, True)
+            Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = 0 WHERE (((Quelldateien.quelle_differenz)<=" & DifferenzSekunden & ") AND ((Quelldateien.aktualisiert)=0));")
+            Datenbank.DBE("", True, True)
         End If
         status(False)
         ' This must run after the tolerance zeroing. A length mismatch set to 1 earlier would be
         ' cleared again whenever DifferenzSekunden is at least 1.
-        DAO.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = 1 WHERE (((Abs([quelldatei_länge]-[zieldatei_länge]))>0));")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.quelle_differenz = 1 WHERE (((Abs([quelldatei_länge]-[zieldatei_länge]))>0));")
+        Datenbank.DBE("", True, True)
         status(False)
         Schreibe(Deklarationen.MeinLogfile, "ermittle Synchronstatus", True, True, False, False)
         Me.LabelOrdner.Text = "Schritt 5/6: markiere geänderte Dateien"
         Doevent(0)
         Schreibe(Deklarationen.MeinLogfile, "prüfe geänderte Dateien", False, False, True, False)
-        DAO.Sql("UPDATE Quelldateien SET Quelldateien.synchronstatus_original = " & 3 & ", Quelldateien.synchronstatus_aktuell = " & 3)
-        DAO.Sql("WHERE (((Quelldateien.quelle_differenz)>0));")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.synchronstatus_original = " & 3 & ", Quelldateien.synchronstatus_aktuell = " & 3)
+        Datenbank.Sql("WHERE (((Quelldateien.quelle_differenz)>0));")
+        Datenbank.DBE("", True, True)
         status(False)
         ' Bedingung eines neuen Dateneintrags
-        DAO.Sql("UPDATE Quelldateien SET Quelldateien.synchronstatus_original = " & 1 & ", Quelldateien.synchronstatus_aktuell = " & 1)
-        DAO.Sql("WHERE quelle_differenz>0 and zieldatei_datum is null;")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("UPDATE Quelldateien SET Quelldateien.synchronstatus_original = " & 1 & ", Quelldateien.synchronstatus_aktuell = " & 1)
+        Datenbank.Sql("WHERE quelle_differenz>0 and zieldatei_datum is null;")
+        Datenbank.DBE("", True, True)
         status(False)
         Me.LabelOrdner.Text = "Schritt 6/6: markiere gelöschte Dateien"
         Schreibe(Deklarationen.MeinLogfile, "prüfe gelöschte Dateien", False, False, True, False)
         Doevent(0)
         ' Deleted targets are added with ziel_gelöscht -1 and status 7.
-        DAO.Sql("INSERT INTO Quelldateien ( profil_id, quelldatei_ordner, quelldatei_name, zieldatei_ordner, " & _
+        Datenbank.Sql("INSERT INTO Quelldateien ( profil_id, quelldatei_ordner, quelldatei_name, zieldatei_ordner, " & _
             "zieldatei_name, zieldatei_datum, zieldatei_länge, ziel_gelöscht, synchronstatus_original, " & _
             "synchronstatus_aktuell )")
-        DAO.Sql("SELECT Zieldateien.profil_id, Zieldateien.quelldatei_ordner, Zieldateien.quelldatei_name, " & _
+        Datenbank.Sql("SELECT Zieldateien.profil_id, Zieldateien.quelldatei_ordner, Zieldateien.quelldatei_name, " & _
                "Zieldateien.zieldatei_ordner, Zieldateien.zieldatei_name, Zieldateien.zieldatei_datum, " & _
                "Zieldateien.zieldatei_länge, -1 AS Ausdr1, " & 7 & " AS Ausdr2, " & 7 & " AS Ausdr3")
-        DAO.Sql("FROM Zieldateien")
-        DAO.Sql("WHERE (((Zieldateien.aktualisiert)=0));")
-        DAO.DBE("", True, True)
+        Datenbank.Sql("FROM Zieldateien")
+        Datenbank.Sql("WHERE (((Zieldateien.aktualisiert)=0));")
+        Datenbank.DBE("", True, True)
         status(False)
         If cmdShutdown <= 0 Then
-            DAO.Sql("select count(*) as anzahl from quelldateien")
-            DAO.Sql("where synchronstatus_original>0")
-            DAO.DSO("", True)
-            DAO.Ds.Read()
+            Datenbank.Sql("select count(*) as anzahl from quelldateien")
+            Datenbank.Sql("where synchronstatus_original>0")
+            Datenbank.DSO("", True)
+            Datenbank.Ds.Read()
             ' Zero means no file is new, changed or deleted.
-            If DAO.Ds("anzahl") = 0 Then
+            If Datenbank.Ds("anzahl") = 0 Then
                 Msg("Alle Dateien sind auf aktuellem Stand.", 0, 0, 0, "", "", False, "", False)
             End If
         End If
         status(False)
-        DAO.DBC()
+        Datenbank.DBC()
         Return True
     End Function
 
