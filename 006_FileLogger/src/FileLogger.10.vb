@@ -19,7 +19,7 @@ Partial Public Class FileLogger
     ''' each step.
     ''' </summary>
     Public Sub PrüfeIniPath()
-        Dallemex.Version.Dateiversion(Application.ExecutablePath, 0)
+        Dallemex.Version.Dateiversion(Application.ExecutablePath, Dallemex.Version.Versionstyp.Dateiversion)
         Dim Ordner() As String
         Dim Wurzelordner As String = LCase(GetSetting(ProjektName, "Default", "Projektverzeichnis", ""))
         Dim Meldung As String
@@ -36,7 +36,7 @@ Partial Public Class FileLogger
                         & "Sollen diese Daten in das aktuelle Projektverzeichnis übernommen werden?"
                     Ordner = Directory.GetFiles(Wurzelordner, "*.ini", SearchOption.AllDirectories)
                     If Ordner.Length > 0 Then
-                        If Msg(Replace(Meldung, "~", "INI-Dateien"), 5, 4, 0, "alte INI-Dateien gefunden", "", False, "", False) = 6 Then
+                        If Msg(Replace(Meldung, "~", "INI-Dateien"), Stil.Achtung, Buttons.JaNein, ButtonDefault.Button1, "alte INI-Dateien gefunden", "", False, "", False) = Ergebnis.Ja Then
                             For Each iniFile In Ordner
                                 ' The target keeps the path relative to the old folder, below the
                                 ' program folder, so files from different subfolders stay apart.
@@ -57,7 +57,7 @@ Partial Public Class FileLogger
 
                     Ordner = Directory.GetFiles(Wurzelordner, "*.mdb", SearchOption.AllDirectories)
                     If Ordner.Length > 0 Then
-                        If Msg(Replace(Meldung, "~", "Projekt-Datenbanken"), 5, 4, 0, "alte Projekt-Datenbanken gefunden", "", False, "", False) = 6 Then
+                        If Msg(Replace(Meldung, "~", "Projekt-Datenbanken"), Stil.Achtung, Buttons.JaNein, ButtonDefault.Button1, "alte Projekt-Datenbanken gefunden", "", False, "", False) = Ergebnis.Ja Then
                             For Each mdbFile In Ordner
                                 If Not Directory.Exists(AppData & "Profile") Then Directory.CreateDirectory(AppData & "Profile")
                                 ' Any path containing "ressource.mdb" is deleted without being
@@ -83,7 +83,7 @@ Partial Public Class FileLogger
 
                     Ordner = Directory.GetFiles(Wurzelordner, "*.filelogger", SearchOption.AllDirectories)
                     If Ordner.Length > 0 Then
-                        If Msg(Replace(Meldung, "~", "Profil-Verknüpfungen"), 5, 4, 0, "alte Profil-Verknüpfungen gefunden", "", False, "", False) = 6 Then
+                        If Msg(Replace(Meldung, "~", "Profil-Verknüpfungen"), Stil.Achtung, Buttons.JaNein, ButtonDefault.Button1, "alte Profil-Verknüpfungen gefunden", "", False, "", False) = Ergebnis.Ja Then
                             For Each VKnpfg In Ordner
                                 If Not Directory.Exists(AppData & "Verknüpfungen") Then Directory.CreateDirectory(AppData & "Verknüpfungen")
                                 FileCopy(VKnpfg, AppData & "Verknüpfungen\" & Path.GetFileName(VKnpfg))
@@ -101,7 +101,7 @@ Partial Public Class FileLogger
                     ' leaves the old folder untouched and not shown.
                     If Kopieren Then
                         If Msg("Die ausgewählten Einstellungen wurden übernommen.##" _
-                            & "Soll der alte Projektordner jetzt gelöscht werden?", 1, 0, 0, "", "", False, "", False) = 6 Then
+                            & "Soll der alte Projektordner jetzt gelöscht werden?", Stil.Frage, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False) = Ergebnis.Ja Then
 
                             Ordner = Directory.GetFiles(Wurzelordner, "*.*", SearchOption.AllDirectories)
                             For Each File As String In Ordner
@@ -131,11 +131,11 @@ Partial Public Class FileLogger
                             ' keeps the root, and it is opened for the user.
                             If Directory.Exists(Wurzelordner) Then
                                 Msg("Der alte Projektordner konnte nicht gelöscht werden und wird jetzt angezeigt.##" _
-                                    & "Überprüfen Sie das Problem.", 3, 0, 0, "", "", False, "", False)
+                                    & "Überprüfen Sie das Problem.", Stil.Fehler, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
                                 Autostart(Wurzelordner)
                             End If
                         Else
-                            Msg("Der alte Projektordner wird jetzt angezeigt.", 0, 0, 0, "", "", False, "", False)
+                            Msg("Der alte Projektordner wird jetzt angezeigt.", Stil.Info, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
                             Autostart(Wurzelordner)
                         End If
 
@@ -176,7 +176,7 @@ Partial Public Class FileLogger
     ''' re-read only after they have been cleared.
     ''' </summary>
     Sub EingeleseneDateienAlsAktuellenStandÜbernehmen()
-        If Msg("Sollen die eingelesenen Dateien als aktueller Stand übernommen werden?", 1, 0, 0, "", "", False, "", False) = 6 Then
+        If Msg("Sollen die eingelesenen Dateien als aktueller Stand übernommen werden?", Stil.Frage, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False) = Ergebnis.Ja Then
             Database.Datenbank.DBO("")
             Database.Datenbank.Sql("update quelldateien set synchronisiert =-1")
             Database.Datenbank.DBE("", True, True)
@@ -374,7 +374,7 @@ Partial Public Class FileLogger
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Ordner = .SelectedPath
                 IniSchreibe(Me.Text, "LeereOrdnerLöschen", .SelectedPath, ProgrammIni)
-                If Msg("Ordner """ & Ordner & """ prüfen und alle leeren Verzeichnisse löschen?", 1, 0, 0, "", "", True, "inklusive den ausgewählten Ordner", True) = 6 Then
+                If Msg("Ordner """ & Ordner & """ prüfen und alle leeren Verzeichnisse löschen?", Stil.Frage, Buttons.Standard, ButtonDefault.Button1, "", "", True, "inklusive den ausgewählten Ordner", True) = Ergebnis.Ja Then
                     DirAl = New ArrayList
                     Status.Show(Status.StatusAktion.Starten, 0, "Prüfe " & Ordner, "Status", False, "", "", True, 0, Nothing, False, 0, True)
                     ' The root itself becomes a deletion candidate only when the extra option
@@ -389,10 +389,10 @@ Partial Public Class FileLogger
                         FileLoggerRuntime.Logfile.Schreibe(MeinLogfile, "Suche leere Ordner in " & Ordner, True, True, False, False)
                         If LeereOrdnerLöschen(DirAl, True) Then
                             ' The success message is suppressed when the run was cancelled.
-                            If Not Abbruch Then Msg("Alle leeren Ordner wurden gelöscht.", 6, 0, 0, "", "", False, "", False)
+                            If Not Abbruch Then Msg("Alle leeren Ordner wurden gelöscht.", Stil.OK, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
                         Else
                             Msg("Es konnten nicht alle leeren Ordner gelöscht werden.##" _
-                                & "Die Protokolldatei wird jetzt eingeblendet.", 5, 0, 0, "", "", False, "", False)
+                                & "Die Protokolldatei wird jetzt eingeblendet.", Stil.Achtung, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
                             Autostart(MeinLogfile)
                         End If
                     End If
@@ -406,7 +406,7 @@ Partial Public Class FileLogger
     End Sub
 
     Private Sub MenüPapierkörbeLeeren_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenüPapierkörbeLeeren.Click
-        If Msg("Möchten Sie den Inhalt des Papierkorbs unwiderruflich leeren?", 1, 0, 0, "", "", False, "", False) = 6 Then
+        If Msg("Möchten Sie den Inhalt des Papierkorbs unwiderruflich leeren?", Stil.Frage, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False) = Ergebnis.Ja Then
             FileLoggerRuntime.Lösche.Papierkorb(True)
         End If
     End Sub
@@ -420,7 +420,7 @@ Partial Public Class FileLogger
         ' Reopening the current database, compared case-insensitively, does nothing.
         If LCase(Datenbank) = LCase(Database.Datenbank.DataSource) Then Exit Sub
         If Not File.Exists(Datenbank) Then
-            Msg("Die ausgewählte Datenbank existiert nicht mehr.", Meldung.Stil.Fehler, 0, 0, "", "", False, "", False)
+            Msg("Die ausgewählte Datenbank existiert nicht mehr.", Meldung.Stil.Fehler, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "", "", False, "", False)
             LetzteDatenbankMerken()
             Exit Sub
         End If
@@ -433,7 +433,7 @@ Partial Public Class FileLogger
             SynchrondateienEinlesen(1)
         Else
             Msg("Bei der ausgewählten Datei """ & Path.GetFileName(Datenbank) & """ " _
-                & "handelt es sich nicht um eine FileLogger-Projektdatenbank.", 2, 0, 0, "", "", False, "", False)
+                & "handelt es sich nicht um eine FileLogger-Projektdatenbank.", Stil.Warnung, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
         End If
     End Sub
 
@@ -489,7 +489,7 @@ Partial Public Class FileLogger
                         ' A line with only three fields gets the text "False", which CBool in the
                         ' click handler turns back into False. A line with fewer than three fields
                         ' throws at Spalte(1) or Spalte(2).
-                        Item.Tag &= CBool(False) & "|"
+                        Item.Tag &= False & "|"
                     End Try
                     Item.Tag &= TreeViewProfile.SelectedNode.Tag
                     MenüGenerationWiederherstellen.DropDownItems.Add(Item)
@@ -509,7 +509,7 @@ Partial Public Class FileLogger
         Dim Item() As String = Split(e.ClickedItem.Tag, "|")
         Dim Datenbank As String = ""
         If Msg("Soll die Synchronisation '" & Item(2) & "' auf Laufwerk " _
-               & Item(1) & ": vom  " & Item(0) & " wiederhergestellt werden?", 1, 0, 0, "", "", False, "", False) <> 6 Then Exit Sub
+               & Item(1) & ": vom  " & Item(0) & " wiederhergestellt werden?", Stil.Frage, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False) <> Ergebnis.Ja Then Exit Sub
         Database.Datenbank.DBO("")
         Database.Datenbank.Sql("SELECT *")
         Database.Datenbank.Sql("FROM Profile")
