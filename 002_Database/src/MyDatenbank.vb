@@ -56,7 +56,7 @@ Public Class MyDatenbank
         Case Else
       End Select
     Catch ex As Exception
-      Msg(ex.Message, 3, 0, 0, "", "", False, "", False)
+      Msg(ex.Message, Stil.Fehler, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
     End Try
     Return strDateiversion
   End Function

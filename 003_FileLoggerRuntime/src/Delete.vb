@@ -188,15 +188,13 @@ Public Class Lösche
             Wurzelpfad = Nothing
             Optionen = 0
             
-            ' 1 is UserInterface_NOCONFIRMATION alone.
-            clsSafeNativeMethods.SHEmptyRecycleBin(Optionen, Wurzelpfad, 1) 'no confirmation dialog shown, progress dialog displayed, sound played
+            clsSafeNativeMethods.SHEmptyRecycleBin(Optionen, Wurzelpfad, clsSafeNativeMethods.UserInterface_NOCONFIRMATION) 'no confirmation dialog shown, progress dialog displayed, sound played
             ' Refreshes the recycle bin icon so it shows the emptied state.
             clsSafeNativeMethods.SHUpdateRecycleBinIcon()
         Else
             Wurzelpfad = Nothing
             Optionen = 0
-            ' 7 = NOCONFIRMATION 1 + NOPROGRESS 2 + NOSOUND 4.
-            clsSafeNativeMethods.SHEmptyRecycleBin(Optionen, Wurzelpfad, 7) 'no confirmation dialog shown, no sound played, no progress dialog displayed
+            clsSafeNativeMethods.SHEmptyRecycleBin(Optionen, Wurzelpfad, clsSafeNativeMethods.UserInterface_NOCONFIRMATION Or clsSafeNativeMethods.UserInterface_NOPROGRESS Or clsSafeNativeMethods.UserInterface_NOSOUND) 'no confirmation dialog shown, no sound played, no progress dialog displayed
             clsSafeNativeMethods.SHUpdateRecycleBinIcon()
         End If
 

@@ -183,7 +183,7 @@ Partial Public Class FileLogger
         ' AnsichtMenüProfile.
         If IsNothing(tv.SelectedNode) Then Exit Sub
         If tv.SelectedNode.Tag = 1 Then Exit Sub
-        If Dallemex.Meldung.Msg("Soll das Profil """ & tv.SelectedNode.Text & """ unwiderruflich gelöscht werden?", Dallemex.Meldung.Stil.Frage, Dallemex.Meldung.Buttons.Standard, Dallemex.Meldung.ButtonDefault.Btn1, "", "", False, "", False) = DialogResult.Yes Then
+        If Dallemex.Meldung.Msg("Soll das Profil """ & tv.SelectedNode.Text & """ unwiderruflich gelöscht werden?", Dallemex.Meldung.Stil.Frage, Dallemex.Meldung.Buttons.Standard, Dallemex.Meldung.ButtonDefault.Btn1, "", "", False, "", False) = Dallemex.Meldung.Ergebnis.Ja Then
             ' Database entries are removed before the tree node, and only after the user answers
             ' Yes.
             AlleEinträgeLöschen(tv.SelectedNode.Tag, False)

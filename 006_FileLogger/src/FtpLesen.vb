@@ -134,16 +134,16 @@ Public Class FtpLesen
                     ' Option Strict Off converts the profile strings for these numeric cases.
                     ' ServerPort is only set in mode 1.
                     Select Case FTPConnectModus
-                        Case 2
+                        Case Deklarationen.FtpProperties.ConnectmodusPassiv
                             .ConnectMode = EnterpriseDT.Net.Ftp.FTPConnectMode.PASV
-                        Case 1
+                        Case Deklarationen.FtpProperties.ConnectmodusActiv
                             .ConnectMode = EnterpriseDT.Net.Ftp.FTPConnectMode.ACTIVE
                             .ServerPort = FtpPort
                     End Select
                     Select Case FtpTransfertyp
-                        Case 1
+                        Case Deklarationen.FtpProperties.TransfertypAscii
                             .TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.ASCII
-                        Case 2
+                        Case Deklarationen.FtpProperties.TransfertypBinary
                             .TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.BINARY
                     End Select
 

@@ -746,7 +746,7 @@ Module Standard
             HatDateien = False
 
             ' Status.Show returns -1 when the user cancels. The loop then stops and sets Abbruch.
-            If Status.Show(Status.StatusAktion.Erhöhen, 100, "Prüfe Ordner " & MyList.Items(MyIndex)) = -1 Then
+            If Status.Show(Status.StatusAktion.Erhöhen, 100, "Prüfe Ordner " & MyList.Items(MyIndex)) = Status.StatusAktion.Abbruch Then
                 Abbruch = True
                 Exit For
             End If
@@ -1302,7 +1302,7 @@ Module Standard
 
                 Meldung.Msg("Bei der letzten Synchronisation sind Fehler aufgetreten.", Meldung.Stil.Information)
                 MyRuntimes.Autostart(AppData & "Logfiles\" & "fehler.log")
-                If Meldung.Msg("Fehler-Logdatei löschen?", Meldung.Stil.JaNein) = vbYes Then
+                If Meldung.Msg("Fehler-Logdatei löschen?", Meldung.Stil.JaNein) = Meldung.Ergebnis.Ja Then
                     Try
                         Kill(AppData & "Logfiles\" & "fehler.log")
                     Catch ex As Exception
@@ -1325,7 +1325,7 @@ Module Standard
 
             If File.Exists(Ini.IniLese("Standard", "LetztesLogfile", "", ProgrammIni)) Then
 
-                If Meldung.Msg("Soll die Log-Datei der letzten automatischen Synchronisation angezeigt werden?", Meldung.Stil.JaNein) = vbYes Then
+                If Meldung.Msg("Soll die Log-Datei der letzten automatischen Synchronisation angezeigt werden?", Meldung.Stil.JaNein) = Meldung.Ergebnis.Ja Then
                     MyRuntimes.Autostart(Ini.IniLese("Standard", "LetztesLogfile", "", ProgrammIni))
                 End If
 
@@ -1564,7 +1564,7 @@ Module Standard
                 Next
 
             Catch ex As Exception
-                Meldung.Msg(ex.Message, Meldung.Stil.Fehler, 0, Meldung.ButtonDefault.Button1, "Fehler bei Übergabe der Befehlszeilenparameter.")
+                Meldung.Msg(ex.Message, Meldung.Stil.Fehler, Meldung.Buttons.Standard, Meldung.ButtonDefault.Button1, "Fehler bei Übergabe der Befehlszeilenparameter.")
                 myFehler = True
             End Try
 

@@ -20,7 +20,7 @@ Partial Public Class myVerknüpfung
             If MAPI.EmailSenden("FileLogger-Testmail", "Das ist eine Testmail vom Programm Filelogger", EmailTo1.Text, EmailTo1.Text, SmtpServer.Text, User.Text, Passwort.Text) Then
                 Meldung.Msg("Es wurde gerade erfolgreich eine Test-E-Mail an " & EmailTo1.Text & " verschickt.##Überprüfen Sie den Posteingang.")
             Else
-                Meldung.Msg(MAPI.Versandmeldung, 3)
+                Meldung.Msg(MAPI.Versandmeldung, Meldung.Stil.Fehler)
             End If
         Else
             MapiMail("FileLogger-Testmail", "Das ist eine Test-E-Mail vom Programm FileLogger", EmailTo1.Text)
