@@ -208,7 +208,6 @@ Partial Public Class myVerknüpfung
         Anzeige()
     End Sub
     Function HoleParameterAusDatei() As String
-        Dim Ergebnis As String
         Dim Filename As String
 
         ' Repeats until a .filelogger file is chosen. Cancelling the dialog ends the application.
@@ -245,8 +244,7 @@ Partial Public Class myVerknüpfung
         Panel5.Visible = False
         Me.Height -= Panel5.Height
 
-        Ergebnis = " " & Dallemex.MyIO.FileInput(VerknüpfungDateiname.Text)
-        Return Ergebnis
+        Return " " & Dallemex.MyIO.FileInput(VerknüpfungDateiname.Text)
     End Function
 
     ''' <summary>

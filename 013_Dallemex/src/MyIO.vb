@@ -513,7 +513,6 @@ Kopieren:
             Directory.CreateDirectory(Path.GetDirectoryName(Datei))
         End If
 
-        Dim DummyPtr As Integer
         Dim ZeilenWechsel As String = ""
         If MitZeilenWechsel Then
             ZeilenWechsel = IIf(ZeilenWechsel.EndsWith(vbNewLine), "", vbNewLine)
@@ -521,8 +520,7 @@ Kopieren:
 
         My.Computer.FileSystem.WriteAllText(Datei, Zeichenfolge & ZeilenWechsel, True, System.Text.Encoding.Default)
 
-        ' Always returns 0.
-        Return DummyPtr
+        Return 0
     End Function
 
     Public Shared Function FileInput(ByVal Datei As String) As String

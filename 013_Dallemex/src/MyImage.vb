@@ -24,8 +24,7 @@ Public Class MyImage
             Try
                 ' The image reads from this stream for its whole lifetime, so it stays open.
                 Dim fs As New MemoryStream(File.ReadAllBytes(Dateiname))
-                Dim Bild As Image = Image.FromStream(fs, True)
-                Return Bild
+                Return Image.FromStream(fs, True)
             Catch ex As Exception
                 Meldung.Fehlermeldung(ex.Message)
                 Return My.Resources.KeinFoto

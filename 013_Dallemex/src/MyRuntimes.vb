@@ -205,7 +205,7 @@ Public Class MyRuntimes
             If Not FoundText Is Nothing Then
                 ' The index is that of the first item whose text equals the found text exactly.
                 Dim FoundIndex As Integer = ListBox.Items.Cast(Of Object)().ToList().FindIndex(Function(Element) Element.ToString() = FoundText)
-                Return CInt(FoundIndex)
+                Return FoundIndex
             Else
                 Return -1
             End If
