@@ -22,9 +22,9 @@ Partial Public Class StatusLesen
         Dim ZielOrdnerKontrolle As String
 
         Dim Schreibweise As Integer
-        Dim BS As Boolean
-        Dim OrdnerMy As ArrayList
-        Dim VolleSize As Single = 0
+        Dim OrdnerAbsolut As Boolean
+        Dim AlleOrdner As ArrayList
+        Dim Gesamtgröße As Single = 0
 
         DBO()
         status(True)
@@ -59,21 +59,21 @@ Partial Public Class StatusLesen
             ProfilID = CType(Ds("profil_id"), Long)
             If Abbruch = True Then Exit While
             'Quellordner finden
-            BS = CType(Ds("ordnerabsolut"), Boolean)
+            OrdnerAbsolut = CType(Ds("ordnerabsolut"), Boolean)
             Schreibweise = CType(Ds("Schreibweise"), Integer)
             Quellordner = Backslash(Ds("quellordner"))
             Zielordner = Backslash(Ds("zielordner"))
-            OrdnerMy = New ArrayList
-            OrdnerMy.Add(Ds("quellordner"))
+            AlleOrdner = New ArrayList
+            AlleOrdner.Add(Ds("quellordner"))
             LabelOrdner.Text = "Lese " & Ds("quellordner")
             Logfile.Schreibe(MeinLogfile, "Lese " & Ds("quellordner"), True, True)
             LabelStatusQuelle.Text = ""
             status(False)
             If Not ignoriere(Backslash(Ds("quellordner")), False) Then
-                Standard.GetAllDirectory(Ds("quellordner"), OrdnerMy)
+                Standard.GetAllDirectory(Ds("quellordner"), AlleOrdner)
 
                 'alle unterordner mitnehmen!
-                For Each Ordner As String In OrdnerMy
+                For Each Ordner As String In AlleOrdner
                     If Abbruch = True Then Exit For
                     If Not ignoriere(Backslash(Ordner), False) Then
                         LabelOrdner.Text = "Lese " & Ordner
@@ -102,9 +102,9 @@ Partial Public Class StatusLesen
 
                                         Quelldatei = datei
                                         ' Counts every checked source file, copied or not.
-                                        VolleSize = VolleSize + FileLen(Quelldatei)
+                                        Gesamtgröße = Gesamtgröße + FileLen(Quelldatei)
                                         Zieldatei = Zielordner
-                                        If Not BS Then
+                                        If Not OrdnerAbsolut Then
                                             ' Without ordnerabsolut the path is taken relative to
                                             ' the source folder. With it, the first three
                                             ' characters (the drive, e.g. "D:\") are dropped and
@@ -113,7 +113,7 @@ Partial Public Class StatusLesen
                                             ' D:\Daten\a\b.txt becomes E:\Backup\a\b.txt or
                                             ' E:\Backup\Daten\a\b.txt.
                                             Zieldatei = Zieldatei & Quelldatei.Substring(Quellordner.Length)
-                                        ElseIf BS = True Then 'kein Backslash, wie es sein sollte:
+                                        ElseIf OrdnerAbsolut = True Then 'kein Backslash, wie es sein sollte:
                                             Zieldatei = Zieldatei & Quelldatei.Substring(3)
                                         End If
                                         Select Case Schreibweise
@@ -265,7 +265,7 @@ Partial Public Class StatusLesen
         If Abbruch = False And cmdGenerationenFullHD Then
             ' Total source size in MB, e.g. 5,242,880 bytes gives 5. It is written to an ini named
             ' after cmdGenerationlogName on the drive letter of cmdDriveNeu.
-            Ini.IniSchreibe(My.Forms.FileLogger.Text, "FileSize", (VolleSize / 1024 / 1024).ToString, Laufwerkswurzel(cmdDriveNeu) & "\" & Trim(cmdGenerationlogName) & ".ini")
+            Ini.IniSchreibe(My.Forms.FileLogger.Text, "FileSize", (Gesamtgröße / 1024 / 1024).ToString, Laufwerkswurzel(cmdDriveNeu) & "\" & Trim(cmdGenerationlogName) & ".ini")
         End If
         LabelStatusQuelle.Text = ""
         ' A full disk or an unreadable source folder skips the delete pass, so nothing is removed
@@ -298,14 +298,14 @@ Partial Public Class StatusLesen
             ProfilID = CType(Ds("profil_id"), Long)
             If Abbruch = True Then Exit While
             'Zielordner finden
-            BS = CType(Ds("ordnerabsolut"), Boolean)
+            OrdnerAbsolut = CType(Ds("ordnerabsolut"), Boolean)
             Me.Quellordner = Backslash(Ds("quellordner"))
             ' The local Quellordner hides the field of the same name. Only Me.Quellordner is
             ' stripped, so the local still supplies the drive below.
             Quellordner = Backslash(Ds("quellordner"))
             ZielOrdnerKontrolle = Backslash(Ds("zielordner"))
             Zielordner = Backslash(Ds("zielordner"))
-            If BS = True Then 'kein Backslash, wie es sein sollte:
+            If OrdnerAbsolut = True Then 'kein Backslash, wie es sein sollte:
                 ' With ordnerabsolut the field Quellordner loses its drive, and the target root
                 ' gains the first folder of the source path. Example: source D:\Daten\Sub\ and
                 ' target E:\Backup\ give "Daten\Sub\", and InStr = 6 gives E:\Backup\Daten\. InStr
@@ -313,14 +313,14 @@ Partial Public Class StatusLesen
                 Me.Quellordner = Me.Quellordner.Substring(3)
                 Zielordner = Zielordner & Me.Quellordner.Substring(0, InStr(Me.Quellordner, "\"))
             End If
-            OrdnerMy = New ArrayList
-            OrdnerMy.Add(Zielordner)
+            AlleOrdner = New ArrayList
+            AlleOrdner.Add(Zielordner)
             LabelOrdner.Text = "Lese " & Zielordner
             Logfile.Schreibe(MeinLogfile, "Lese " & Zielordner, True, True)
             LabelStatusQuelle.Text = ""
             status(False)
-            Standard.GetAllDirectory(Zielordner, OrdnerMy)
-            For Each ordner As String In OrdnerMy
+            Standard.GetAllDirectory(Zielordner, AlleOrdner)
+            For Each ordner As String In AlleOrdner
                 LabelOrdner.Text = "Lese " & ordner
                 Doevent(0)
                 If Abbruch Then Exit For
@@ -331,9 +331,9 @@ Partial Public Class StatusLesen
                         LabelStatusQuelle.Text = IO.Path.GetFileName(datei)
                         Doevent(0)
                         Zieldatei = datei
-                        If Not BS Then
+                        If Not OrdnerAbsolut Then
                             Quelldatei = Quellordner & Zieldatei.Substring(Len(ZielOrdnerKontrolle))
-                        ElseIf BS = True Then 'kein Backslash, wie es sein sollte:
+                        ElseIf OrdnerAbsolut = True Then 'kein Backslash, wie es sein sollte:
                             ' Maps the target file back to its source: the drive of the source
                             ' plus the part after the configured target folder, e.g.
                             ' E:\Backup\Daten\x.txt gives D:\Daten\x.txt.
