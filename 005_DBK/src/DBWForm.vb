@@ -9,7 +9,7 @@ Imports Dallemex
 Public Class DBWForm
     Private FormStart As Boolean
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub DBWForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Kommandozeile As String
 
         Kommandozeile = MyRuntimes.HoleKommandozeile()
@@ -19,7 +19,7 @@ Public Class DBWForm
             End
         End If
     End Sub
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub DBWForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Dim Kommandozeile As String
 
         ' Activated fires again on every refocus, so this flag makes compaction run only once.
@@ -41,13 +41,13 @@ Public Class DBWForm
         End If
     End Sub
     Private Sub Timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer.Tick
-        Dim XAntw As Meldung.Ergebnis
+        Dim Antwort As Meldung.Ergebnis
 
         ' Disabled first so the question is asked only once.
         Timer.Enabled = False
 
-        XAntw = Meldung.Msg("Datenbank konnte nicht komprimiert werden,#da der FileLogger noch aktiv ist.##Soll der FileLogger beendet werden?", Meldung.Stil.Fehler, Meldung.Buttons.JaNein, Meldung.ButtonDefault.Button1, "", "", False, "", False)
-        If XAntw = Meldung.Ergebnis.Ja Then
+        Antwort = Meldung.Msg("Datenbank konnte nicht komprimiert werden,#da der FileLogger noch aktiv ist.##Soll der FileLogger beendet werden?", Meldung.Stil.Fehler, Meldung.Buttons.JaNein, Meldung.ButtonDefault.Button1, "", "", False, "", False)
+        If Antwort = Meldung.Ergebnis.Ja Then
             MyRuntimes.GetProcess("Filelogger", True, False)
             End
         End If

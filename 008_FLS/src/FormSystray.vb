@@ -52,9 +52,9 @@ Public Class FormSystray
 
     ''' <summary>
     ''' The form only carries the icon and menu, so it hides itself once shown. Setting Formstart
-    ''' here, after Form1_Load, stops later SplitteKommandos calls from adding autostart entries.
+    ''' here, after FormSystray_Load, stops later SplitteKommandos calls from adding autostart entries.
     ''' </summary>
-    Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+    Private Sub FormSystray_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Me.Hide()
         Formstart = True
     End Sub
@@ -193,7 +193,7 @@ Public Class FormSystray
 
         If Not IO.Directory.Exists(AppData & "Verknüpfungen") Then IO.Directory.CreateDirectory(AppData & "Verknüpfungen")
         Dim Datei, Laufwerk As String
-        Dim Booleanvariable As Boolean
+        Dim VerknüpfungGelistet As Boolean
         Dim datum As Integer = Format(Now, "%d")
         Dim laufwerke_vorhanden As Boolean = False
         Dim DateiItem As ToolStripMenuItem
@@ -292,11 +292,11 @@ Public Class FormSystray
                 DateiItem.DropDownItems(0).ToolTipText = DateiItem.ToolTipText
                 DateiItem.ToolTipText = ""
                 DateiItem.DropDownItems(1).Tag = Datei
-                Booleanvariable = True
+                VerknüpfungGelistet = True
             End If
         Next
         ' The separator is added only when at least one shortcut was listed.
-        If Booleanvariable Then CMenü.Items.Add("-")
+        If VerknüpfungGelistet Then CMenü.Items.Add("-")
         DateiItem = New ToolStripMenuItem
         DateiItem.Text = "FileLogger starten..."
         DateiItem.Image = ImageList.Images(0)
@@ -528,7 +528,7 @@ Public Class FormSystray
     ''' The working directory is set to the program folder because FileLogger.exe, FLL.exe, FLI.exe
     ''' and flsdown are referenced by relative path.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormSystray_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ChDrive(Application.StartupPath)
             ChDir("\")
@@ -560,7 +560,7 @@ Public Class FormSystray
         Dim letztesync As Integer
         Dim datetime_now As DateTime = Now
         datum = Format(Now, "%d")
-        Dim todayname As Integer = Weekday(Now, FirstDayOfWeek.Monday)
+        Dim wochentag As Integer = Weekday(Now, FirstDayOfWeek.Monday)
         Dim zeiten(), profil As String
         zeiten = Nothing
         profil = ""
@@ -589,28 +589,28 @@ Public Class FormSystray
                         cmdDay(6) = cmdTimerSa
                         cmdDay(7) = cmdTimerSo
                         cmdWait = cmdTimerWait
-                        Dim datetime_noon As DateTime
-                        If cmdDay(todayname) Then
-                            datetime_noon = Today
+                        Dim datetime_start As DateTime
+                        If cmdDay(wochentag) Then
+                            datetime_start = Today
                             datetime_now = Now()
                             ' cmdUhrzeit has the form hours_minutes, so "07_30" gives 07 and 30. A
                             ' value without "_" makes zeiten(1) throw.
                             zeiten = Split(cmdUhrzeit, "_")
-                            datetime_noon = DateAdd(DateInterval.Hour, CDbl(zeiten(0)), datetime_noon)
-                            datetime_noon = DateAdd(DateInterval.Minute, CDbl(zeiten(1)), datetime_noon)
+                            datetime_start = DateAdd(DateInterval.Hour, CDbl(zeiten(0)), datetime_start)
+                            datetime_start = DateAdd(DateInterval.Minute, CDbl(zeiten(1)), datetime_start)
                             profil = ""
 
                             ' A shortcut starts only after its set time and before cmdWait hours
                             ' have passed. With timer 07_30 and wait 6 that is more than 0 and
                             ' fewer than 21600 seconds, so 07:30:01 to 13:29:59. Before the time
                             ' nothing is written, and the next tick checks again.
-                            If DateDiff(DateInterval.Second, datetime_noon, datetime_now) > 0 And DateDiff(DateInterval.Second, datetime_noon, datetime_now) < cmdWait * 3600 Then
+                            If DateDiff(DateInterval.Second, datetime_start, datetime_now) > 0 And DateDiff(DateInterval.Second, datetime_start, datetime_now) < cmdWait * 3600 Then
                                 profil = IO.Path.GetFileNameWithoutExtension(verknüpfung)
                                 ' Only one shortcut is started per pass. The others wait for a
                                 ' later tick, and ticks do nothing while a FileLogger process
                                 ' runs.
                                 Exit For
-                            ElseIf DateDiff(DateInterval.Second, datetime_noon, datetime_now) > 0 Then
+                            ElseIf DateDiff(DateInterval.Second, datetime_start, datetime_now) > 0 Then
                                 ' Past the window the day is marked done with status False, so
                                 ' this shortcut is not tried again until the day of the month
                                 ' changes.
@@ -676,7 +676,7 @@ Public Class FormSystray
             If LCase(bereich).StartsWith("autoopen:") Then
                 cmdAutoStart = True
                 ' Autostart drives are collected only while Formstart is False, which is during
-                ' Form1_Load and menu opening. Timer_Tick calls this with Formstart True, so
+                ' FormSystray_Load and menu opening. Timer_Tick calls this with Formstart True, so
                 ' cmdAutoOpen does not gain duplicates every minute.
                 If Not Formstart Then
                     If cmdAutoOpen <> "" Then cmdAutoOpen &= "|"

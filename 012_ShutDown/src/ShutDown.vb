@@ -11,16 +11,16 @@ Public Class ShutDown
         NotifyIcon.Visible = False
     End Sub
 
-    Private Sub Projekt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub ShutDown_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Dim AppPath As String
+        Dim AppName As String
         Dim Befehle() As String
         Dim AppExtension As String
         Dim onlyfilename As String
         Dim Start As String
         Dim IsSchlafen As Boolean
 
-        AppPath = System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
+        AppName = System.IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath)
         AppExtension = LCase(System.IO.Path.GetExtension(Application.ExecutablePath))         'In Kleinschrift .Filename Extension
         onlyfilename = LCase(System.IO.Path.GetFileName(Application.ExecutablePath))      'In Kleinschrift only filename
 
@@ -32,22 +32,22 @@ Public Class ShutDown
         Try
             ' Relative names resolve against the current folder. A copy whose timestamp differs
             ' from the running exe is deleted, and failures are ignored.
-            If IO.File.Exists("Energiesparen.scr") AndAlso FileDateTime(AppPath & ".exe") <> FileDateTime("Energiesparen.scr") Then 'Alte Datei löschen
+            If IO.File.Exists("Energiesparen.scr") AndAlso FileDateTime(AppName & ".exe") <> FileDateTime("Energiesparen.scr") Then 'Alte Datei löschen
                 IO.File.Delete("Energiesparen.scr")
             End If
-            If Not IO.File.Exists(AppPath & ".scr") Then
+            If Not IO.File.Exists(AppName & ".scr") Then
                 'Kopie im aktuellen Ordner anlegen
-                IO.File.Copy(AppPath + ".exe", "Energiesparen.scr")
+                IO.File.Copy(AppName + ".exe", "Energiesparen.scr")
             End If
         Catch ex As Exception
         End Try
         Try
-            If IO.File.Exists("Schlafen.exe") AndAlso FileDateTime(AppPath & ".exe") <> FileDateTime("Schlafen.exe") Then 'Alte Datei löschen
+            If IO.File.Exists("Schlafen.exe") AndAlso FileDateTime(AppName & ".exe") <> FileDateTime("Schlafen.exe") Then 'Alte Datei löschen
                 IO.File.Delete("Schlafen.exe")
             End If
             If Not IO.File.Exists("Schlafen.exe") Then
                 'Kopie im aktuellen Ordner anlegen
-                IO.File.Copy(AppPath + ".exe", "Schlafen.exe")
+                IO.File.Copy(AppName + ".exe", "Schlafen.exe")
             End If
         Catch ex As Exception
         End Try
@@ -156,7 +156,7 @@ Public Class ShutDown
     End Function
 
     Private Sub HauptTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HauptTimer.Tick
-        Dim Meldung1 As String
+        Dim Vorlage As String
         Dim nulltime As Date
 
         ' The timer is stopped while a tick runs. The first tick comes 1 ms after load, and every
@@ -168,37 +168,37 @@ Public Class ShutDown
         ' 86400 s on, the display wraps around.
         nulltime = CDate("1.1.00")
 
-        Meldung1 = ""
+        Vorlage = ""
         Select Case CInt(ShutDownAktion)
-            Case 0 : Meldung1 = "Benutzer wird " & vbCrLf & "#" & vbCrLf & " abgemeldet"
+            Case 0 : Vorlage = "Benutzer wird " & vbCrLf & "#" & vbCrLf & " abgemeldet"
             Case 1
-                Meldung1 = "System wird " & vbCrLf & "#" & vbCrLf & " heruntergefahren"
+                Vorlage = "System wird " & vbCrLf & "#" & vbCrLf & " heruntergefahren"
                 ShutDownAktionText = "Herunterfahren"
             Case 2
-                Meldung1 = "System wird " & vbCrLf & "#" & vbCrLf & " neu gestartet"
+                Vorlage = "System wird " & vbCrLf & "#" & vbCrLf & " neu gestartet"
                 ShutDownAktionText = "Neustart"
             Case 8
-                Meldung1 = "System wird " & vbCrLf & "#" & vbCrLf & " ausgeschalten"
+                Vorlage = "System wird " & vbCrLf & "#" & vbCrLf & " ausgeschalten"
                 ShutDownAktionText = "Ausschalten"
             Case 99
-                Meldung1 = "Energiesparmodus wird " & vbCrLf & "#" & vbCrLf & " aktiviert"
+                Vorlage = "Energiesparmodus wird " & vbCrLf & "#" & vbCrLf & " aktiviert"
                 ShutDownAktionText = "Energiesparmodus"
             Case 98
-                Meldung1 = "Energiesparmodus wird " & vbCrLf & "#" & vbCrLf & " aktiviert"
+                Vorlage = "Energiesparmodus wird " & vbCrLf & "#" & vbCrLf & " aktiviert"
                 ShutDownAktionText = "Schlafen"
                 Sleeper.Show()
         End Select
 
         If ShutDownTimer >= 60 * 60 Then
-            Meldung.Text = Replace(Meldung1, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "H:mm:ss") & " Stunden")
+            Meldung.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "H:mm:ss") & " Stunden")
         ElseIf ShutDownTimer >= 60 Then
-            Meldung.Text = Replace(Meldung1, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "m:ss") & " Minuten")
+            Meldung.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "m:ss") & " Minuten")
         ElseIf ShutDownTimer >= 2 Then
             ' A lone custom specifier needs "%", or "s" would be read as a standard format. 45 s
             ' shows "45".
-            Meldung.Text = Replace(Meldung1, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "%s") & " Sekunden")
+            Meldung.Text = Replace(Vorlage, "#", "in " & Format(DateAdd(DateInterval.Second, ShutDownTimer, nulltime), "%s") & " Sekunden")
         Else
-            Meldung.Text = Replace(Meldung1, "#", "jetzt")
+            Meldung.Text = Replace(Vorlage, "#", "jetzt")
         End If
 
         ' "_" in the text becomes a line break, and the tray tooltip gets the text without breaks.
@@ -338,7 +338,7 @@ Public Class ShutDown
         ProzessTimer.Enabled = ProzessTimerAktiv
     End Sub
 
-    Private Sub Label1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Meldung.Click
+    Private Sub Meldung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Meldung.Click
     End Sub
 
 End Class
