@@ -569,7 +569,7 @@ VonVorne:
     End Sub
 
     Private Function FtpLogin() As Boolean
-        Dim loop1 As Integer = 0
+        Dim Versuch As Integer = 0
 
         ' Blank host, user or password opens the Login dialog first. A user named anonymous skips
         ' it even with an empty password. Cancelling there sets Abbruch and the login fails
@@ -593,9 +593,9 @@ FehlerAnmelden:
         FtpLogout()
         LoginNochmal = False
 
-        loop1 += 1
+        Versuch += 1
 
-        Text = "Login " & loop1 & ". Versuch" & IIf(sftp = True, " (SFTP-Modus)", "")
+        Text = "Login " & Versuch & ". Versuch" & IIf(sftp = True, " (SFTP-Modus)", "")
         Doevent(0)
 
         Try
@@ -637,10 +637,10 @@ FehlerAnmelden:
             SecureFTPConnection.Timeout = FtpTimeout
             Return True
         Catch ex As Exception
-            ' Up to four attempts in all: loop1 runs 1 to 4 and only a failure at 4 ends in the
+            ' Up to four attempts in all: Versuch runs 1 to 4 and only a failure at 4 ends in the
             ' error branch. Between attempts it waits for one TimerFtpLogin tick (3000 ms) while
             ' pumping events, so Cancel still works during the pause.
-            If loop1 <= 3 Then
+            If Versuch <= 3 Then
                 FtpLogout()
 
                 TimerFtpLogin.Enabled = True

@@ -464,18 +464,18 @@ Partial Public Class FileLogger
             ' date;drive;name and an optional flag, separated by semicolons.
             Dim Dateien As String() = IO.Directory.GetFiles(AppData & "Logfiles", "Generationen_" & TreeViewProfile.SelectedNode.Tag & "_*.log")
             Dim Item As ToolStripMenuItem = Nothing
-            Dim Dummy As String = ""
+            Dim LetztesLaufwerk As String = ""
             For Each Datei As String In Dateien
                 FileOpen(1, Datei, OpenMode.Input)
                 While Not EOF(1)
                     Dim Zeile As String = LineInput(1)
                     Dim Spalte() As String = Split(Zeile, ";")
                     ' A separator goes in whenever the drive changes from one line to the next.
-                    ' Dummy is not reset per file, so this also applies across file boundaries.
-                    If Dummy <> "" And Dummy <> Spalte(1) Then
+                    ' LetztesLaufwerk is not reset per file, so this also applies across file boundaries.
+                    If LetztesLaufwerk <> "" And LetztesLaufwerk <> Spalte(1) Then
                         MenüGenerationWiederherstellen.DropDownItems.Add("-")
                     End If
-                    Dummy = Spalte(1)
+                    LetztesLaufwerk = Spalte(1)
                     Item = New ToolStripMenuItem(Spalte(2) & " auf Laufwerk " & Spalte(1) & " vom " & Spalte(0))
                     ' The tag layout is date|drive letter|name|flag|profile tag, and the click
                     ' handler splits it by "|", so none of these fields may contain "|". The drive

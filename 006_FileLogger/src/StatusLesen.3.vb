@@ -354,21 +354,21 @@ Partial Public Class StatusLesen
         Datenbank.Sql("WHERE (((Quelldateien.synchronstatus_aktuell)>0));")
         Datenbank.DSO()
         Datenbank.Ds.Read()
-        Dim x As Long
-        x = Datenbank.Ds.Item("anzahl")
-        LabelOrdner.Text = x & " Dateien gefunden, die synchronisiert werden müssen"
-        If x > 0 Then
-            Logfile.Schreibe(MeinLogfile, x & " Dateien gefunden, die synchronisiert werden müssen", True, True, False, False)
+        Dim Anzahl As Long
+        Anzahl = Datenbank.Ds.Item("anzahl")
+        LabelOrdner.Text = Anzahl & " Dateien gefunden, die synchronisiert werden müssen"
+        If Anzahl > 0 Then
+            Logfile.Schreibe(MeinLogfile, Anzahl & " Dateien gefunden, die synchronisiert werden müssen", True, True, False, False)
         End If
         ' Only when nothing is pending are the rows with no status marked as synchronised.
-        If x = 0 Then
+        If Anzahl = 0 Then
             Datenbank.Sql("UPDATE Quelldateien SET synchronisiert =-1 where synchronstatus_original=" & 0 & " and  synchronstatus_aktuell=" & 0)
             FileAppend("sql.log", Datenbank.SqlString)
             Datenbank.DBE()
         End If
         Datenbank.DBC()
         ' Any nonzero count converts to True.
-        Return CBool(x)
+        Return CBool(Anzahl)
     FTPError:
 
 

@@ -37,14 +37,14 @@ Public Class OnlineUpdate
     ''' <returns>Als Ergebnis der Funktion wird Status.IstNeu zurückgegeben, wenn bei der Überprüfung neue Updates
     ''' gefunden wurden und ein LiveUpdate gestartet werden muss.</returns>
     Public Shared Function PrüfeAufNeuesUpdate(ByVal Projekt As String, ByVal UrlUpdateliste As String, Optional ByVal KeineOnlineMeldung As Boolean = False, Optional ByVal Kategorie As String = "alle") As Status
-        Dim MyIni As String = Backslash(Application.StartupPath)
+        Dim Programmordner As String = Backslash(Application.StartupPath)
 
         ' Kommt aus der Zeit der Nutzung einer eigenen INI-Datei. Jetzt werden die Einstellungen über MyLiveUpdate gespeichert.
-        If System.IO.File.Exists(MyIni & "LiveUpdate.ini") Then
-            Dim Frequenz As Status = IniLese("Standard", "Frequenz", Status.Erstmalig, MyIni & "LiveUpdate.ini")
+        If System.IO.File.Exists(Programmordner & "LiveUpdate.ini") Then
+            Dim Frequenz As Status = IniLese("Standard", "Frequenz", Status.Erstmalig, Programmordner & "LiveUpdate.ini")
             MyLiveUpdate.SaveSettings(Projekt, "Frequenz", Frequenz)
-            MyLiveUpdate.SaveSettings(Projekt, "Datum", IniLese("Standard", "Datum", Now, MyIni & "LiveUpdate.ini"))
-            Kill(MyIni & "LiveUpdate.ini")
+            MyLiveUpdate.SaveSettings(Projekt, "Datum", IniLese("Standard", "Datum", Now, Programmordner & "LiveUpdate.ini"))
+            Kill(Programmordner & "LiveUpdate.ini")
         End If
 
         Dim Frequenz1 As Status = MyLiveUpdate.GetSettings(Projekt, "Frequenz", Status.Erstmalig)
@@ -99,13 +99,13 @@ Public Class OnlineUpdate
             Return Status.IstNichtOnline
         End If
 
-        If Dallemex.Online.HttpDownload.Show(UrlUpdateliste, MyIni & "update.txt", False, False, 15000) Then
+        If Dallemex.Online.HttpDownload.Show(UrlUpdateliste, Programmordner & "update.txt", False, False, 15000) Then
 
             Dim Rückgabe As Status = Status.IstOK
             Dim version As Long
             Dim Kategorien As String = ""
             Dim nr As Long = FreeFile()
-            FileOpen(nr, MyIni & "update.txt", OpenMode.Input)
+            FileOpen(nr, Programmordner & "update.txt", OpenMode.Input)
 
             Do While Not EOF(nr)
 
@@ -162,7 +162,7 @@ Public Class OnlineUpdate
 
             FileClose(nr)
 
-            If File.Exists(MyIni & "update.txt") Then Kill(MyIni & "update.txt")
+            If File.Exists(Programmordner & "update.txt") Then Kill(Programmordner & "update.txt")
 
             ' The date is stored only after a successful download, so offline or failed runs do
             ' not delay the next check.

@@ -1379,16 +1379,16 @@ Kopieren:
             Laufwerk = UCase(Laufwerk.Substring(0, 1))
         End If
 
-        Dim strShortNameQuery = "SELECT Caption, FreeSpace FROM Win32_LogicalDisk WHERE DeviceID = " & Chr(34) & Laufwerk & ":" & Chr(34)
-        Dim strShortNameSearcher As New Management.ManagementObjectSearcher(strShortNameQuery)
-        Dim strShortNameVariable As Management.ManagementObject
+        Dim Abfrage = "SELECT Caption, FreeSpace FROM Win32_LogicalDisk WHERE DeviceID = " & Chr(34) & Laufwerk & ":" & Chr(34)
+        Dim Sucher As New Management.ManagementObjectSearcher(Abfrage)
+        Dim Datenträger As Management.ManagementObject
 
         ' If no disk matches, the loop does not run and the function returns 0.
         Try
-            For Each strShortNameVariable In strShortNameSearcher.Get
+            For Each Datenträger In Sucher.Get
                 ' FreeSpace is in bytes and is returned as Single, which keeps about 7 significant
                 ' digits.
-                Return strShortNameVariable("FreeSpace").ToString
+                Return Datenträger("FreeSpace").ToString
             Next
         Catch ex As Exception
             Return 0
