@@ -12,7 +12,7 @@ Public Class Version
         ' Each Komponenten entry has the form Name|Path; the second field names the file whose
         ' version is shown.
         Dim frm As New AboutBoxForm
-        Dim Kopmponente() As String
+        Dim Teile() As String
         Dim Anzahl As Long
 
         With frm
@@ -24,12 +24,12 @@ Public Class Version
 
             If Not IsNothing(Komponenten) Then
                 For Each Komponente As String In Komponenten
-                    Kopmponente = Split(Komponente, "|")
+                    Teile = Split(Komponente, "|")
                     ' Entries whose file is missing, or whose version cannot be read, are left out
                     ' without a message, and Anzahl counts only listed entries.
-                    If System.IO.File.Exists(Kopmponente(1)) Then
+                    If System.IO.File.Exists(Teile(1)) Then
                         Try
-                            .Komponenten.Text &= Kopmponente(0) & " - Version " & Dallemex.Version.Dateiversion(Kopmponente(1), Dallemex.Version.Versionstyp.Standard) & vbCrLf
+                            .Komponenten.Text &= Teile(0) & " - Version " & Dallemex.Version.Dateiversion(Teile(1), Dallemex.Version.Versionstyp.Standard) & vbCrLf
                             Anzahl += 1
                         Catch ex As Exception
 

@@ -108,7 +108,7 @@ Public Class FtpGet
     ''' </summary>
     Function StartDownload() As Boolean
 
-        Dim Quelle, i As Long
+        Dim Anzahl, i As Long
         Dim retries As Integer
         Dim Zeile As String
         Dim FtpDateien() As String
@@ -117,7 +117,7 @@ Public Class FtpGet
         Text = "sFTPLoader (Download)"
 
         ReDim FtpDateien(DateiGesamt - 1)
-        Quelle = 0
+        Anzahl = 0
         i = 0
         BytesÜbertragen = 0
         AktuelleDatei = 0
@@ -126,8 +126,8 @@ Public Class FtpGet
 
         FileOpen(1, FtpCsv, OpenMode.Input)
         While Not EOF(1)
-            FtpDateien(Quelle) = LineInput(1)
-            Quelle = Quelle + 1
+            FtpDateien(Anzahl) = LineInput(1)
+            Anzahl = Anzahl + 1
         End While
         FileClose()
 
@@ -201,7 +201,7 @@ retry:
     ''' </summary>
     Function StartUpload() As Boolean
 
-        Dim Quelle, i As Long
+        Dim Anzahl, i As Long
         Dim retries As Integer
         Dim Zeile As String
         Dim FtpDateien() As String
@@ -213,7 +213,7 @@ retry:
         If Not FtpLogin(FtpHost, FtpUser, FtpPasswort) Then Return False
 
         ReDim FtpDateien(DateiGesamt - 1)
-        Quelle = 0
+        Anzahl = 0
         i = 0
         retries = 0
         BytesÜbertragen = 0
@@ -223,8 +223,8 @@ retry:
 
         FileOpen(1, FtpCsv, OpenMode.Input)
         While Not EOF(1)
-            FtpDateien(Quelle) = LineInput(1)
-            Quelle = Quelle + 1
+            FtpDateien(Anzahl) = LineInput(1)
+            Anzahl = Anzahl + 1
         End While
         FileClose()
 

@@ -299,7 +299,7 @@ Module Standard
         Dim altpfad As String = ""
         Dim altpfadteil() As String = Nothing
         Dim akttag As Date
-        Dim creatorCheckTeil As String
+        Dim OrdnerDatum As String
         Dim altOrdner As String
         Dim monat As Integer
         Dim maxPfad As String
@@ -327,11 +327,11 @@ Module Standard
         pfadEintrag = Format(akttag, "yyyy") & Format(akttag, "MM") & Format(akttag, "dd")
 
         For Each altOrdner In altpfadteil
-            creatorCheckTeil = Replace(LCase(altOrdner), LCase(maxPfad), "")
-            creatorCheckTeil = Replace(Replace(creatorCheckTeil, "\", ""), "/", "")
+            OrdnerDatum = Replace(LCase(altOrdner), LCase(maxPfad), "")
+            OrdnerDatum = Replace(Replace(OrdnerDatum, "\", ""), "/", "")
 
             Try
-                If CLng(creatorCheckTeil) < CLng(pfadEintrag) And CLng(creatorCheckTeil) > CLng(lastMaxpfad) Then
+                If CLng(OrdnerDatum) < CLng(pfadEintrag) And CLng(OrdnerDatum) > CLng(lastMaxpfad) Then
                     Try
                         IO.Directory.Delete(altOrdner, True)
 

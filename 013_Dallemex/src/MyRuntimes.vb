@@ -165,8 +165,8 @@ Public Class MyRuntimes
     Public Shared Function IstDebugOrdner() As Boolean
         ' A *.vshost.exe file next to the program points to the Visual Studio hosting process.
         ' Otherwise the function returns False.
-        Dim AnzahlÄhnlicherProzesse As Integer = System.IO.Directory.GetFiles(Application.StartupPath, "*.vshost.exe").Count
-        If AnzahlÄhnlicherProzesse > 0 Then Return True
+        Dim AnzahlVshostDateien As Integer = System.IO.Directory.GetFiles(Application.StartupPath, "*.vshost.exe").Count
+        If AnzahlVshostDateien > 0 Then Return True
     End Function
 
     Public Shared Function IstReleaseOrdner() As Boolean

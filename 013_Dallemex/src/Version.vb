@@ -24,7 +24,7 @@ Public Class Version
 
     Public Shared Function Dateiversion(Optional ByVal Datei As String = "", Optional ByVal Versionstyp As Versionstyp = Versionstyp.Dateiversion)
         Dim Version As String = ""
-        Dim Dummy As String = "0.0.0"
+        Dim Versionstext As String = "0.0.0"
         Dim SplittedVersion() As String
         Try
             If IO.File.Exists(Datei) Then
@@ -35,13 +35,13 @@ Public Class Version
                 Build = MyVersionInfo.FileBuildPart
                 Select Case Versionstyp
                     Case Versionstyp.Numerisch, Versionstyp.Dateiversion
-                        Dummy = MyVersionInfo.FileVersion
+                        Versionstext = MyVersionInfo.FileVersion
                 End Select
             Else
-                Dummy = Datei
+                Versionstext = Datei
                 Versionstyp = Versionstyp.Numerisch
             End If
-            SplittedVersion = Split(Dummy, ".")
+            SplittedVersion = Split(Versionstext, ".")
             Select Case Versionstyp
                 Case Versionstyp.Major
                     Version = CType(Major, String)
@@ -57,7 +57,7 @@ Public Class Version
                     Catch ex As Exception
                     End Try
                 Case Versionstyp.Dateiversion
-                    Version = Dummy
+                    Version = Versionstext
             End Select
         Catch ex As Exception
             Meldung.Fehlermeldung(ex.Message)
