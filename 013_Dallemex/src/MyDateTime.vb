@@ -9,10 +9,10 @@ Public Class MyDateTime
     ''' "+02" give 2, so 7200 seconds are subtracted. Minutes of the offset are dropped.
     ''' </summary>
     Public Shared Function UnixZeit(Optional ByVal Datum As Object = Nothing) As Long
-        Dim MyDatum As Date = CDate("1.1.1970 00:00:00")
+        Dim UnixNullpunkt As Date = CDate("1.1.1970 00:00:00")
         Dim BezugsDatum As Date = Nothing
         If IsDate(Datum) Then BezugsDatum = Datum Else BezugsDatum = Now
-        UnixZeit = DateDiff(DateInterval.Second, MyDatum, BezugsDatum)
+        UnixZeit = DateDiff(DateInterval.Second, UnixNullpunkt, BezugsDatum)
         UnixZeit -= Val(BezugsDatum.ToString("zzzz").Substring(0, 3)) * 3600
     End Function
 
@@ -225,17 +225,17 @@ Public Class MyDateTime
     ''' count.
     ''' </summary>
     Public Shared Function AnzahlWerktage(ByVal DatumStart As Date, ByVal DatumEnde As Date) As Integer
-        Dim strResult As Integer = DatumEnde.Subtract(DatumStart).Days + 1
-        Dim intCountFeiertag As Integer = 0
-        For i = 0 To strResult - 1
+        Dim AnzahlTage As Integer = DatumEnde.Subtract(DatumStart).Days + 1
+        Dim AnzahlFreieTage As Integer = 0
+        For i = 0 To AnzahlTage - 1
             Select Case DatumStart.AddDays(i).DayOfWeek
                 Case DayOfWeek.Sunday, DayOfWeek.Saturday
-                    intCountFeiertag += 1
+                    AnzahlFreieTage += 1
                 Case Else
-                    If IstFeiertag(DatumStart.AddDays(i)) Then intCountFeiertag += 1
+                    If IstFeiertag(DatumStart.AddDays(i)) Then AnzahlFreieTage += 1
             End Select
         Next
-        Return strResult - intCountFeiertag
+        Return AnzahlTage - AnzahlFreieTage
     End Function
     ''' <summary>
     ''' National German holidays plus Reformationstag for every region. Ostersonntag and
@@ -243,14 +243,14 @@ Public Class MyDateTime
     ''' </summary>
     Public Shared Function IstFeiertag(Datum As Date) As Boolean
         Dim a As Long
-        Dim OsterSonntag As Long
-        Dim c As Date
+        Dim OsterAbstand As Long
+        Dim Ostersonntag As Date
         Dim Jahr As Integer = Datum.Year
 
         ' Berechnung des Ostersonntags:
         a = ((255 - 11 * (Jahr Mod 19) - 21) Mod 30) + 21
-        OsterSonntag = IIf(a > 48, a - 1, a) + 6 - ((Jahr + (Int(Jahr / 4)) + IIf(a > 48, a - 1, a) + 1) Mod 7)
-        c = DateAdd("d", OsterSonntag, DateSerial(Jahr, 3, 1))
+        OsterAbstand = IIf(a > 48, a - 1, a) + 6 - ((Jahr + (Int(Jahr / 4)) + IIf(a > 48, a - 1, a) + 1) Mod 7)
+        Ostersonntag = DateAdd("d", OsterAbstand, DateSerial(Jahr, 3, 1))
 
         ' Check feste Feiertage
         If (Datum.Day = 1 And Datum.Month = 1) Then ' Neujahr
@@ -268,17 +268,17 @@ Public Class MyDateTime
         Else ' Check bewegliche Feiertage
             ' Movable holidays are compared with midnight dates, so a Datum with a time of day
             ' never matches them; the fixed dates above ignore the time.
-            If (Datum = DateSerial(c.Year, c.Month, c.Day - 2)) Then ' Karfreitag
+            If (Datum = DateSerial(Ostersonntag.Year, Ostersonntag.Month, Ostersonntag.Day - 2)) Then ' Karfreitag
                 Return True
-            ElseIf (Datum = c) Then ' Ostersonntag
+            ElseIf (Datum = Ostersonntag) Then ' Ostersonntag
                 Return True
-            ElseIf (Datum = DateSerial(c.Year, c.Month, c.Day + 1)) Then ' Ostermontag
+            ElseIf (Datum = DateSerial(Ostersonntag.Year, Ostersonntag.Month, Ostersonntag.Day + 1)) Then ' Ostermontag
                 Return True
-            ElseIf (Datum = DateSerial(c.Year, c.Month, c.Day + 39)) Then ' Christi Himmelfahrt
+            ElseIf (Datum = DateSerial(Ostersonntag.Year, Ostersonntag.Month, Ostersonntag.Day + 39)) Then ' Christi Himmelfahrt
                 Return True
-            ElseIf (Datum = DateSerial(c.Year, c.Month, c.Day + 49)) Then ' Pfingstsonntag
+            ElseIf (Datum = DateSerial(Ostersonntag.Year, Ostersonntag.Month, Ostersonntag.Day + 49)) Then ' Pfingstsonntag
                 Return True
-            ElseIf (Datum = DateSerial(c.Year, c.Month, c.Day + 50)) Then ' Pfingstmontag
+            ElseIf (Datum = DateSerial(Ostersonntag.Year, Ostersonntag.Month, Ostersonntag.Day + 50)) Then ' Pfingstmontag
                 Return True
             Else
                 Return False
@@ -290,13 +290,13 @@ Public Class MyDateTime
         ' The Monday-first weekday of 1 April runs from 1 to 7, so subtracting it always lands on
         ' the last Sunday of March. If 1 April is a Sunday, this gives 25 March. Only the date is
         ' returned, not the hour.
-        Dim strDatum As Date = DateSerial(Jahr, 4, 1)
-        Return DateAdd("d", -DatePart("w", strDatum, vbMonday), strDatum)
+        Dim ErsterApril As Date = DateSerial(Jahr, 4, 1)
+        Return DateAdd("d", -DatePart("w", ErsterApril, vbMonday), ErsterApril)
     End Function
     ''' <param name="Jahr">Jahr</param>
     Public Shared Function WinterzeitBeginn(ByVal Jahr As Integer) As Date
         ' The same rule from 1 November gives the last Sunday of October.
-        Dim strDatum As Date = DateSerial(Jahr, 11, 1)
-        Return DateAdd("d", -DatePart("w", strDatum, vbMonday), strDatum)
+        Dim ErsterNovember As Date = DateSerial(Jahr, 11, 1)
+        Return DateAdd("d", -DatePart("w", ErsterNovember, vbMonday), ErsterNovember)
     End Function
 End Class
