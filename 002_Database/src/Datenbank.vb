@@ -528,13 +528,13 @@ Public Class Datenbank
 
             'Werte aufzeichnen
             DSR()
-            Dim V1 As Long = Ds("Anzahl")
+            Dim Anzahl As Long = Ds("Anzahl")
 
             'Verbindung wieder schliessen wenn bei Funktionsaufruf offen
             If Gestartet Then DBC()
 
             'Wert übernehmen
-            Return V1
+            Return Anzahl
 
         Catch ex As Exception
             If Gestartet Then DBC()
@@ -567,13 +567,13 @@ Public Class Datenbank
 
             'Werte aufzeichnen
             DSR()
-            Dim V1 As Long = Ds("Summe")
+            Dim Summe As Long = Ds("Summe")
 
             'Verbindung wieder schliessen wenn bei Funktionsaufruf offen
             If Gestartet Then DBC()
 
             'Wert übernehmen
-            Return V1
+            Return Summe
 
         Catch ex As Exception
             If Gestartet Then DBC()
@@ -799,15 +799,15 @@ Public Class Datenbank
 
                     'Dateiupdate erstellen
                     Status.Show(Status.StatusAktion.StatusImGange, Tabellen.Length + 1, "Datenübernahme", "Datenbankupdate")
-                    For Each DbBtnTab In Tabellen
+                    For Each Tabelle In Tabellen
 
-                        Status.Show(Status.StatusAktion.Beendet, , "Datenübernahme Tabelle " & DbBtnTab)
+                        Status.Show(Status.StatusAktion.Beendet, , "Datenübernahme Tabelle " & Tabelle)
 
                         'Daten löschen
-                        DBE("delete * from " & DbBtnTab)
+                        DBE("delete * from " & Tabelle)
 
                         'Daten übernehmen!
-                        DBE("INSERT INTO " & DbBtnTab & " SELECT * FROM [" & Datenquelle & "]." & DbBtnTab)
+                        DBE("INSERT INTO " & Tabelle & " SELECT * FROM [" & Datenquelle & "]." & Tabelle)
 
                     Next
 

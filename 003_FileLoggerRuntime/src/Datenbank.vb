@@ -1,17 +1,17 @@
 Public Class Datenbank
 
     Public Shared Function DbCompact(ByVal DbOld As String) As Boolean
-        Dim DbTmp As String, d As JRO.JetEngine
+        Dim DbTmp As String, Engine As JRO.JetEngine
 
         DbTmp = DbOld & ".tmp"
 
         ' A leftover temp file is removed first, since the compaction target must not exist.
         If System.IO.File.Exists(DbTmp) Then System.IO.File.Delete(DbTmp)
 
-        d = New JRO.JetEngine
+        Engine = New JRO.JetEngine
 
         Try
-            d.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DbOld & "", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DbTmp & ";Jet OLEDB:Engine Type=5")
+            Engine.CompactDatabase("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DbOld & "", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DbTmp & ";Jet OLEDB:Engine Type=5")
             ' The original is replaced only after compaction has succeeded.
             Kill(DbOld)
             Rename(DbTmp, DbOld)

@@ -44,20 +44,20 @@ Partial Public Class FileLogger
         ' Eine neue Instanz des DataAdapter erzeugen.
         Dim adapter As OleDbDataAdapter
         Dim cn As OleDbConnection
-        Dim m_sSQLAuswahl As String
-        Dim m_sDatabase As String
+        Dim Abfrage As String
+        Dim Verbindungstext As String
 
         ' ein DataTable-Objekt erstellen.
         Dim myDataTable As New DataTable("ordner")
         Dim myCommandBuilder As OleDbCommandBuilder
 
 
-        m_sDatabase = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Database.Datenbank.DataSource
-        m_sSQLAuswahl = "SELECT * FROM profile ORDER BY profil_path,gruppe;"
+        Verbindungstext = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Database.Datenbank.DataSource
+        Abfrage = "SELECT * FROM profile ORDER BY profil_path,gruppe;"
 
-        cn = New OleDbConnection(m_sDatabase)
+        cn = New OleDbConnection(Verbindungstext)
 
-        adapter = New OleDbDataAdapter(m_sSQLAuswahl, cn)
+        adapter = New OleDbDataAdapter(Abfrage, cn)
         myCommandBuilder = New OleDbCommandBuilder(adapter)
 
         ' Füllen des DataTable-Objekt durch DataAdapter
