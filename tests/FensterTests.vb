@@ -2,7 +2,7 @@ Imports System.IO
 Imports Database
 Imports Xunit
 
-' F9, F12-F14 in FileLogger's window, driven as its users do (keys and clicks through xdotool), on folders and a
+' In FileLogger's window, driven as its users do (keys and clicks through xdotool), on folders and a
 ' project database each test makes; the results are read in the folders, the database and the window names.
 <Collection("Datenbank")>
 Public Class FensterTests
@@ -123,7 +123,7 @@ Public Class FensterTests
         Assert.True(Programm.WaitForExit(30000))
     End Sub
 
-    ' F9: the tabs count the differences per kind (window names of the tab pages); the folder tab splits the source
+    ' The tabs count the differences per kind (window names of the tab pages); the folder tab splits the source
     ' folders on the separator into the tree (table Ordner), and choosing a folder there shows only its files.
     <Fact>
     Public Sub TabsUndOrdnerbaum()
@@ -150,7 +150,7 @@ Public Class FensterTests
         Assert.Equal(1L, Anzahl("Quelldateien", "anzeigen = -1"))
     End Sub
 
-    ' F10 per file: the file clicked in the list is set to "Aktionen > markierte Dateien > Ignorieren"; F10 then copies
+    ' Per file: the file clicked in the list is set to "Aktionen > markierte Dateien > Ignorieren"; F10 then copies
     ' only the other new file.
     <Fact>
     Public Sub EntscheidungProDatei()
@@ -167,7 +167,7 @@ Public Class FensterTests
         Assert.False(File.Exists(Path.Combine(Rechts, "a.txt")))
     End Sub
 
-    ' F12: "eingelesene Dateien als aktuellen Stand übernehmen" copies nothing and keeps the read files as the synchronised
+    ' "eingelesene Dateien als aktuellen Stand übernehmen" copies nothing and keeps the read files as the synchronised
     ' state: a new compare (F5) judges against it (the file new in the source now counts as deleted in the target).
     <Fact>
     Public Sub StandÜbernehmen()
@@ -187,7 +187,7 @@ Public Class FensterTests
         Assert.False(File.Exists(Path.Combine(Links, "rechts.txt")))
     End Sub
 
-    ' F13: "alle Dateien > kompletten Quellordner wiederherstellen" and F10 put the source back as the target holds it:
+    ' "alle Dateien > kompletten Quellordner wiederherstellen" and F10 put the source back as the target holds it:
     ' a deleted file returns, a changed one is taken back, a new one is deleted; the target stays.
     <Fact>
     Public Sub QuellordnerWiederherstellen()
@@ -209,7 +209,7 @@ Public Class FensterTests
         Assert.False(File.Exists(Path.Combine(Rechts, "neu.txt")))
     End Sub
 
-    ' F13: two mirror runs with generations; "Aktionen > Generation wiederherstellen" lists them, the older one chosen
+    ' Two mirror runs with generations; "Aktionen > Generation wiederherstellen" lists them, the older one chosen
     ' becomes the profile's target and is compared; "alle Quellen wiederherstellen" and F10 take its file back.
     <Fact>
     Public Sub GenerationWiederherstellen()
@@ -230,7 +230,7 @@ Public Class FensterTests
         Assert.Equal("v1", File.ReadAllText(Path.Combine(Links, "a.txt")))
     End Sub
 
-    ' F14: FastSynch (Ctrl+F5) makes the profile 'FastSynch', asks for the two folders (typed; the empty target field
+    ' FastSynch (Ctrl+F5) makes the profile 'FastSynch', asks for the two folders (typed; the empty target field
     ' opens a folder browser, which is closed), compares them; "Start" mirrors the source to the target.
     <Fact>
     Public Sub FastSynch()

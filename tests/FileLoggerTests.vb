@@ -36,7 +36,7 @@ Public Class FileLoggerTests
     End Function
 
     <Fact>
-    Public Sub F1_ErsterStartLegtProjektAusDerVorlageAn()
+    Public Sub ErsterStartLegtProjektAusDerVorlageAn()
         ' Started from the install folder with a fresh home: the project database is made and named in the ini.
         Dim Heim = NeuerOrdner("heim")
         Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
@@ -53,7 +53,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F25_BeendenSpeichertDasLayout()
+    Public Sub BeendenSpeichertDasLayout()
         Dim Heim = NeuerOrdner("heim")
         Dim IniDatei = Path.Combine(Heim, ".config", "FileLogger", "FileLogger.ini")
         Using P = StarteProgramm("FileLogger.exe", "", Heim)
@@ -77,7 +77,7 @@ Public Class FileLoggerTests
     End Function
 
     <Fact>
-    Public Sub F1_DatenbankCheckFolgtDerIni()
+    Public Sub DatenbankCheckFolgtDerIni()
         Dim Vorhanden = NeueDatenbank("Vorhanden.mdb")
         Ini.IniSchreibe("Standard", "Projektdatenbank", Vorhanden, FL.ProgrammIni)
         FL.Datenbank.DataSource = ""
@@ -86,7 +86,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F2_NeueProjektdatenbankWirdDasAktuelleProjekt()
+    Public Sub NeueProjektdatenbankWirdDasAktuelleProjekt()
         If Not File.Exists(Path.Combine(Windows.Forms.Application.StartupPath, "ressource.mdb")) Then File.Copy(Vorlage, Path.Combine(Windows.Forms.Application.StartupPath, "ressource.mdb"))
         Dim Datei = Path.Combine(Ordner, "neu", "Zweites Projekt.mdb")
         Assert.True(FL.Datenbank.DatenbankNeuanlage(Datei, False))
@@ -97,7 +97,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F3_KeineFileLoggerDatenbankWirdAbgelehnt()
+    Public Sub KeineFileLoggerDatenbankWirdAbgelehnt()
         Dim Text = Path.Combine(Ordner, "text.mdb")
         File.WriteAllText(Text, "keine Datenbank")
         Assert.False(FL.Datenbank.CheckDatenbank(Text))
@@ -111,7 +111,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F5_ProjektGruppeUndProfilBekommenIhrenPfad()
+    Public Sub ProjektGruppeUndProfilBekommenIhrenPfad()
         NeueDatenbank("profile.mdb")
         Dim Projekt = FL.Datenbank.ProfilNeuanlage(1, True, 2, "Sicherung Bücher")
         ' NeueGruppe and NeuesProfil hold the shared reader open on the parent row while they call it.
@@ -131,7 +131,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F5_FastSynchOhneElternSortiertNachDerWurzel()
+    Public Sub FastSynchOhneElternSortiertNachDerWurzel()
         NeueDatenbank("fastsynch.mdb")
         Dim Id = FL.Datenbank.ProfilNeuanlage(-1, False, 2, "FastSynch")
         Assert.Equal(CStr(Id), Wert("SELECT profil_path FROM profile WHERE profil_id=" & Id))
@@ -140,7 +140,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F4_OptimierungErstNachVerdoppelung()
+    Public Sub OptimierungErstNachVerdoppelung()
         Dim Datei = NeueDatenbank("optimierung.mdb")
         ' The first check notes the size; compacting is not due.
         Assert.False(FL.Datenbank.PrüfeDatenbankoptimierung(False))
@@ -155,7 +155,7 @@ Public Class FileLoggerTests
     End Sub
 
     <Fact>
-    Public Sub F21_OptionenWerdenGespeichertUndWiederGelesen()
+    Public Sub OptionenWerdenGespeichertUndWiederGelesen()
         Using F As New FL.Einstellungen
             F.Show()
             F.MyVorÜberschreibeInPapierkorb.Checked = True
@@ -173,7 +173,7 @@ Public Class FileLoggerTests
         End Using
     End Sub
 
-    ' ---- FileLogger.exe started from the install folder and driven through its window (F6, F19, F20, F22, F24) ----
+    ' ---- FileLogger.exe started from the install folder and driven through its window ----
 
     ' A home of its own: the ini with the given [Standard] lines, LiveUpdate's check frequency
     ' (-1 no check, 0 at each start with the last check long ago), and an xdg-open that notes what it opens.
@@ -265,10 +265,10 @@ Public Class FileLoggerTests
         Return Id
     End Function
 
-    ' F6: Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it; for its group "Synchronstatus ... zurücksetzen"
+    ' Bearbeiten > Eigenschaften opens the profile's properties, F2 renames it; for its group "Synchronstatus ... zurücksetzen"
     ' forgets the stored files and Löschen deletes it with its profiles.
     <Fact>
-    Public Sub F6_EigenschaftenUmbenennenZuruecksetzenLoeschen()
+    Public Sub EigenschaftenUmbenennenZuruecksetzenLoeschen()
         Dim Heim = NeuesHeim(-1)
         Dim Db = NeuesProjekt(Heim)
         Try
@@ -300,10 +300,10 @@ Public Class FileLoggerTests
             Beende(Heim)
         End Try
     End Sub
-    ' F19: Bearbeiten > Verknüpfung erstellen starts FLL for the selected profile (the shortcut it saves is the effect);
+    ' Bearbeiten > Verknüpfung erstellen starts FLL for the selected profile (the shortcut it saves is the effect);
     ' Datei > Verknüpfungen lists and runs it (the profile's compare writes its log); "Verknüpfungen bearbeiten..." starts FLL's file choice.
     <Fact>
-    Public Sub F19_VerknuepfungErstellenStartenBearbeiten()
+    Public Sub VerknuepfungErstellenStartenBearbeiten()
         Dim Heim = NeuesHeim(-1)
         Dim Db = NeuesProjekt(Heim)
         Dim Link = Path.Combine(Heim, ".config", "FileLogger", "Verknüpfungen", "Dokumente.filelogger")
@@ -331,10 +331,10 @@ Public Class FileLoggerTests
     Private Sub Verknüpfungsmenü(Haupt As String, Tasten As String)
         Menü(Haupt, "mousemove 44 35 click 1", "key --delay 150 Up Up Right", "key --delay 150 " & Tasten)
     End Sub
-    ' F20: Aktionen > Aufräumen > leere Ordner löschen (the folder offered is the last one chosen, from the ini) deletes the
+    ' Aktionen > Aufräumen > leere Ordner löschen (the folder offered is the last one chosen, from the ini) deletes the
     ' empty folders below it and logs them; Papierkörbe leeren empties the trash.
     <Fact>
-    Public Sub F20_LeereOrdnerUndPapierkorb()
+    Public Sub LeereOrdnerUndPapierkorb()
         Dim Heim = NeuesHeim(-1)
         NeuesProjekt(Heim)
         Dim Ordner = Path.Combine(Heim, "aufräumen")
@@ -364,10 +364,10 @@ Public Class FileLoggerTests
             Beende(Heim)
         End Try
     End Sub
-    ' F22: the check at start finds a component newer than the installed one in the list at [Standard] UpdateUrl and,
+    ' The check at start finds a component newer than the installed one in the list at [Standard] UpdateUrl and,
     ' confirmed, starts LiveUpdate.exe on that list; Hilfe > LiveUpdate starts it again.
     <Fact>
-    Public Sub F22_UpdatePruefungBeimStartUndAusDemMenue()
+    Public Sub UpdatePruefungBeimStartUndAusDemMenue()
         Dim Server = NeuerOrdner("updateliste")
         File.WriteAllText(Path.Combine(Server, "update.lst"), "/komponente:Probe /kategorie:alle /version:1.0.0 /vergleich:fehlt_" & Guid.NewGuid().ToString("N") & ".txt /url:http://127.0.0.1:2680/probe.txt /ziel:" & vbLf)
         Dim Heim = NeuesHeim(0, "UpdateUrl=http://127.0.0.1:2680/update.lst")
@@ -415,10 +415,10 @@ Public Class FileLoggerTests
         Next
         Assert.True(Warte(Function() Xdotool("search --onlyvisible --name ""^FileLogger - LiveUpdate$""", 5) = ""))
     End Sub
-    ' F22: a FileLogger.exe of another date in the folder [Standard] UpdateOrdnerLokal makes the start hand over to
+    ' A FileLogger.exe of another date in the folder [Standard] UpdateOrdnerLokal makes the start hand over to
     ' DBW.exe (local update), which copies the folder's newer files into the program folder.
     <Fact>
-    Public Sub F22_LokalesUpdateStartetDBW()
+    Public Sub LokalesUpdateStartetDBW()
         Dim Lokal = NeuerOrdner("lokal")
         Dim Name = "probe_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
         File.WriteAllText(Path.Combine(Lokal, "FileLogger.exe"), "alt")
@@ -441,11 +441,11 @@ Public Class FileLoggerTests
             File.Delete(Ziel)
         End Try
     End Sub
-    ' F24: after a run with errors ([Standard] Fehler) the start says so, opens Logfiles/fehler.log and deletes it on Ja;
+    ' After a run with errors ([Standard] Fehler) the start says so, opens Logfiles/fehler.log and deletes it on Ja;
     ' the log of the last unattended run ([Standard] LetztesLogfile) is offered and opened once; Extras > Logfiles opens
     ' the folder. What the program opens goes to xdg-open (the home's own, which notes it).
     <Fact>
-    Public Sub F24_FehlerlogLetztesLogUndLogordner()
+    Public Sub FehlerlogLetztesLogUndLogordner()
         Dim Heim = NeuesHeim(-1, "Fehler=True")
         NeuesProjekt(Heim)
         Dim Logfiles = Path.Combine(Heim, ".config", "FileLogger", "Logfiles")

@@ -11,7 +11,7 @@ Public Class FtpTests
     Const Benutzer As String = "fltest"
     Const Passwort As String = "Geheim1"
 
-    ' P1: pattern, recursion, delete after download, dated backups (old day folder removed), result and log.
+    ' Pattern, recursion, delete after download, dated backups (old day folder removed), result and log.
     <Fact>
     Public Sub SftpDownload()
         Dim Server = NeuerOrdner("sftpdl")
@@ -47,7 +47,7 @@ Public Class FtpTests
         Assert.Equal("False", Ergebnis())
     End Sub
 
-    ' P2: the local tree lands under remotepath.
+    ' The local tree lands under remotepath.
     <Fact>
     Public Sub SftpUpload()
         Dim Server = NeuerOrdner("sftpup")
@@ -63,7 +63,7 @@ Public Class FtpTests
         Assert.Equal("x2", File.ReadAllText(Path.Combine(Server, "ziel", "neu", "sub", "x2.txt")))
     End Sub
 
-    ' P3: without a password the login dialog asks for it, then the download runs.
+    ' Without a password the login dialog asks for it, then the download runs.
     <Fact>
     Public Sub LoginDialog()
         Dim Server = NeuerOrdner("sftplogin")
@@ -80,7 +80,7 @@ Public Class FtpTests
         Assert.Equal("a", File.ReadAllText(Path.Combine(Lokal, "data", "a.txt")))
     End Sub
 
-    ' P4: HapakUpdater.ini holds the encrypted access; version asked, hapak.zip saved as Downloads/Hapak/hapak_<version>.zip.
+    ' HapakUpdater.ini holds the encrypted access; version asked, hapak.zip saved as Downloads/Hapak/hapak_<version>.zip.
     <Fact>
     Public Sub HapakUpdater()
         Dim Server = NeuerOrdner("hapak")
@@ -105,7 +105,7 @@ Public Class FtpTests
         Assert.False(Directory.Exists(Path.Combine(Home, "Downloads", "HapakTemp")))
     End Sub
 
-    ' F15: an FTP upload profile uploads new and changed files, deletes on the server what is gone locally,
+    ' An FTP upload profile uploads new and changed files, deletes on the server what is gone locally,
     ' and a further compare finds nothing.
     <Fact>
     Public Sub FtpUploadProfil()
@@ -128,7 +128,7 @@ Public Class FtpTests
         Assert.Equal("zwei neu", File.ReadAllText(Path.Combine(Server, "ziel", "sub", "zwei.txt")))
     End Sub
 
-    ' F15 with ftp_packen, ftp_zippen and ftp_setdate Original: each folder's files go up as file.zip, compressed to
+    ' With ftp_packen, ftp_zippen and ftp_setdate Original: each folder's files go up as file.zip, compressed to
     ' file.zip.gz by gzip.exe, with the unpack script, which
     ' the project URL (php on 127.0.0.1:8093 over the FTP folder) unpacks; the files keep their dates, nothing else stays.
     <Fact>
@@ -206,7 +206,7 @@ Public Class FtpTests
         End Try
     End Sub
 
-    ' F16: an SFTP sync profile carries new and changed files both ways, then finds nothing more.
+    ' An SFTP sync profile carries new and changed files both ways, then finds nothing more.
     <Fact>
     Public Sub FtpSynchronisationProfil()
         Dim Server = NeuerOrdner("ftpsync")
@@ -230,7 +230,7 @@ Public Class FtpTests
         Assert.Equal("r neu", File.ReadAllText(Path.Combine(Lokal, "r.txt")))
     End Sub
 
-    ' F17: an FTP download profile (plain FTP: sftp off) fetches the server's tree and deletes locally what the server no longer has.
+    ' An FTP download profile (plain FTP: sftp off) fetches the server's tree and deletes locally what the server no longer has.
     <Fact>
     Public Sub FtpDownloadProfil()
         Dim Server = NeuerOrdner("ftpdown")

@@ -59,7 +59,7 @@ Public Class HelperProgramsTests
     End Function
 
     <Fact>
-    Public Sub W1_Update_BautAusVorlageNeuUndUebernimmtDaten()
+    Public Sub Update_BautAusVorlageNeuUndUebernimmtDaten()
         Ausfuehren(Db, "UPDATE Admin SET major=1")
         StarteIn(InstallOrdner, "dbw.exe", """projekt:FileLogger|" & Luc & "|db:" & Db & "|aktion:0|major:2|minor:1|build:5""")
         Assert.Equal("Urlaubsfotos", Wert(Db, "SELECT profil FROM Profile WHERE profil_id=7"))
@@ -70,7 +70,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W2_W7_Komprimieren_UebernimmtNeueDatenbankUndStartetNeu()
+    Public Sub Komprimieren_UebernimmtNeueDatenbankUndStartetNeu()
         Dim Neu = Path.Combine(Ordner, "FileLoggerNeu.mdb")
         File.Copy(Db, Neu)
         Ausfuehren(Neu, "UPDATE Profile SET profil='Neu' WHERE profil_id=7")
@@ -86,7 +86,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W2_OhneRestart_StartetNichtsNeu()
+    Public Sub OhneRestart_StartetNichtsNeu()
         Directory.CreateDirectory(Path.Combine(Ordner, "LiveUpdate Fehler"))
         File.WriteAllText(Path.Combine(Ordner, "LiveUpdate Fehler", "neustart.txt"), "")
         StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|projektini:" & Path.Combine(Ordner, "x.ini") & "|db:" & Db & "|aktion:1""")
@@ -96,7 +96,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W3_Reparieren_TraegtDatenbankInIniEin()
+    Public Sub Reparieren_TraegtDatenbankInIniEin()
         Dim Ini = Path.Combine(Ordner, "FileLogger.ini")
         Assert.Equal(0, StarteIn(Ordner, "dbw.exe", """projekt:FileLogger|" & Luc & "|projektini:" & Ini & "|db:" & Db & "|aktion:2""", "^dbw  Info$"))
         Assert.Equal(Db, Dallemex.Ini.IniLese("FileLogger", "Projektdatenbank", "", Ini))
@@ -104,7 +104,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W4_LokalesLiveUpdate_KopiertNeuereDateienOhneAusnahmen()
+    Public Sub LokalesLiveUpdate_KopiertNeuereDateienOhneAusnahmen()
         Dim Quelle = NeuerOrdner("lokal")
         Dim Name = "probe_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
         Directory.CreateDirectory(Path.Combine(Quelle, "Hilfe"))
@@ -121,7 +121,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W5_VersionsPruefung_TraegtOrdnerUndThumbnailsInNeueVersionUm()
+    Public Sub VersionsPruefung_TraegtOrdnerUndThumbnailsInNeueVersionUm()
         ' A Thumbnail database of version 1 and the new one of version 2 (ordner with one column more, one template row).
         Dim Alt = Path.Combine(Ordner, "Thumbnails.cft"), Neu = Path.Combine(Ordner, "ThumbnailsNeu.cft")
         For Each D In {Alt, Neu}
@@ -145,7 +145,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub W6_Wiederherstellen_KopiertSicherungZurueck()
+    Public Sub Wiederherstellen_KopiertSicherungZurueck()
         Dim Sicherung = Path.Combine(Ordner, "Sicherung.mdb")
         File.Copy(Db, Sicherung)
         Ausfuehren(Db, "DELETE * FROM Profile WHERE profil_id=7")
@@ -154,7 +154,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub K1_DBK_KomprimiertDieProjektdatenbank()
+    Public Sub DBK_KomprimiertDieProjektdatenbank()
         Ausfuehren(Db, "CREATE TABLE Ballast ( x TEXT )")
         For i = 1 To 200
             Ausfuehren(Db, "INSERT INTO Ballast ( x ) VALUES ( '" & New String("x"c, 5000) & "' )")
@@ -167,7 +167,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub U1_U2_U4_LiveUpdate_LaedtNurNeuereKomponentenUndMerktFrequenz()
+    Public Sub LiveUpdate_LaedtNurNeuereKomponentenUndMerktFrequenz()
         Dim Server = NeuerOrdner("updateserver")
         Dim Name = "LU_" & Guid.NewGuid().ToString("N").Substring(0, 6) & ".txt"
         File.WriteAllText(Path.Combine(Server, Name), "neu")
@@ -197,7 +197,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub U3_LiveUpdate_LaedtNeuesSetupUndFuehrtEsAus()
+    Public Sub LiveUpdate_LaedtNeuesSetupUndFuehrtEsAus()
         ' The "setup" is LUC.exe: run in LiveUpdate's folder, it moves the staged marker there.
         Dim Server = NeuerOrdner("setupserver")
         Dim Ziel = "setup_" & Guid.NewGuid().ToString("N").Substring(0, 6)
@@ -220,7 +220,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub C1_LUC_VerschiebtBereitgelegteDateienUndStartetProgramm()
+    Public Sub LUC_VerschiebtBereitgelegteDateienUndStartetProgramm()
         Directory.CreateDirectory(Path.Combine(Ordner, "LiveUpdate Fehler", "Hilfe"))
         File.WriteAllText(Path.Combine(Ordner, "LiveUpdate Fehler", "Hilfe", "a.txt"), "neu")
         ' The program to start: LUC itself, which ends at once without a staging folder.
@@ -230,7 +230,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub C2_LUC_KillLoeschtDieDatei()
+    Public Sub LUC_KillLoeschtDieDatei()
         File.WriteAllText(Path.Combine(Ordner, "flsdown"), "")
         StarteIn(Ordner, "luc.exe", """kill|flsdown""")
         Assert.False(File.Exists(Path.Combine(Ordner, "flsdown")))
@@ -249,7 +249,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub D1_D4_ShutDown_ZaehltHerunterUndMeldetDemStandIn()
+    Public Sub ShutDown_ZaehltHerunterUndMeldetDemStandIn()
         Dim Vorher = Protokollzeilen().Length
         ' energiesparen suspends and ends; abmelden asks WMI to log off and waits there.
         StarteIn(InstallOrdner, "Shutdown.exe", "energiesparen:2")
@@ -264,10 +264,10 @@ Public Class HelperProgramsTests
         Assert.Contains("Win32Shutdown 4 Abmelden erzwungen", Protokollzeilen()(Vorher + 1))
     End Sub
 
-    ' F23, S1: Info... starts FLI.exe in the program folder: FileLogger's about box with the licence state and the
+    ' Info... starts FLI.exe in the program folder: FileLogger's about box with the licence state and the
     ' version of each component beside it; OK ends it.
     <Fact>
-    Public Sub F23_S1_Info_ZeigtLizenzUndKomponenten()
+    Public Sub Info_ZeigtLizenzUndKomponenten()
         Using P = StarteProgramm("FLI.exe", "")
             Try
                 Assert.True(Warte(Function() Xdotool("search --name ""^FileLogger - Version 3\.0\.0\.0""") <> "", 60))
@@ -282,7 +282,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub D2_ShutDown_KontextmenueWaehltNeustart()
+    Public Sub ShutDown_KontextmenueWaehltNeustart()
         Dim Vorher = Protokollzeilen().Length
         Using F As New ShutDown.ShutDown
             Dim Menue = GetType(ShutDown.ShutDown).GetField("_CMNeustart", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)
@@ -293,7 +293,7 @@ Public Class HelperProgramsTests
     End Sub
 
     <Fact>
-    Public Sub D3_Einstellungen_SchreibenWochentagUndProzesse()
+    Public Sub Einstellungen_SchreibenWochentagUndProzesse()
         Dim Alt = Dallemex.Ini.ProgrammIniDatei
         Dallemex.Ini.ProgrammIniDatei = Path.Combine(Ordner, "ShutDown.ini")
         Try
@@ -313,7 +313,7 @@ Public Class HelperProgramsTests
         End Try
     End Sub
     <Fact>
-    Public Sub D4_Schlafen_WartetSolangeEinGelisteterProzessLaeuft()
+    Public Sub Schlafen_WartetSolangeEinGelisteterProzessLaeuft()
         ' ShutDown reads its INI and the stand-in writes its record below HOME: a HOME of this test's own.
         Dim Heim = NeuerOrdner("heim")
         Dim Protokoll = Path.Combine(Heim, ".local", "share", "FileLogger", "shutdown-standin.log")

@@ -31,7 +31,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub L1_NeueVerknuepfungFuerProfil()
+    Public Sub NeueVerknuepfungFuerProfil()
         Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Dokumente", Home)
             Taste("Verkn.*pfung erstellen", "Return", AddressOf Speichern)
             Taste("Verkn.*pfung speichern", "Return", Function() P.HasExited)
@@ -42,7 +42,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub L2_VerknuepfungBearbeiten()
+    Public Sub VerknuepfungBearbeiten()
         ' As FLS's "Bearbeiten" starts it: the switches are read, OK writes them back to the same file in FLL's order.
         Dim Link = Links & "Backup.filelogger"
         File.WriteAllText(Link, "/profil:3 /timer:07_30 /db:" & Db & " /autostart /drives:e:_f: /emailto1:a@example.org /smtpserver:127.0.0.1:25 /user:u /passwort:" & MyStrings.Verschlüsseln(Schlüssel, "Geheim") & vbCrLf)
@@ -57,7 +57,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub L3_TestmailUeberSmtp()
+    Public Sub TestmailUeberSmtp()
         Dim Ausgabe As New System.Text.StringBuilder
         Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:2596", 2596, Ausgabe), F As New FLL.myVerknüpfung
             Element(F, "EmailTo1").Text = "an@example.org"
@@ -80,7 +80,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub L4_ProfilAusDerDatenbankWaehlen()
+    Public Sub ProfilAusDerDatenbankWaehlen()
         ' The profile list comes from the database (Büro, Dokumente, Fotos by path); the next one after Dokumente is Fotos.
         Using P = StarteProgramm("FLL.exe", "/db:" & Db & " /profil:3 /profilname:Auswahl", Home)
             Taste("Verkn.*pfung erstellen", "Tab Down Return", AddressOf Speichern)
@@ -91,7 +91,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub S1_S2_TraymenueMitVerknuepfungen()
+    Public Sub TraymenueMitVerknuepfungen()
         File.WriteAllText(Links & "Backup.filelogger", "/db:" & Db & " /profil:3 /timer:07_30" & vbCrLf)
         Directory.CreateDirectory(AppData & "profile")
         File.WriteAllText(AppData & "profile/Firma.mdb", "")
@@ -109,7 +109,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub S3_ZeitplanNachUhrzeitUndWochentag()
+    Public Sub ZeitplanNachUhrzeitUndWochentag()
         Dim Tage = " /timermo:True /timerdi:True /timermi:True /timerdo:True /timerfr:True /timersa:True /timerso:True"
         File.WriteAllText(Links & "Heute.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:24" & vbCrLf)
         File.WriteAllText(Links & "Vorbei.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:0" & vbCrLf)
@@ -131,7 +131,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub S3_NaechsterTagNachWochentagen()
+    Public Sub NaechsterTagNachWochentagen()
         Dim Tage = {"Montag", "Dienstag", "Mittwoch", "Donnerstag", "Freitag", "Samstag", "Sonntag"}
         Dim Heute = Weekday(Now, FirstDayOfWeek.Monday) - 1
         Using F = Tray()
@@ -145,7 +145,7 @@ Public Class ShortcutTests
     End Sub
 
     <Fact>
-    Public Sub S4_LaufwerkErscheint()
+    Public Sub LaufwerkErscheint()
         Dim Mount = NeuerOrdner("laufwerk")
         Directory.CreateDirectory(Path.Combine(Mount, "E"))
         Directory.CreateDirectory(Path.Combine(Mount, "stick"))
@@ -169,9 +169,9 @@ Public Class ShortcutTests
         End Using
     End Sub
 
-    ' S5: the tray program runs once (a second one ends at its start) and ends on the file flsdown.
+    ' The tray program runs once (a second one ends at its start) and ends on the file flsdown.
     <Fact>
-    Public Sub S5_EinmalUndEndetMitFlsdown()
+    Public Sub EinmalUndEndetMitFlsdown()
         BeendeTrayProgramme()
         Using P = StarteProgramm("FLS.exe", "", Home)
             WarteAufTrayProgramm()

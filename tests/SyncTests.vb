@@ -60,7 +60,7 @@ Public Class SyncTests
         End Using
     End Function
 
-    ' F7, F11: the first run copies the new files both ways; in the second each status is done as the SQL decides it:
+    ' The first run copies the new files both ways; in the second each status is done as the SQL decides it:
     ' changed left -> right, changed right -> left, deleted left -> deleted right, deleted right -> deleted left.
     <Fact>
     Public Sub ZweiWegeSynchronisation()
@@ -86,7 +86,7 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
-    ' F9-F11 in the window: started with /profil: the program compares and lists; "alle Dateien > alle Quellen
+    ' In the window: started with /profil: the program compares and lists; "alle Dateien > alle Quellen
     ' wiederherstellen" decides for every file; F10 then copies as decided (the changed source is taken back from
     ' the target, the new source still goes over) and the program ends.
     <Fact>
@@ -119,7 +119,7 @@ Public Class SyncTests
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu ü.txt")))
     End Sub
 
-    ' F8: the mirror copies new and changed sources and deletes what the target holds beyond the source.
+    ' The mirror copies new and changed sources and deletes what the target holds beyond the source.
     <Fact>
     Public Sub Spiegelung()
         Schreibe(Path.Combine(Links, "Unter ordner", "neu.txt"), "neu")
@@ -138,7 +138,7 @@ Public Class SyncTests
         Assert.False(Directory.Exists(Links & " fehlt"))
     End Sub
 
-    ' F8 /directcopy: the mirror copies straight from the source's listing and deletes what the target holds beyond it.
+    ' /directcopy: the mirror copies straight from the source's listing and deletes what the target holds beyond it.
     ' A file that can't be written (its older copy in the target on a read-only mount, the first one listed) is
     ' skipped alone.
     <Fact>
@@ -164,7 +164,7 @@ Public Class SyncTests
         Next
     End Sub
 
-    ' F18 /shutdown: after the run Shutdown.exe counts down and asks for standby, which the stand-in only records.
+    ' /shutdown: after the run Shutdown.exe counts down and asks for standby, which the stand-in only records.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitShutdown()
         Schreibe(Path.Combine(Links, "a.txt"), "a")
@@ -178,7 +178,7 @@ Public Class SyncTests
         Assert.Contains("Shutdown.exe SetSuspendState Suspend", File.ReadAllText(Protokoll))
     End Sub
 
-    ' F8, F13: a mirror with generations writes each run into the next generation folder beside the target
+    ' A mirror with generations writes each run into the next generation folder beside the target
     ' (Linux paths have no drive letter: "<target>Gen <n>") and lists it for the restore menu. A profile whose path
     ' only begins with the same text (1.30 beside 1.3) keeps its target.
     <Fact>
@@ -204,7 +204,7 @@ Public Class SyncTests
         Datenbank.DBC()
     End Sub
 
-    ' F18: a shortcut file after the run is handed on to LinkStart.exe, which runs its profile (here the mirror
+    ' A shortcut file after the run is handed on to LinkStart.exe, which runs its profile (here the mirror
     ' with generations) once this run has ended.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitFolgeverknuepfung()
@@ -219,7 +219,7 @@ Public Class SyncTests
         Assert.Equal("a", File.ReadAllText(Path.Combine(Rechts & "Gen 1", "a.txt")))
     End Sub
 
-    ' F18: a program before and a URL after run (the URL through flb.exe), the run synchronises, writes its log and
+    ' A program before and a URL after run (the URL through flb.exe), the run synchronises, writes its log and
     ' mails it (zipped past /logfilesize) to the SMTP server of /smtpserver, then ends.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitMail()
@@ -251,7 +251,7 @@ Public Class SyncTests
         Assert.DoesNotContain("Subject: Fehler bei", Text(Post))
     End Sub
 
-    ' F18: a log under /logfilesize goes with the mail as it is, and stays writable, whether the mail went or not: the
+    ' A log under /logfilesize goes with the mail as it is, and stays writable, whether the mail went or not: the
     ' lines after the mail are in it.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitAngehängtemLog()
@@ -312,7 +312,7 @@ Public Class SyncTests
         Next
     End Sub
 
-    ' F8 drive rotation: with the target's drive K: missing the mirror goes to the first alternative of /drives:;
+    ' Drive rotation: with the target's drive K: missing the mirror goes to the first alternative of /drives:;
     ' /drivearound takes the drives in turn and logs each choice.
     <Fact>
     Public Sub SpiegelungMitLaufwerkswechsel()
@@ -336,7 +336,7 @@ Public Class SyncTests
         End Try
     End Sub
 
-    ' F8 /directcopy onto a full drive (a 1 MB mount named Q): the run ends as a full disk by the free space of the
+    ' /directcopy onto a full drive (a 1 MB mount named Q): the run ends as a full disk by the free space of the
     ' target's drive and deletes nothing on the incomplete target.
     <Fact>
     Public Sub DirectCopyAufVollesLaufwerk()
@@ -356,7 +356,7 @@ Public Class SyncTests
         End Try
     End Sub
 
-    ' F8, F13 root mode: each run writes into "<suffix> <n>" at the root of the target's drive and lists it in
+    ' Root mode: each run writes into "<suffix> <n>" at the root of the target's drive and lists it in
     ' Generationen_<profile>_<letter>.log and in the list on the drive.
     <Fact>
     Public Sub GenerationenImLaufwerk()
