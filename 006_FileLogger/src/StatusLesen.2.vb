@@ -133,7 +133,7 @@ Partial Public Class StatusLesen
 
         ' Generation rotation works on a single drive root. A mirror with generations is therefore
         ' refused when the profiles under this path point to more than one drive letter.
-        If (MySynchronTyp = 2) And (cmdProfil > 0) And (cmdGenerationen > 1) Then
+        If (MySynchronTyp = SynchronTyp.Spiegelung) And (cmdProfil > 0) And (cmdGenerationen > 1) Then
             Datenbank.Sql("SELECT Left([zielordner],1) AS Ausdr1")
             Datenbank.Sql("FROM Profile")
             Datenbank.Sql("WHERE (((Profile.profil_path) Like '" & Replace(ProfilString, "'", "''") & "%') AND ((Profile.zielordner) Is Not Null))")
@@ -399,7 +399,7 @@ Weiter:
         End If
 
         'Manipulierung bei Generationssicherung
-        If MySynchronTyp = 2 And (cmdGenerationen > 1 Or cmdGenerationenFullHD) Then
+        If MySynchronTyp = SynchronTyp.Spiegelung And (cmdGenerationen > 1 Or cmdGenerationenFullHD) Then
 
             If cmdDriveNeu <> "" Then
                 Laufwerk = cmdDriveNeu.Substring(0, 1)
@@ -738,7 +738,7 @@ Weiter:
             Datenbank.Sql("SELECT Count(*) AS anzahl")
             Datenbank.Sql("FROM PofilePool INNER JOIN Profile ON PofilePool.profil_id = Profile.profil_id")
 
-            If MySynchronTyp = 2 Then
+            If MySynchronTyp = SynchronTyp.Spiegelung Then
                 Datenbank.Sql("WHERE ZielIstSystemordner=" & 2)
             Else
                 Datenbank.Sql("WHERE (((Profile.QuelleIstSystemordner)=" & 2 & " )) OR (((Profile.ZielIstSystemordner)=" & 2 & "));")
@@ -771,7 +771,7 @@ Weiter:
 
         Select Case MySynchronTyp
 
-            Case 1
+            Case SynchronTyp.Synchronisation
                 If Synchronisieren() = 0 Then
                     If Abbruch = True Then
                         GoTo Fehler
@@ -782,7 +782,7 @@ Weiter:
                     End If
                 End If
 
-            Case 2
+            Case SynchronTyp.Spiegelung
                 If cmdDirectCopy And cmdDirectCopyStart Then
 
                 ElseIf cmdDirectCopy Then
@@ -803,7 +803,7 @@ Weiter:
 
                 End If
 
-            Case 3
+            Case SynchronTyp.FtpUpload
                 cmdDirectCopy = False
                 FtpUpload()
 
@@ -811,7 +811,7 @@ Weiter:
                     GoTo Fehler
                 End If
 
-            Case 5
+            Case SynchronTyp.FtpDownloads
                 If FtpDownloads() = 0 Then
 
                     If Abbruch = True Then
@@ -824,7 +824,7 @@ Weiter:
 
                 End If
 
-            Case 4
+            Case SynchronTyp.FtpSynchronisation
 
                 If FtpSynchronisation() = 0 Then
 
