@@ -144,7 +144,7 @@ Partial Public Class FileLogger
                 End If
             End If
         Catch ex As Exception
-            Msg("Die Übernahme der alten Projektdaten ist fehlgeschlagen.##" & ex.Message, 3, 0, 0, "", "", False, "", False)
+            Msg("Die Übernahme der alten Projektdaten ist fehlgeschlagen.##" & ex.Message, Stil.Fehler, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
             Exit Sub
         End Try
 

@@ -140,7 +140,7 @@ Partial Public Class StatusLesen
             Datenbank.Ds.Read()
             ' Zero means no file is new, changed or deleted.
             If Datenbank.Ds("anzahl") = 0 Then
-                Msg("Alle Dateien sind auf aktuellem Stand.", 0, 0, 0, "", "", False, "", False)
+                Msg("Alle Dateien sind auf aktuellem Stand.", Stil.Info, Buttons.Standard, ButtonDefault.Button1, "", "", False, "", False)
             End If
         End If
         status(False)
