@@ -308,6 +308,22 @@ Public Class HelperProgramsTests
             ' ShutDown.vb:115 and 302 read the day this way.
             Assert.True(CBool(Dallemex.Ini.IniLese("Ausschalten", Format(Now(), "ddd"), False)))
             Assert.Equal("backup;rsync", Dallemex.Ini.IniLese("ShutDown", "Prozesse"))
+            ' The day's key turns sleep into shutdown only for mode 99, after the settings as at the start: mode 98 stays.
+            Dim Modul = GetType(ShutDown.ShutDown).Assembly.GetType("ShutDown.Standard")
+            Modul.GetField("ShutDownAktion").SetValue(Nothing, 98L)
+            Modul.GetField("ShutDownAktionBeiStart").SetValue(Nothing, 98L)
+            Dim Schliesser As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler Schliesser.Tick, Sub()
+                                            For Each D In System.Windows.Forms.Application.OpenForms.OfType(Of ShutDown.Einstellungen).ToArray
+                                                D.DialogResult = System.Windows.Forms.DialogResult.Cancel
+                                            Next
+                                        End Sub
+            Using S As New ShutDown.ShutDown
+                Schliesser.Start()
+                GetType(ShutDown.ShutDown).GetMethod("LabelEinstellungen_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(S, {Nothing, EventArgs.Empty})
+                Schliesser.Stop()
+            End Using
+            Assert.Equal(98L, CLng(Modul.GetField("ShutDownAktion").GetValue(Nothing)))
         Finally
             Dallemex.Ini.ProgrammIniDatei = Alt
         End Try

@@ -87,6 +87,10 @@ Public Class LibraryTests
             Assert.NotEqual("", FileLoggerRuntime.Lösche.Fehlermeldung)
             FileLoggerRuntime.Lösche.Papierkorb(False)
             Assert.Empty(Directory.GetFileSystemEntries(Path.Combine(Ordner, "Trash", "files")))
+            ' A folder goes without its contents too.
+            Dim Leer = Directory.CreateDirectory(Path.Combine(Ordner, "leer")).FullName
+            FileLoggerRuntime.Lösche.Ordner(Leer, False, False)
+            Assert.False(Directory.Exists(Leer))
         Finally
             Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
         End Try

@@ -114,6 +114,8 @@ Public Class ShortcutTests
         File.WriteAllText(Links & "Heute.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:24" & vbCrLf)
         File.WriteAllText(Links & "Vorbei.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage & " /timerwait:0" & vbCrLf)
         File.WriteAllText(Links & "Nie.filelogger", "/db:" & Db & " /profil:3 /timer:00_00" & Tage.Replace("True", "False") & " /timerwait:24" & vbCrLf)
+        ' A shortcut whose database has gone: its day is noted as failed, and the tray program goes on.
+        File.WriteAllText(Links & "Verschoben.filelogger", "/db:" & Db & ".weg /profil:3 /timer:00_00" & Tage & " /timerwait:24" & vbCrLf)
         Using F = Tray()
             ' One shortcut is started per pass; the second pass takes the rest.
             Aufruf(F, "Timer_Tick", Nothing, EventArgs.Empty)
@@ -125,8 +127,10 @@ Public Class ShortcutTests
             Assert.Equal(Tag, CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Vorbei", "", F.ProgrammIni)))
             Assert.Equal("False", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Vorbei_Status", "", F.ProgrammIni)))
             Assert.Equal("", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Nie", "", F.ProgrammIni)))
-            ' The start itself is FileLogger.exe beside FLS.exe, which the test host has not.
-            Assert.Single(Meldungen)
+            Assert.StartsWith("Fehler: Datenbank nicht gefunden", CStr(Ini.IniLese("Systray", "LetzteSynchronisation_Verschoben_Meldung", "", F.ProgrammIni)))
+            ' The missing database is shown; the start itself is FileLogger.exe beside FLS.exe, which the test host has not.
+            Assert.Equal(2, Meldungen.Count)
+            Assert.Contains(Meldungen, Function(m) m.Contains(Db & ".weg"))
         End Using
     End Sub
 

@@ -84,6 +84,8 @@ Public Class SyncTests
         Datenbank.DataSource = Db
         Assert.Equal(2L, Datenbank.DSCount("Dateien"))
         Datenbank.DBC()
+        ' The reading's own CSV files go when its window closes.
+        Assert.Empty(Directory.GetFiles(Path.Combine(Home, ".config", "FileLogger"), "*Dateien.csv", SearchOption.AllDirectories))
     End Sub
 
     ' In the window: started with /profil: the program compares and lists; "alle Dateien > alle Quellen
@@ -273,6 +275,83 @@ Public Class SyncTests
         Schreibe(Path.Combine(Links, "b.txt"), "b")
         Assert.Equal(0, Lauf(3, Mail))
         Assert.Contains("nicht versandt", File.ReadAllText(Directory.GetFiles(Logs, "2*.log").Max()))
+    End Sub
+
+    ' A mirror run with errors (a new file for a target folder on a read-only mount) reports them: the mail, whose
+    ' text points to the error log, carries it; the second recipient's error mail carries the error log, by SMTP and through the mail
+    ' client alike.
+    <Fact>
+    Public Sub UnbeaufsichtigterLaufMitFehlern()
+        Schreibe(Path.Combine(Links, "Unter ordner", "a.txt"), "a")
+        Dim Post As New System.Text.StringBuilder, Mail = " /emailto1:admin@example.org /emailto2:zweit@example.org /emailto2error /sendlogfile /logfilesize:500"
+        Dim Vorher = Now.AddSeconds(-1)
+        Sperre(Path.Combine(Rechts, "Unter ordner"))
+        Try
+            Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, SmtpPort, Post)
+                Try
+                    Lauf(3, Mail & " /smtpserver:127.0.0.1:" & SmtpPort)
+                    Warte(Function() Text(Post).Split({"END MESSAGE"}, StringSplitOptions.None).Length > 2)
+                Finally
+                    Smtp.Kill()
+                    Smtp.WaitForExit()
+                End Try
+            End Using
+            Lauf(3, Mail)
+        Finally
+            Aushängen()
+        End Try
+        Dim Nachrichten = Text(Post).Split({"END MESSAGE"}, StringSplitOptions.None)
+        Assert.Contains("Subject: FileLogger: P3", Nachrichten(0))
+        Assert.Contains("filename=fehler.log", Nachrichten(0))
+        Assert.Contains("Subject: Fehler bei FileLogger: P3", Nachrichten(1))
+        Assert.Contains("filename=fehler.log", Nachrichten(1))
+        Dim Fehlermail = New DirectoryInfo(Path.Combine(Path.GetTempPath(), "SendFileTo")).GetFiles("*.eml").Where(Function(d) d.LastWriteTime >= Vorher).
+            Select(Function(d) File.ReadAllText(d.FullName)).Single(Function(m) m.Contains("To: zweit@example.org"))
+        Assert.Contains("fehler.log", Fehlermail)
+        Assert.Single(Fehlermail.Split(vbLf).Where(Function(z) z.StartsWith("X-Attachment:")))
+    End Sub
+
+    ' A run cancelled in its copy phase (a target folder can't be made on a read-only mount) leaves the deletions it
+    ' has not done unsynchronised.
+    <Fact>
+    Public Sub AbgebrochenerLaufLaesstLoeschungenOffen()
+        For Each Name In {"a.txt", "b.txt", "c.txt"}
+            Schreibe(Path.Combine(Links, Name), Name)
+        Next
+        Assert.Equal(0, Lauf(2))
+        For Each Name In {"a.txt", "b.txt", "c.txt"}
+            File.Delete(Path.Combine(Links, Name))
+        Next
+        Directory.CreateDirectory(Path.Combine(Links, "Unter ordner", "tiefer"))
+        Schreibe(Path.Combine(Links, "Unter ordner", "tiefer", "neu.txt"), "neu")
+        Sperre(Path.Combine(Rechts, "Unter ordner"))
+        Try
+            Using P = Programm(" /profil:2 /autostart")
+                TasteBis("^FileLogger  .*", "Return", Function() P.HasExited)
+            End Using
+        Finally
+            Aushängen()
+        End Try
+        Datenbank.DataSource = Db
+        Assert.True(Datenbank.DBO())
+        Datenbank.DSO("SELECT zieldatei_name, synchronisiert FROM Quelldateien WHERE synchronstatus_aktuell = 7", False)
+        Dim Offen = 0
+        While Datenbank.Ds.Read()
+            If File.Exists(Path.Combine(Rechts, CStr(Datenbank.Ds("zieldatei_name")))) Then
+                Assert.Equal(0, CInt(Datenbank.Ds("synchronisiert")))
+                Offen += 1
+            End If
+        End While
+        Datenbank.DBC()
+        Assert.InRange(Offen, 1, 3)
+    End Sub
+
+    ' The folder, bind-mounted read-only on itself.
+    Private Sub Sperre(Ordner As String)
+        Directory.CreateDirectory(Ordner)
+        Assert.Equal(0, Befehl("mount", "--bind """ & Ordner & """ """ & Ordner & """"))
+        Eingehängt.Add(Ordner)
+        Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Ordner & """"))
     End Sub
 
     ' Drive X: on Linux is a mounted folder named X (as FLS lists drives): a folder bind-mounted on Laufwerke/X.

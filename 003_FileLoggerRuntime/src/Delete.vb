@@ -162,17 +162,15 @@ Public Class Lösche
 
     Public Shared Sub Ordner(ByVal Ordner As String, Optional ByVal Rekursiv As Boolean = True, Optional ByVal ZeigeFehlermeldung As Boolean = True)
 
-        If Rekursiv Then
-            Try
-                ' Passing True also removes all files and subfolders; errors are caught here and
-                ' never reach the caller.
-                System.IO.Directory.Delete(Ordner, Rekursiv)
-            Catch ex As Exception
-                If ZeigeFehlermeldung = True Then
-                    Dallemex.Meldung.Msg(ex.Message, Dallemex.Meldung.Stil.Achtung, Dallemex.Meldung.Buttons.OK, Dallemex.Meldung.ButtonDefault.Button1, "Fehler", "", False, "", False)
-                End If
-            End Try
-        End If
+        Try
+            ' Passing True also removes all files and subfolders; errors are caught here and
+            ' never reach the caller.
+            System.IO.Directory.Delete(Ordner, Rekursiv)
+        Catch ex As Exception
+            If ZeigeFehlermeldung = True Then
+                Dallemex.Meldung.Msg(ex.Message, Dallemex.Meldung.Stil.Achtung, Dallemex.Meldung.Buttons.OK, Dallemex.Meldung.ButtonDefault.Button1, "Fehler", "", False, "", False)
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -957,6 +957,7 @@ FehlerAnmelden:
 
                     Exit Do
                 Else
+                    MarkiereSynchronisiert(Ds.Item("datei_id"))
                     Dallemex.Status.Show(Dallemex.Status.StatusAktion.StatusStep, 100, "", "Status", False, "", "", False, 0, Nothing, False, 0, True)
                 End If
             Loop
@@ -1008,9 +1009,12 @@ FehlerAnmelden:
 
             DropTable("tmp")
 
-            Sql("UPDATE Quelldateien SET Quelldateien.synchronisiert = -1")
-            Sql("WHERE (((Quelldateien.synchronstatus_aktuell)=" & 7 & ")) OR (((Quelldateien.synchronstatus_aktuell)=" & 8 & "));")
-            DBE("", True, True)
+            ' After a cancel the deletions not yet done stay unsynchronised.
+            If Not Abbruch Then
+                Sql("UPDATE Quelldateien SET Quelldateien.synchronisiert = -1")
+                Sql("WHERE (((Quelldateien.synchronstatus_aktuell)=" & 7 & ")) OR (((Quelldateien.synchronstatus_aktuell)=" & 8 & "));")
+                DBE("", True, True)
+            End If
         End If
         DBC()
         '########################################################
@@ -1027,8 +1031,9 @@ FehlerAnmelden:
 
         'Letzte Synchronisation löschen
         If mySynchronTyp = Deklarationen.SynchronTyp.Spiegelung Then
-            ' After a successful run of this type both comparison tables are emptied.
-            Sql("DELETE * FROM Quelldateien;")
+            ' After a successful run of this type both comparison tables are emptied, but for the
+            ' rows still unsynchronised, which the check in FCopy_Activated counts.
+            Sql("DELETE * FROM Quelldateien WHERE synchronisiert=-1;")
             DBE("", True, True)
             Sql("DELETE * FROM Zieldateien;")
             DBE("", True, True)

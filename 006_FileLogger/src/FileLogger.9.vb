@@ -235,7 +235,7 @@ Weiter:
                     Mailtext &= vbCr & vbCr & "Bei der Synchronisation sind Fehler aufgetreten, entnehmen Sie die Informationen der Fehlerprotokolldatei"
                     If File.Exists(AppData & "Logfiles\fehler.log") Then
                         Drop(1) = AppData & "Logfiles\fehler.log"
-                        AnhängeFehler.Add(AppData & "Logfiles\fehler.log")
+                        Anhänge.Add(AppData & "Logfiles\fehler.log")
                     End If
                 End If
             End If
@@ -273,7 +273,7 @@ Weiter:
                     Dallemex.MAPI.EmailSenden("Fehler bei " & AutoStartMailbetreff, Mailtext, cmdEmailTo2, cmdEmailTo1, cmdSmtpServer, cmdUser, cmdPasswort, AnhängeFehler)
 
                 Else
-                    MapiMail("Fehler bei " & AutoStartMailbetreff, Mailtext, cmdEmailTo2, Anhänge)
+                    MapiMail("Fehler bei " & AutoStartMailbetreff, Mailtext, cmdEmailTo2, AnhängeFehler)
                 End If
                 Schreibe(MeinLogfile, "E-Mail-Versand Errorlog: " & Dallemex.MAPI.Versandmeldung, False, True, False, False)
             End If
@@ -291,7 +291,7 @@ Weiter:
                     Dallemex.MAPI.EmailSenden("Fehler bei FileLogger " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo1, cmdEmailTo1, cmdSmtpServer, cmdUser, cmdPasswort, AnhängeFehler)
 
                 Else
-                    MapiMail("Fehler bei FileLogger " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo1, Anhänge)
+                    MapiMail("Fehler bei FileLogger " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo1, AnhängeFehler)
                 End If
                 Schreibe(MeinLogfile, "E-Mail-Versand Errorlog: " & Dallemex.MAPI.Versandmeldung, False, True, False, False)
                 If cmdEmailTo2 <> "" And cmdEmailTo2Error = True Then
@@ -299,7 +299,7 @@ Weiter:
                         Dallemex.MAPI.EmailSenden("Fehler bei " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo2, cmdEmailTo1, cmdSmtpServer, cmdUser, cmdPasswort, AnhängeFehler)
 
                     Else
-                        MapiMail("Fehler bei " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo2, Anhänge)
+                        MapiMail("Fehler bei " & AutoStartMailbetreff, MailtextFehler, cmdEmailTo2, AnhängeFehler)
                     End If
                     Schreibe(MeinLogfile, "E-Mail-Versand Errorlog: " & Dallemex.MAPI.Versandmeldung, False, True, False, False)
                 End If

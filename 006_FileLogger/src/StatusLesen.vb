@@ -228,7 +228,7 @@ Partial Public Class StatusLesen
         On Error Resume Next
         ' Set first, so the running job is told to stop before its CSV files are removed.
         Global.FileLogger.Deklarationen.Abbruch = True
-        Kill("c:\*.csv")
+        Kill(AppData & "Temp\*Dateien.csv")
     End Sub
 
 End Class

@@ -655,11 +655,9 @@ Public Class FormSystray
         For Each bereich In bereiche
             If LCase(bereich).StartsWith("db:") Then
                 cmdDatabase = bereich.Substring(3)
-                ' A missing database ends the whole tray program after the message, not only this
-                ' shortcut.
+                ' A missing database is shown; the callers then skip this shortcut.
                 If Not IO.File.Exists(cmdDatabase) Then
                     Meldung.Msg("Das Profil kann nicht bearbeitet werden, folgende Dateien konnte nicht gefunden werden:##" & bereich.Substring(3) & "##oder##" & cmdDatabase)
-                    End
                 End If
             End If
             If LCase(bereich).StartsWith("drives:") Then cmdDrives = bereich.Substring(7)

@@ -299,7 +299,7 @@ Public Class ShutDown
         Dialog.ShowDialog()
         ' After the dialog the weekday rule is read again. Otherwise the starting action returns
         ' with a fresh 30 s.
-        If Ini.IniLese("Ausschalten", Format(Now(), "ddd"), False) Then
+        If ShutDownAktionBeiStart = 99 AndAlso Ini.IniLese("Ausschalten", Format(Now(), "ddd"), False) Then
             ShutDownAktion = 1
         Else
             ShutDownAktion = ShutDownAktionBeiStart
