@@ -152,12 +152,11 @@ Public Class SyncTests
             Schreibe(Path.Combine(Rechts, Name), "alt", -5)
         Next
         Dim Gesperrt = Path.Combine(Rechts, Path.GetFileName(Directory.GetFiles(Links).First()))
-        Assert.Equal(0, Befehl("mount", "--bind """ & Gesperrt & """ """ & Gesperrt & """"))
         Try
-            Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Gesperrt & """"))
+            Sperre(Gesperrt)
             Assert.Equal(0, Lauf(3, " /directcopy"))
         Finally
-            Befehl("umount", """" & Gesperrt & """")
+            Aushängen()
         End Try
         Assert.Equal("neu", File.ReadAllText(Path.Combine(Rechts, "Unter ordner", "neu.txt")))
         Assert.False(File.Exists(Path.Combine(Rechts, "nur im Ziel.txt")))
@@ -278,15 +277,15 @@ Public Class SyncTests
     End Sub
 
     ' A mirror run with errors (a new file for a target folder on a read-only mount) reports them: the mail, whose
-    ' text points to the error log, carries it; the second recipient's error mail carries the error log, by SMTP and through the mail
-    ' client alike.
+    ' text points to the error log, carries it; the second recipient's error mail carries the error log, by SMTP
+    ' and through the mail client alike.
     <Fact>
     Public Sub UnbeaufsichtigterLaufMitFehlern()
         Schreibe(Path.Combine(Links, "Unter ordner", "a.txt"), "a")
         Dim Post As New System.Text.StringBuilder, Mail = " /emailto1:admin@example.org /emailto2:zweit@example.org /emailto2error /sendlogfile /logfilesize:500"
         Dim Vorher = Now.AddSeconds(-1)
-        Sperre(Path.Combine(Rechts, "Unter ordner"))
         Try
+            Sperre(Directory.CreateDirectory(Path.Combine(Rechts, "Unter ordner")).FullName)
             Using Smtp = StarteServer("-m aiosmtpd -n -l 127.0.0.1:" & SmtpPort, SmtpPort, Post)
                 Try
                     Lauf(3, Mail & " /smtpserver:127.0.0.1:" & SmtpPort)
@@ -324,8 +323,8 @@ Public Class SyncTests
         Next
         Directory.CreateDirectory(Path.Combine(Links, "Unter ordner", "tiefer"))
         Schreibe(Path.Combine(Links, "Unter ordner", "tiefer", "neu.txt"), "neu")
-        Sperre(Path.Combine(Rechts, "Unter ordner"))
         Try
+            Sperre(Directory.CreateDirectory(Path.Combine(Rechts, "Unter ordner")).FullName)
             Using P = Programm(" /profil:2 /autostart")
                 TasteBis("^FileLogger  .*", "Return", Function() P.HasExited)
             End Using
@@ -346,12 +345,11 @@ Public Class SyncTests
         Assert.InRange(Offen, 1, 3)
     End Sub
 
-    ' The folder, bind-mounted read-only on itself.
-    Private Sub Sperre(Ordner As String)
-        Directory.CreateDirectory(Ordner)
-        Assert.Equal(0, Befehl("mount", "--bind """ & Ordner & """ """ & Ordner & """"))
-        Eingehängt.Add(Ordner)
-        Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Ordner & """"))
+    ' The file or folder, bind-mounted read-only on itself until Aushängen.
+    Private Sub Sperre(Pfad As String)
+        Assert.Equal(0, Befehl("mount", "--bind """ & Pfad & """ """ & Pfad & """"))
+        Eingehängt.Add(Pfad)
+        Assert.Equal(0, Befehl("mount", "-o remount,bind,ro """ & Pfad & """"))
     End Sub
 
     ' Drive X: on Linux is a mounted folder named X (as FLS lists drives): a folder bind-mounted on Laufwerke/X.

@@ -297,8 +297,8 @@ Public Class ShutDown
 
         Dialog = New Einstellungen()
         Dialog.ShowDialog()
-        ' After the dialog the weekday rule is read again. Otherwise the starting action returns
-        ' with a fresh 30 s.
+        ' After the dialog the weekday rule is read again, for mode 99 as at load. Otherwise the
+        ' starting action returns with a fresh 30 s.
         If ShutDownAktionBeiStart = 99 AndAlso Ini.IniLese("Ausschalten", Format(Now(), "ddd"), False) Then
             ShutDownAktion = 1
         Else
